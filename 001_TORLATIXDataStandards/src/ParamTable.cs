@@ -1,0 +1,66 @@
+using System;
+using System.Data;
+using System.Collections;
+
+namespace TORLATIX.Data.Standards
+{
+	/// <summary>
+	/// 
+	/// </summary>
+	internal class ParamTable : System.Data.DataTable, ICatalogTable, IEnumerable
+	{
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <param name="name"></param>
+		public ParamTable(string name) : base(name)
+		{
+		}
+	
+		#region "DataTable"
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <param name="builder"></param>
+		/// <returns></returns>
+		protected override DataRow NewRowFromBuilder(DataRowBuilder builder)
+		{
+			// Every row this table creates is a Param, which lets Select results be cast to
+			// Param[].
+			return new Param(builder);
+		}
+
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <returns></returns>
+		protected override System.Type GetRowType()
+		{
+			return typeof(Param);
+		}
+	
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <returns></returns>
+		public virtual System.Collections.IEnumerator GetEnumerator()
+		{
+			return this.Rows.GetEnumerator();
+		}
+		#endregion
+
+		#region "control"
+
+		/// <summary>
+		/// 
+		/// </summary>
+		public void ResetControl()
+		{
+			// Clears Control to 0 on every row of the table.
+			Param[] all = (Param[])this.Select();
+			for (int i = 0; i < all.Length; i++) all[i].Control = 0;
+		}
+
+		#endregion
+	}
+}

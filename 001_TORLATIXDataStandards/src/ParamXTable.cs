@@ -1,0 +1,65 @@
+using System;
+using System.Data;
+using System.Collections;
+
+namespace TORLATIX.Data.Standards
+{
+	/// <summary>
+	/// 
+	/// </summary>
+	internal class ParamXTable : System.Data.DataTable, ICatalogTable, IEnumerable
+	{
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <param name="name"></param>
+		public ParamXTable(string name) : base(name)
+		{
+        }
+	
+		#region "DataTable"
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <param name="builder"></param>
+		/// <returns></returns>
+		protected override DataRow NewRowFromBuilder(DataRowBuilder builder)
+		{
+			// Rows of the parameter cross-reference table are Param rows as well.
+			return new Param(builder);
+		}
+
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <returns></returns>
+		protected override System.Type GetRowType()
+		{
+			return typeof(Param);
+		}
+	
+		/// <summary>
+		/// 
+		/// </summary>
+		/// <returns></returns>
+		public virtual System.Collections.IEnumerator GetEnumerator()
+		{
+			return this.Rows.GetEnumerator();
+		}
+		#endregion
+
+		#region "control"
+
+		/// <summary>
+		/// 
+		/// </summary>
+		public void ResetControl()
+		{
+			// Clears Control to 0 on every row of the table.
+			Param[] all = (Param[])this.Select();
+			for (int i = 0; i < all.Length; i++) all[i].Control = 0;
+		}
+
+		#endregion
+	}
+}

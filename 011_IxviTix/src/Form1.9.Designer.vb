@@ -1,0 +1,56 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button38 As System.Windows.Forms.Button
+    Friend WithEvents Button39 As System.Windows.Forms.Button
+    Friend WithEvents TimerVideoTime As System.Windows.Forms.Timer
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents Button65 As System.Windows.Forms.Button
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Button37 As System.Windows.Forms.Button
+    Friend WithEvents ButtonInclination As System.Windows.Forms.Button
+    Friend WithEvents UltraTextEditorNeigung As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents pl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonVTGToggle As System.Windows.Forms.Button
+    Friend WithEvents Button66 As System.Windows.Forms.Button
+    Friend WithEvents CheckBox3 As System.Windows.Forms.CheckBox
+    Friend WithEvents LabelDebug As System.Windows.Forms.Label
+    Friend WithEvents UltraGrid2 As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents ButtonLMF As System.Windows.Forms.Button
+    Friend WithEvents PictureBoxLMF As System.Windows.Forms.PictureBox
+    Friend WithEvents ButtonViewVideos As System.Windows.Forms.Button
+    Friend WithEvents ButtonViewPhotos As System.Windows.Forms.Button
+    Friend WithEvents sl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tr As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button48 As System.Windows.Forms.Button
+    Friend WithEvents rs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents hr As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button58 As System.Windows.Forms.Button
+    Friend WithEvents ButtonMiniLite As System.Windows.Forms.Button
+    Friend WithEvents ru As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button61 As System.Windows.Forms.Button
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ButtonJ30 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ29 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ28 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ27 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ26 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ25 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ24 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ23 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ22 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ21 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ20 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ19 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ18 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ17 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ16 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ15 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ14 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ13 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ12 As System.Windows.Forms.Button
+    Friend WithEvents ButtonJ11 As System.Windows.Forms.Button
+End Class
