@@ -48,6 +48,7 @@ namespace TORLATIX.Data.Standards
 		EnglishType = 0x0004,
 		DanishType = 0x0008,
 		CustomType = 0x0010,
+		ShortText = 0x0020,
 		EN13508Type = 0x0100,
 		Isybau96_01Type = 0x0200,
 		ATV143Type = 0x0400,
@@ -95,10 +96,69 @@ namespace TORLATIX.Data.Standards
 		EmptyRecord = 0x0008,
 		ToggleList = 0x0010,
 		HasInternals = 0x0020,
+		ShowItemEx = 0x0040,
+		Unlimited = NotLimited,
 		Counter10 = 0x0100,
 		Counter100 = 0x0200,
 		Counter1000 = 0x0400,
 		CounterUnlimited = 0x0800,
+		CounterAll = 0x0F00,
 		RatingOnly = 0x8000
+	}
+
+	/// <summary>
+	/// Bits of CAT_Style that select the rating rules and the column exception handling.
+	/// </summary>
+	public enum CatalogStyle : long
+	{
+		ExceptionHandling = CatalogStyleFlag.HasExceptions,
+		Rating = CatalogStyleFlag.HasRatings,
+		RatingDIN31051 = 0x1000000,
+		RatingDIN12889 = 0x2000000,
+		RatingDAS = 0x4000000,
+		RatingWRC = 0x8000000,
+		RatingEN13508 = 0x10000000
+	}
+
+	/// <summary>
+	/// Bits of CAT_Style that tell how a preset code splits into base code and characterisations.
+	/// </summary>
+	public enum CatalogFormatStyle : long
+	{
+		Code_12345D = 0x20000000,
+		Code_12345 = 0x40000000,
+		Code_1230405D = 0x80000000
+	}
+
+	/// <summary>
+	/// Bits of CAT_Style that switch the national behaviour of the observation entry.
+	/// </summary>
+	public enum InterfaceFlag : long
+	{
+		AU_ATV = CatalogStyleFlag.ATV143Type,
+		ISYBAU = CatalogStyleFlag.IsybauXMLType,
+		DANDAS = CatalogStyleFlag.DanDasType,
+		EDS_MEM = 0x100000000,
+		EXT_OBS_LIST = 0x200000000,
+		BW = 0x400000000,
+		AU_VIA = 0x800000000,
+		AU_STV = 0x1000000000,
+		VB = 0x2000000000
+	}
+
+	/// <summary>
+	/// Bits of CE_TypeFlags beyond CodeTypeFlag.
+	/// </summary>
+	public enum CharacteristicFlag : long
+	{
+		CLK = 0x4000
+	}
+
+	/// <summary>
+	/// Bits of LC_TypeFlags beyond ListClassTypeFlag.
+	/// </summary>
+	public enum ListTypeFlag : long
+	{
+		SPC = 0x1000
 	}
 }

@@ -6,7 +6,6 @@ using System.Windows.Forms;
 using System.Xml.Serialization;
 using System.ComponentModel;
 
-using TORLATIX.Data.Standards.Data;
 
 namespace TORLATIX.Data.Standards
 {

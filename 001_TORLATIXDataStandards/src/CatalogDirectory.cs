@@ -2,7 +2,6 @@ using System;
 using System.ComponentModel;
 using System.Runtime.InteropServices;
 using Aga.Controls.Tree;
-using TORLATIX.Data.DataControls.Windows;
 
 namespace TORLATIX.Data.Standards
 {

@@ -82,6 +82,24 @@ namespace TORLATIX.Data.Standards
 		Unit2 = 0x1000000,
 		Unit3 = 0x2000000,
 		Reserve4 = 0x4000000,
-		Reserve5 = 0x8000000
+		Reserve5 = 0x8000000,
+		Remove_All_Quants = 0x73FF01
+	}
+
+	/// <summary>
+	/// Bits of PARAM_TypeFlags, as named by the entry control.
+	/// </summary>
+	public enum ParameterFlag : long
+	{
+		ToggleList = ParamTypeFlag.ToggleList
+	}
+
+	/// <summary>
+	/// Bits of PARAM_TypeFlags that give a parameter's value type to the formatter.
+	/// </summary>
+	public enum DataTypeFlag : long
+	{
+		DATE_TIME_ = ParamTypeFlag.FromClock | ParamTypeFlag.ToClock,
+		_BOOL = ParamTypeFlag.AtJoint
 	}
 }

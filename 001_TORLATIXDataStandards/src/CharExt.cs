@@ -1,7 +1,6 @@
 using System;
 using System.ComponentModel;
 using System.Data;
-using TORLATIX.Data.DataControls.Windows;
 
 namespace TORLATIX.Data.Standards
 {

@@ -15,7 +15,7 @@ namespace TORLATIX.Data.Standards
         public const string FIELD_KEY = "Key";
         public const string FIELD_TYPE = "Type";          // 1 = BASECODE, 2 = CHAREXT, 3 = SUBCODE
 
-        public CodeExtender(Standards.Catalog catalog)
+        public CodeExtender(Catalog catalog)
         {
             this.TableName = "CodeExtender";
             this.Columns.Add(CodeExtender.FIELD_CODE, System.Type.GetType("System.String"));
@@ -25,7 +25,7 @@ namespace TORLATIX.Data.Standards
             this.Columns.Add(CodeExtender.FIELD_TYPE, System.Type.GetType("System.Int32"));
 
             DataRow row;
-            foreach(Standards.BaseCode code in catalog.Table.DataSet.Tables["BASECODE"].Rows)
+            foreach(BaseCode code in catalog.Table.DataSet.Tables["BASECODE"].Rows)
             {
                 row = this.NewRow();
                 row[CodeExtender.FIELD_CODE] = code.Code;
@@ -38,7 +38,7 @@ namespace TORLATIX.Data.Standards
             // Marks the loaded rows as Unchanged, so the table starts with no pending changes.
             this.AcceptChanges();
 
-            foreach (Standards.CharExt code in catalog.Table.DataSet.Tables["CHAREXT"].Rows)
+            foreach (CharExt code in catalog.Table.DataSet.Tables["CHAREXT"].Rows)
             {
                 row = this.NewRow();
                 row[CodeExtender.FIELD_CODE] = code.Code;

@@ -6,6 +6,10 @@ namespace TORLATIX.Data.Standards
 {
     public static class Lib
     {
+        public static string Left(string str, int len)
+        {
+            return Left(str, len, "");
+        }
         public static string Left(string str, int len, string app)
         {
             // The suffix in app is added only when the text is actually cut.

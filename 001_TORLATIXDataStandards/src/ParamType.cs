@@ -3,7 +3,6 @@ using System.ComponentModel;
 using System.Data;
 using System.Runtime.InteropServices;
 
-using TORLATIX.Data.Standards.Data;
 
 namespace TORLATIX.Data.Standards
 {

@@ -224,7 +224,19 @@ namespace TORLATIX.Data.Standards.UI
 		/// <summary>
 		/// CharClass
 		/// </summary>
-		ObsText = 0x200000000L
+		ObsText = 0x200000000L,
+		/// <summary>
+		/// BendAngel
+		/// </summary>
+		BendAngel = 0x0040,
+		/// <summary>
+		/// LatAngel
+		/// </summary>
+		LatAngel = Reserve1,
+		/// <summary>
+		/// All quantity slots
+		/// </summary>
+		Clear_All_Quants = 0x73FF01
 	}
 
 	/// <summary>
@@ -241,6 +253,17 @@ namespace TORLATIX.Data.Standards.UI
 		CheckBox = 0x0010,
 		TextBox = 0x0020,
 		CntrAddOn = 0x0040,
-		ListAddOn = 0x0080
+		ListAddOn = 0x0080,
+		ListBox = 0x0100
+	}
+
+	/// <summary>
+	/// Levels from which the quantity screen is built.
+	/// </summary>
+	public static class FormMode
+	{
+		public const int Basic = 1;
+		public const int Extension1 = 2;
+		public const int Extension2 = 3;
 	}
 }

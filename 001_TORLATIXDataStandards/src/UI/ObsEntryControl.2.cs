@@ -4,7 +4,6 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
-using TORLATIX.Data.Standards.Catalog;
 
 using Aga.Controls.Tree;
 using Aga.Controls.Tree.NodeControls;

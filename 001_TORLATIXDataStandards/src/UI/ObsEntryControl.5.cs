@@ -370,7 +370,7 @@ namespace TORLATIX.Data.Standards.UI
 
                     // The finder sits 30 pixels from the page's right edge, matching the resize
                     // handler on the observation panel.
-                    q.Finder.Location = new System.Drawing.Point(m_quantPage.Width - 30, y + m_quantHeight);
+                    if (q.Finder != null) q.Finder.Location = new System.Drawing.Point(m_quantPage.Width - 30, y + m_quantHeight);
 
                     // Each value takes two rows, caption then input, and two tab stops, e.g. with
                     // row 23 and spacing 8 the captions land at y 8, 54, 100.
@@ -391,6 +391,7 @@ namespace TORLATIX.Data.Standards.UI
             // before the first call below.
             m_quantPos = 0;
             m_quantHeight = HEIGHT_SPACING + m_buttonHeight / 2;
+            m_quantSqrHeight = m_quantHeight;
             // Each column is half the page width less spacing and a 2-pixel margin.
             m_quantWidth = (int)(m_quantPage.Width / 2) - WIDTH_SPACING - 2;
             m_quantIndex = 0;

@@ -70,6 +70,7 @@ namespace TORLATIX.Data.Standards.UI
 
         private int m_quantPos;
         private int m_quantHeight;
+        private int m_quantSqrHeight;
         private int m_quantWidth;
         private int m_quantIndex;
         private int m_bakzPos;

@@ -1102,6 +1102,8 @@ namespace TORLATIX.Data.Standards.UI
 
 		[ReadOnly(true)]
 		public string COLUMN_ID { get { return m_columnID; } }
+		public string ItemID { get { return m_param1 != null ? m_param1.Column_ID : m_columnID; } }
+		public Control Finder { get; set; }
 
 		internal Control Input { get { return m_control; } set { m_control = value; } }
 		internal Label Caption { get { return m_label; } set { m_label = value; } }
