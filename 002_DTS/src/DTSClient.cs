@@ -73,6 +73,7 @@ namespace DTS {
 		}
 
 		public DTSClient(string address) {            
+            acqStatus.BrokenProbeStatus = new bool[50];
             InitStatus();
             if(address == null || address == string.Empty) {
 				address = DTSClients.Local;
@@ -555,7 +556,7 @@ namespace DTS {
 								_logger.Debug("filename=" + s);
 								try
 								{
-									DTSManagerFile dtsManagerFile = DTSManagerFile.ReadHeader(s);
+									DTSFileHeader dtsManagerFile = DTSManagerFile.ReadHeader(s);
 									dt = dtsManagerFile.date;
 								}
 								catch(Exception){}

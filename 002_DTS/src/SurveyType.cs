@@ -9,6 +9,7 @@ namespace DTS
 		/// DTS measurement (temperature)
 		/// </summary>
 		FINAL_DTS = 0,
+		RAW_TENSION = FINAL_DTS,
 		/// <summary>
 		/// OTDR measurement (dB loss)
 		/// </summary>
@@ -23,6 +24,7 @@ namespace DTS
 		RAW_OTDR = 16
 	};
 	
+#if DTS_HEADER_VERSION_V3
 	/// <summary>
 	/// Header version -- indicates what reading mechanism should be used to derive trace data
 	/// </summary>
@@ -68,4 +70,5 @@ namespace DTS
 		/// </summary>
 		MAX_VERSION = 10000
 	}
+#endif
 }
