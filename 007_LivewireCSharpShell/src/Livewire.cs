@@ -23,6 +23,7 @@ namespace LivewireCSharpShell
 		public Livewire()
 		{
 			m_assemblyContainer = new AssemblyContainerSClass();
+			m_eventLogContainer = new EventLogContainer();
 		}
 
 		/// <summary>
@@ -811,8 +812,6 @@ namespace LivewireCSharpShell
 		/// <param name="hwndParentWnd">Handle to parent window</param> 
 		public int createEventLog(IntPtr hwndParentWnd)
 		{
-			// m_eventLogContainer is never assigned in this class, so this returns -1 unless it is
-			// set somewhere else.
 			if(m_eventLogContainer != null)
 			{
 				IEventLogContainer temp_EventLogContainer = (IEventLogContainer)m_eventLogContainer;	
