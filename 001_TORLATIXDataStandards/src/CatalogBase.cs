@@ -368,12 +368,9 @@ namespace TORLATIX.Data.Standards
       if (m_loadedFiles.Find(lf => Path.GetFileNameWithoutExtension(catalogName) == lf.m_name) != null) return true; //File is already loaded.
 
       filePath = Lib.Combine(m_catDirectory, catalogName, ".xml");
-      // The file is recorded as loaded before it is known to exist, so a missing file still blocks
-      // later loads of that name and a second call returns true even though the first returned
-      // false.
-      m_loadedFiles.Add(new LoadedFile(Path.GetFileNameWithoutExtension(filePath), Path.GetDirectoryName(filePath)));
       if (File.Exists(filePath))
       {
+        m_loadedFiles.Add(new LoadedFile(Path.GetFileNameWithoutExtension(filePath), Path.GetDirectoryName(filePath)));
         try
         {
           // The first catalog file's directory becomes the schema directory for all later loads
@@ -409,6 +406,7 @@ namespace TORLATIX.Data.Standards
           CatalogError._throw(this, e, ErrorLevel.Medium);
         }
       }
+      else CatalogError._throw(this, "Catalog file not found: " + filePath, ErrorLevel.Medium);
       return false;
     }
 
@@ -454,7 +452,7 @@ namespace TORLATIX.Data.Standards
         browser.Clear();
         browser.GetFromServer(m_catServer, true);
         // Only the first matching directory entry is merged when several match.
-        CatalogDirectory[] dirs = browser.Find(baseType, custType, objType, country, language);
+        CatalogDirectory[] dirs = browser.Find(country, language, objType, baseType, custType);
         if (dirs.Length > 0)
         {
           MergeFromServer(browser.Connection, dirs[0].Key);
@@ -511,11 +509,11 @@ namespace TORLATIX.Data.Standards
       {
         browser.Clear();
         browser.GetFromFile(filePath);
-        CatalogDirectory[] dirs = browser.Find(baseType, custType, objType, country, language);
+        CatalogDirectory[] dirs = browser.Find(country, language, objType, baseType, custType);
 
         browser.Clear();
         browser.GetFromServer(m_catServer, true);
-        CatalogDirectory[] serverDirs = browser.Find(baseType, custType, objType, country, language);
+        CatalogDirectory[] serverDirs = browser.Find(country, language, objType, baseType, custType);
 
         // Both lists are indexed at 0 without a length check; when either side has no match the
         // resulting exception is not a CatalogError and is not caught here. The local file wins

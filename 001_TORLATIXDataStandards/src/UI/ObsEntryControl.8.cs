@@ -756,6 +756,7 @@ namespace TORLATIX.Data.Standards.UI {
           case "BUTTONCANCEL":
             m_commandState = ObsEntryCmd.Cancel;
             break;  // Cancel 
+          case "M_BUTTONOK":
           case "BUTTONOK":
             m_commandState = ObsEntryCmd.OK;
             break;  // OK

@@ -97,6 +97,15 @@ namespace TORLATIX.Data.Standards.UI
     }
     #endregion
 
+    /// <summary>
+    /// Fills an image list with blank 16x16 placeholders for the icons the control indexes.
+    /// </summary>
+    private static void AddBlankImages(System.Windows.Forms.ImageList list, int count)
+    {
+      for (int i = 0; i < count; i++)
+        list.Images.Add(new System.Drawing.Bitmap(16, 16));
+    }
+
     #region Component Designer generated code
     protected override void Dispose(bool disposing)
     {
@@ -121,7 +130,7 @@ namespace TORLATIX.Data.Standards.UI
       // 
       // imageClass
       // 
-      this.imageClass.ImageStream = ((System.Windows.Forms.ImageListStreamer)(resources.GetObject("imageClass.ImageStream")));
+      AddBlankImages(this.imageClass, 48);
       this.imageClass.TransparentColor = System.Drawing.Color.Transparent;
       this.imageClass.Images.SetKeyName(0, "selection_recycle.ico");
       this.imageClass.Images.SetKeyName(1, "wrench.ico");
@@ -174,7 +183,7 @@ namespace TORLATIX.Data.Standards.UI
       // 
       // imageCmd
       // 
-      this.imageCmd.ImageStream = ((System.Windows.Forms.ImageListStreamer)(resources.GetObject("imageCmd.ImageStream")));
+      AddBlankImages(this.imageCmd, 8);
       this.imageCmd.TransparentColor = System.Drawing.Color.Transparent;
       this.imageCmd.Images.SetKeyName(0, "check.ico");
       this.imageCmd.Images.SetKeyName(1, "delete.ico");
