@@ -30,7 +30,8 @@ namespace TORLATIX.Core
         }
 
         /// <summary>
-        /// Name of the running program (the entry assembly without extension), e.g. "IxviTix".
+        /// Name of the running program (the entry assembly without extension), e.g. "IxviTix"; without an
+        /// entry assembly (a test runner's domain) the application domain's name.
         /// </summary>
         public static string RunningAppName
         {
@@ -38,7 +39,7 @@ namespace TORLATIX.Core
             {
                 Assembly entry = Assembly.GetEntryAssembly();
                 if (entry != null) return entry.GetName().Name;
-                return Path.GetFileNameWithoutExtension(Process.GetCurrentProcess().MainModule.FileName);
+                return Path.GetFileNameWithoutExtension(AppDomain.CurrentDomain.FriendlyName);
             }
         }
 
