@@ -1,7 +1,7 @@
 using System;
-using System.Diagnostics;
 using System.Reflection;
 using System.Runtime.CompilerServices;
+using TORLATIX.Core;
 
 namespace TORLATIX.Tech
 {
@@ -26,24 +26,28 @@ namespace TORLATIX.Tech
         }
 
         /// <summary>
-        /// Writes one block describing the program, the machine and the loaded TORLATIX assemblies
-        /// to the trace log, so that a log file shows what was running.
+        /// Writes lines describing the program, the machine and the loaded TORLATIX assemblies to
+        /// the program's log, so that a log file shows what was running.
         /// </summary>
         public static void LogInfo()
         {
             Assembly entry = Assembly.GetEntryAssembly();
-            Trace.WriteLine("Program: " + (entry == null ? AppDomain.CurrentDomain.FriendlyName : entry.GetName().Name + " " + GetFileVersion(entry)));
-            Trace.WriteLine("OS: " + Environment.OSVersion + (Environment.Is64BitProcess ? " (64 bit)" : " (32 bit)"));
-            Trace.WriteLine("CLR: " + Environment.Version + (Type.GetType("Mono.Runtime") != null ? " (Mono)" : ""));
-            Trace.WriteLine("Machine: " + Environment.MachineName + ", User: " + Environment.UserName);
-            Trace.WriteLine("Directory: " + AppDomain.CurrentDomain.BaseDirectory);
+            Log("Program: " + (entry == null ? clsCore.RunningAppName : entry.GetName().Name + " " + GetFileVersion(entry)));
+            Log("OS: " + Environment.OSVersion + (Environment.Is64BitProcess ? " (64 bit)" : " (32 bit)"));
+            Log("CLR: " + Environment.Version + (Type.GetType("Mono.Runtime") != null ? " (Mono)" : ""));
+            Log("Machine: " + Environment.MachineName + ", User: " + Environment.UserName);
+            Log("Directory: " + AppDomain.CurrentDomain.BaseDirectory);
             foreach (Assembly a in AppDomain.CurrentDomain.GetAssemblies())
             {
                 string name = a.GetName().Name;
                 if (name.StartsWith("TORLATIX", StringComparison.OrdinalIgnoreCase) || a == entry)
-                    Trace.WriteLine("Assembly: " + name + " " + GetFileVersion(a));
+                    Log("Assembly: " + name + " " + GetFileVersion(a));
             }
-            Trace.Flush();
+        }
+
+        private static void Log(string text)
+        {
+            clsLogging.WriteForcedMsg(clsLogging.enmMsgTypes.Info, clsCore.enmClassTypes.NOT_DEFINED, "clsTech", "LogInfo", text);
         }
 
         /// <summary>

@@ -133,12 +133,15 @@ namespace TORLATIX.Tech.Multimedia
             if (!Has(enmGrabberStates.Initialized)) return clsTech.enmRetCodes.RC_NOT_INITIALIZED;
             if (m_window != null && m_window.Handle != hwnd) m_window.Clear();
             m_window = new clsVideoWindow(hwnd);
-            if (m_liveTimer == null)
+            if (m_window.Exists)
             {
-                m_liveTimer = new System.Windows.Forms.Timer { Interval = LiveIntervalMs };
-                m_liveTimer.Tick += (s, e) => Repaint();
+                if (m_liveTimer == null)
+                {
+                    m_liveTimer = new System.Windows.Forms.Timer { Interval = LiveIntervalMs };
+                    m_liveTimer.Tick += (s, e) => Repaint();
+                }
+                m_liveTimer.Start();
             }
-            m_liveTimer.Start();
             SetState(enmGrabberStates.LiveVideo, 0);
             Repaint();
             return clsTech.enmRetCodes.RC_OK;

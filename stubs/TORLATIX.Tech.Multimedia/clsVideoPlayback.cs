@@ -187,6 +187,7 @@ namespace TORLATIX.Tech.Multimedia
         {
             if (PositionSeconds >= m_clip.Duration) m_startSeconds = 0;
             m_playWatch.Start();
+            if (m_window == null || !m_window.Exists) return;
             if (m_timer == null)
             {
                 m_timer = new System.Windows.Forms.Timer { Interval = PlayIntervalMs };

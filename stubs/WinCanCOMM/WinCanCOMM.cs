@@ -125,6 +125,7 @@ namespace TORLATIX.WinCanCOMM_V4
         private readonly Dictionary<int, object[]> m_functionCalls = new Dictionary<int, object[]>();
         private readonly SortedDictionary<int, SortedDictionary<int, string>> m_osd = new SortedDictionary<int, SortedDictionary<int, string>>();
         private readonly List<OSDObjectState> m_objects = new List<OSDObjectState>();
+        private readonly List<Point> m_drawnObjects = new List<Point>();
 
         public bool EnableAllDevices { get; set; }
 
@@ -497,11 +498,14 @@ namespace TORLATIX.WinCanCOMM_V4
         private void DrawObjects()
         {
             if (m_vcr == null) return;
+            foreach (Point cell in m_drawnObjects) m_vcr.ovlWriteTextWithColor(Color.Yellow, Color.Transparent, cell.X, cell.Y, "");
+            m_drawnObjects.Clear();
             foreach (OSDObjectState o in m_objects)
             {
-                int x = (int)(o.Position.X * 50), y = (int)(o.Position.Y * 19);
+                var cell = new Point((int)(o.Position.X * 50), (int)(o.Position.Y * 19));
                 string text = o.ID.ToString().Substring(3) + " " + o.Value.ToString("0.#", CultureInfo.CurrentCulture) + (IsAngle(o.ID) ? "°" : "");
-                m_vcr.ovlWriteTextWithColor(Color.Yellow, Color.Transparent, x, y, text);
+                m_vcr.ovlWriteTextWithColor(Color.Yellow, Color.Transparent, cell.X, cell.Y, text);
+                m_drawnObjects.Add(cell);
             }
         }
 
