@@ -24,9 +24,11 @@ static class Program
         return 0;
     }
 
+    static CatalogBase Base;
+
     static Catalog Open(string name, bool encrypted, out CatalogProfile profile)
     {
-        CatalogBase cb = new CatalogBase();
+        CatalogBase cb = Base = new CatalogBase();
         cb.CatalogDirectory = CatalogDir;
         bool ok = cb.LoadFromFile(name, encrypted);
         Console.WriteLine("LoadFromFile({0}, {1}) = {2}, catalogs {3}, profiles {4}", name, encrypted, ok, cb.CatalogCount, cb.ProfileCount);
@@ -116,7 +118,8 @@ static class Program
         CatalogProfile profile;
         Catalog cat = Open("obs_WRC_MSCC_3", false, out profile);
         Form form = new Form { Text = "ObsEntryControl", ClientSize = new Size(900, 500) };
-        ObsEntryControl entry = new ObsEntryControl { Dock = DockStyle.Fill, CurrentLayout = ObsEntryLayout.Modern };
+        Base.MemoDirectory = Path.GetTempPath();
+        ObsEntryControl entry = new ObsEntryControl { Dock = DockStyle.Fill, CurrentLayout = ObsEntryLayout.Modern, CurrentBase = Base };
         form.Controls.Add(entry);
         entry.ItemChanged = (sender, item, value) => Console.WriteLine("ItemChanged {0}: {1}", item, value is ObsQuantValue ? ((ObsQuantValue)value).TextValue : value);
         entry.ButtonClicked = (sender, e) => Console.WriteLine("ButtonClicked: {0}, code {1}, text \"{2}\"", entry.CommandState,
@@ -125,27 +128,39 @@ static class Program
         {
             entry.Bind(cat, profile);
             entry.ShowReset();
-            entry.ObservationCode.PresetValue = "DESF";
-            entry.ShowPreset();
+            // Pick Service defects > Deposits settled > Fine in the code tree, as a user would.
+            TreeView tree = Find<TreeView>(entry);
+            TreeNode node = null;
+            foreach (string text in new[] { "Service defects", "Deposits settled", "Fine" })
+            {
+                node = FindNode(node == null ? tree.Nodes : node.Nodes, text);
+                tree.SelectedNode = node;
+                node.Expand();
+            }
             entry.Quant1.Preset(20m);
             entry.Clock.Preset(new Point(6, 0));
             Console.WriteLine("Entry shows {0}: \"{1}\"", entry.ObservationCode.OriginalValue, entry.ObservationText.TextValue);
             Timer t = new Timer { Interval = seconds * 1000 };
-            t.Tick += (s2, e2) => { t.Stop(); ClickOk(entry); form.Close(); };
+            t.Tick += (s2, e2) => { t.Stop(); Find<ToolStrip>(entry).Items.Find("m_buttonOK", true)[0].PerformClick(); form.Close(); };
             t.Start();
         };
         Application.Run(form);
     }
 
-    static void ClickOk(Control parent)
+    static T Find<T>(Control parent) where T : Control
     {
         foreach (Control c in parent.Controls)
         {
-            ToolStrip strip = c as ToolStrip;
-            if (strip != null)
-                foreach (ToolStripItem item in strip.Items)
-                    if (item.Name.EndsWith("OK", StringComparison.OrdinalIgnoreCase)) { item.PerformClick(); return; }
-            ClickOk(c);
+            T found = c as T ?? Find<T>(c);
+            if (found != null) return found;
         }
+        return null;
+    }
+
+    static TreeNode FindNode(TreeNodeCollection nodes, string text)
+    {
+        foreach (TreeNode n in nodes)
+            if (n.Text == text) return n;
+        return null;
     }
 }
