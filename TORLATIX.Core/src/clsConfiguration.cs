@@ -54,11 +54,11 @@ namespace TORLATIX.Core
         }
 
         /// <summary>
-        /// The file path\subPath\fileName; ".ini" is added when fileName has no extension.
+        /// The file path\subPath\fileName; ".ini" is added when fileName does not end with it.
         /// </summary>
         public clsConfiguration(string path, string subPath, string fileName)
         {
-            if (Path.GetExtension(fileName).Length == 0) fileName += ".ini";
+            if (!fileName.EndsWith(".ini", StringComparison.OrdinalIgnoreCase)) fileName += ".ini";
             m_FullName = Path.Combine(Path.Combine(path ?? "", subPath ?? ""), fileName);
         }
 

@@ -39,7 +39,9 @@ namespace TORLATIX.Core
             {
                 Assembly entry = Assembly.GetEntryAssembly();
                 if (entry != null) return entry.GetName().Name;
-                return Path.GetFileNameWithoutExtension(AppDomain.CurrentDomain.FriendlyName);
+                string name = AppDomain.CurrentDomain.FriendlyName;
+                string ext = Path.GetExtension(name).ToLowerInvariant();
+                return ext == ".dll" || ext == ".exe" ? Path.GetFileNameWithoutExtension(name) : name;
             }
         }
 
@@ -58,7 +60,8 @@ namespace TORLATIX.Core
                     if (string.Equals(module.ModuleName, dllName, StringComparison.OrdinalIgnoreCase) ||
                         string.Equals(Path.GetFileName(module.FileName), dllName, StringComparison.OrdinalIgnoreCase))
                     {
-                        found = module.FileName;
+                        // Mono names every module's file after the runtime; then the module name is kept.
+                        found = string.Equals(Path.GetFileName(module.FileName), module.ModuleName, StringComparison.OrdinalIgnoreCase) ? module.FileName : module.ModuleName;
                         if (module.FileVersionInfo != null) version = module.FileVersionInfo.FileVersion;
                         break;
                     }

@@ -55,7 +55,7 @@ namespace TORLATIX.Core
 
         private static enmMsgTypes m_MinLevel = enmMsgTypes.Info;
         private static string m_MinLevelSource;
-        private static DateTime m_MinLevelStamp = DateTime.MinValue;
+        private static string m_MinLevelStamp;
 
         /// <summary>
         /// Full name of the log file.
@@ -163,7 +163,7 @@ namespace TORLATIX.Core
         }
 
         /// <summary>
-        /// Reads [Logging] MinLevel again whenever the configuration file has changed.
+        /// Reads [Logging] MinLevel again whenever the configuration file has changed (time or size).
         /// </summary>
         private static enmMsgTypes MinLevel()
         {
@@ -173,7 +173,8 @@ namespace TORLATIX.Core
                 {
                     clsConfiguration config = new clsConfiguration(clsCore.RunningAppName);
                     string file = config.DocumentFullName;
-                    DateTime stamp = File.Exists(file) ? File.GetLastWriteTimeUtc(file) : DateTime.MinValue;
+                    FileInfo info = new FileInfo(file);
+                    string stamp = info.Exists ? info.LastWriteTimeUtc.Ticks + "/" + info.Length : "";
                     if (file != m_MinLevelSource || stamp != m_MinLevelStamp)
                     {
                         m_MinLevelSource = file;
