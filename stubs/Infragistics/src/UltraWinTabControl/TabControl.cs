@@ -207,6 +207,20 @@ namespace Infragistics.Win.UltraWinTabControl
         public int MaxTabWidth { get; set; }
         public int MinTabWidth { get; set; }
         public int MaxVisibleTabRows { get; set; }
+        public int TabsPerRow { get; set; }
+
+        /// <summary>The size of each tab header.</summary>
+        public Size TabSize
+        {
+            get { return strip.ItemSize; }
+            set
+            {
+                if (value.Width <= 0 || value.Height <= 0)
+                    return;
+                strip.SizeMode = TabSizeMode.Fixed;
+                strip.ItemSize = value;
+            }
+        }
         public NavigationStyle NavigationStyle { get; set; }
         public ScaleImage ScaleImages { get; set; }
         public UIElementButtonStyle ScrollButtonStyle { get; set; }
