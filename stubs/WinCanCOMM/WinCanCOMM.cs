@@ -19,6 +19,7 @@ namespace TORLATIX.WinCanCOMM_V4
 {
     public class WinCanCOMM : IDisposable
     {
+        /// <summary>Functions; the joystick and graphic-object ids are the numbers 011's mdlConstants gives them.</summary>
         public enum Functions
         {
             VTG = 1,
@@ -35,34 +36,35 @@ namespace TORLATIX.WinCanCOMM_V4
             SetOSDTimer = 12,
             F_OSDShowObjContent = 13,
             wvhFuncLaserScan = 14,
-            JoystickAutoFocus = 20,
-            JoystickLight = 21,
-            JoystickPowerOnOff = 22,
-            JoystickTracking = 23,
-            JoystickLaserPointerLight = 24,
-            JoystickCameraModeEx = 25,
-            GraObjMask = 30,
-            GraObjSetPosition = 31,
-            GraObjAddStep = 32,
-            ObjectsControlPanel = 33
+            JoystickAutoFocus = 4001,
+            JoystickLight = 4002,
+            JoystickPowerOnOff = 4003,
+            JoystickTracking = 4004,
+            JoystickLaserPointerLight = 4005,
+            JoystickCameraModeEx = 4006,
+            GraObjSetPosition = 3001,
+            GraObjAddStep = 3002,
+            GraObjMask = 3003,
+            ObjectsControlPanel = 3004
         }
 
+        /// <summary>Values; the joystick ids are the numbers 011's mdlConstants gives them.</summary>
         public enum Values
         {
             ePATHLEN_0 = 1,
-            JoystickDistance = 1,
-            JoystickCameraMode = 10,
-            JoystickUprightPicture = 11,
-            JoystickLaserStatus = 12,
-            JoystickTransmitterStatus = 13,
-            JoystickBatteryStatus = 14,
-            JoystickPanPosition = 15,
-            JoystickRotatePosition = 16,
-            JoystickPressure = 17,
-            JoystickBatteryVoltage_1 = 18,
-            JoystickBatteryVoltage_2 = 19,
-            JoystickCameraLight = 20,
-            JoystickJointCounter = 21
+            JoystickCameraMode = 4101,
+            JoystickUprightPicture = 4102,
+            JoystickLaserStatus = 4103,
+            JoystickTransmitterStatus = 4104,
+            JoystickBatteryStatus = 4105,
+            JoystickDistance = 4106,
+            JoystickPanPosition = 4107,
+            JoystickRotatePosition = 4108,
+            JoystickPressure = 4109,
+            JoystickBatteryVoltage_1 = 4110,
+            JoystickBatteryVoltage_2 = 4111,
+            JoystickCameraLight = 4112,
+            JoystickJointCounter = 4113
         }
 
         public enum ReturnCodes
@@ -370,6 +372,7 @@ namespace TORLATIX.WinCanCOMM_V4
         /// </summary>
         public double GetValue(int value, out bool valid)
         {
+            value = Canonical(value);
             double v;
             valid = Answers(DeviceOfValue(value)) && m_values.TryGetValue(value, out v);
             return valid ? m_values[value] : 0;
@@ -387,6 +390,7 @@ namespace TORLATIX.WinCanCOMM_V4
 
         public ReturnCodes SetValue(int value, double newValue)
         {
+            value = Canonical(value);
             if (!m_initialized) return ReturnCodes.eNotInitialized;
             if (!Answers(DeviceOfValue(value))) return ReturnCodes.eNotSupported;
             m_values[value] = newValue;
@@ -401,7 +405,13 @@ namespace TORLATIX.WinCanCOMM_V4
         /// <summary>Takes a value out again, so it reads as not available.</summary>
         public void ClearValue(int value)
         {
-            m_values.Remove(value);
+            m_values.Remove(Canonical(value));
+        }
+
+        /// <summary>The joystick's distance is the crawler's distance counter.</summary>
+        private static int Canonical(int value)
+        {
+            return value == (int)Values.JoystickDistance ? (int)Values.ePATHLEN_0 : value;
         }
 
         #endregion
@@ -632,7 +642,7 @@ namespace TORLATIX.WinCanCOMM_V4
                 var boxes = new Dictionary<int, TextBox>();
                 foreach (string name in Enum.GetNames(typeof(Values)))
                 {
-                    int id = (int)Enum.Parse(typeof(Values), name);
+                    int id = Canonical((int)Enum.Parse(typeof(Values), name));
                     if (boxes.ContainsKey(id)) continue;
                     bool valid;
                     double v = GetValue(id, out valid);
