@@ -1,0 +1,3 @@
+-- Resources\address.mdb: the client address book (frmSelectClient, frmAddClient, Form1 client tab).
+CREATE TABLE Client (ID INTEGER PRIMARY KEY AUTOINCREMENT, Title TEXT COLLATE NOCASE, Name TEXT COLLATE NOCASE, Department TEXT COLLATE NOCASE, Responsible TEXT COLLATE NOCASE, Street TEXT COLLATE NOCASE, POBox TEXT COLLATE NOCASE, Location TEXT COLLATE NOCASE, Phone TEXT COLLATE NOCASE, Fax TEXT COLLATE NOCASE, Mobile TEXT COLLATE NOCASE, Email TEXT COLLATE NOCASE, Homepage TEXT COLLATE NOCASE, Remark TEXT COLLATE NOCASE);
+INSERT INTO Client (Title, Name, Department, Responsible, Street, POBox, Location) VALUES ('Mr', 'Town Council', 'Sewer Department', 'J. Smith', 'Main Street 1', '', '1000 Town');
