@@ -1,6 +1,6 @@
 using System;
 
-namespace TORLATIX.ValvaRia3D
+namespace TORLATIX.WinCan3D
 {
     /// <summary>
     /// Event arguments carrying an arbitrary object
