@@ -29,6 +29,7 @@ namespace WC3D.Tests
         public void Dispose()
         {
             wc3d.Stop3D();
+            Directory.Delete(db.ProjectPath, true);
         }
 
         private static string Upper(string id) { return ProjectDb.Bare(id).ToUpperInvariant(); }
