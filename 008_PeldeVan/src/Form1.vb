@@ -106,7 +106,7 @@ Public Class Form1
             DataGridView1.Columns("S_EndNode").HeaderText = " "
             DataGridView1.Columns("S_ID").Visible = False
 
-            DataGridView1.Columns("So_Counter").Visible = False
+            DataGridView1.Columns("SO_Counter").Visible = False
 
             For i As Integer = 0 To DataGridView1.Rows.Count - 1
                 ' A row inspected in direction "U" always shows "<--". Otherwise a flow of "1"

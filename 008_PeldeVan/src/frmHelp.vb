@@ -28,7 +28,7 @@ Public Class frmHelp
         Me.TextBox1.ReadOnly = True
         Me.TextBox1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.TextBox1.Size = New System.Drawing.Size(460, 250)
-        Me.TextBox1.TabIndex = 0
+        Me.TextBox1.TabIndex = 1
         Me.TextBox1.Text = "The list shows the inspections of the project. A blue name has a video clip." & vbCrLf & vbCrLf & _
             "Double-click an inspection: its clip plays in the player above the list and its report opens on the right." & vbCrLf & vbCrLf & _
             "Buttons below the player, from the left:" & vbCrLf & _
@@ -44,7 +44,7 @@ Public Class frmHelp
         Me.ButtonClose.Location = New System.Drawing.Point(397, 270)
         Me.ButtonClose.Name = "ButtonClose"
         Me.ButtonClose.Size = New System.Drawing.Size(75, 27)
-        Me.ButtonClose.TabIndex = 1
+        Me.ButtonClose.TabIndex = 0
         Me.ButtonClose.Text = "OK"
         '
         'frmHelp

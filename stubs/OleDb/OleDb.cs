@@ -1,11 +1,12 @@
 // Stands in for System.Data.OleDb with the Microsoft.Jet.OLEDB.4.0 provider (Access .mdb files),
 // which Mono does not have. Each class hands its work on to Mono.Data.Sqlite; the .mdb files are
 // SQLite files made from the schema text in 011_IxviTix/db. Linked as source into the C# projects
-// that use OleDb (their own type wins over the one in System.Data). VB copy: OleDb.vb.
+// that use OleDb (their own type wins over the one in System.Data; internal here, as no public
+// member of those projects shows an OleDb type). VB copy: OleDb.vb (public: 011 has public members
+// that take an OleDbConnection).
 // The SQL the callers send stays as written; JetSql below turns the Jet forms they use into
 // SQLite: "SELECT TOP n" and GUID keys given as '{...}' text, with or without braces.
 using System.Collections;
-using System.ComponentModel;
 using System.Data.Common;
 using System.IO;
 using System.Text.RegularExpressions;
@@ -83,7 +84,7 @@ namespace System.Data.OleDb
         }
     }
 
-    public sealed class OleDbConnection : DbConnection
+    internal sealed class OleDbConnection : DbConnection
     {
         private string connectionString = "";
         internal SqliteConnection Sqlite;
@@ -135,7 +136,7 @@ namespace System.Data.OleDb
         protected override void Dispose(bool disposing) { if (disposing) Close(); base.Dispose(disposing); }
     }
 
-    public sealed class OleDbTransaction : DbTransaction
+    internal sealed class OleDbTransaction : DbTransaction
     {
         private readonly OleDbConnection connection;
         internal readonly SqliteTransaction Sqlite;
@@ -146,7 +147,7 @@ namespace System.Data.OleDb
         public override void Rollback() { Sqlite.Rollback(); }
     }
 
-    public sealed class OleDbCommand : DbCommand, ICloneable
+    internal sealed class OleDbCommand : DbCommand, ICloneable
     {
         private readonly OleDbParameterCollection parameters = new OleDbParameterCollection();
         private SqliteCommand running;
@@ -207,7 +208,7 @@ namespace System.Data.OleDb
         public override object ExecuteScalar() { using (SqliteCommand c = Build()) return c.ExecuteScalar(); }
     }
 
-    public sealed class OleDbParameter : DbParameter, ICloneable
+    internal sealed class OleDbParameter : DbParameter, ICloneable
     {
         private object value;
         public OleDbParameter() { ParameterName = ""; SourceColumn = ""; SourceVersion = DataRowVersion.Current; Direction = ParameterDirection.Input; DbType = DbType.String; }
@@ -227,7 +228,7 @@ namespace System.Data.OleDb
         public override string ToString() { return ParameterName; }
     }
 
-    public sealed class OleDbParameterCollection : DbParameterCollection
+    internal sealed class OleDbParameterCollection : DbParameterCollection
     {
         private readonly ArrayList items = new ArrayList();
 
@@ -270,7 +271,7 @@ namespace System.Data.OleDb
         protected override void SetParameter(string parameterName, DbParameter value) { items[IndexOf(parameterName)] = (OleDbParameter)value; }
     }
 
-    public sealed class OleDbDataReader : DbDataReader
+    internal sealed class OleDbDataReader : DbDataReader
     {
         private readonly SqliteDataReader r;
         internal OleDbDataReader(SqliteDataReader reader) { r = reader; }
@@ -311,7 +312,7 @@ namespace System.Data.OleDb
         public override DataTable GetSchemaTable() { return r.GetSchemaTable(); }
     }
 
-    public sealed class OleDbDataAdapter : DbDataAdapter
+    internal sealed class OleDbDataAdapter : DbDataAdapter
     {
         public OleDbDataAdapter() { }
         public OleDbDataAdapter(OleDbCommand selectCommand) { SelectCommand = selectCommand; }
@@ -330,7 +331,7 @@ namespace System.Data.OleDb
     // Makes the INSERT/UPDATE/DELETE for DataAdapter.Update from the SELECT, as Jet's builder does:
     // [bracketed] names, "?" placeholders, keys from the table's primary key, ConflictOption honoured
     // (the logic is System.Data's DbCommandBuilder).
-    public sealed class OleDbCommandBuilder : DbCommandBuilder
+    internal sealed class OleDbCommandBuilder : DbCommandBuilder
     {
         public OleDbCommandBuilder() { QuotePrefix = "["; QuoteSuffix = "]"; }
         public OleDbCommandBuilder(OleDbDataAdapter adapter) : this() { DataAdapter = adapter; }
