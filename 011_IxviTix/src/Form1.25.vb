@@ -423,7 +423,7 @@ Partial Public Class Form1
 
                             Try
                                 For Each f As Form In Application.OpenForms
-                                    If f.Name.ToLower = fol.ToLower Then
+                                    If f.Name.ToLower = fol.Name.ToLower Then
                                         fol.Close()
                                     End If
                                 Next

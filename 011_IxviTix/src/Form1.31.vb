@@ -158,12 +158,6 @@ Partial Public Class Form1
     End Sub
 
 
-    Public Declare Sub keybd_event _
-    Lib "user32" _
-    (ByVal bVk As Byte, _
-    ByVal bScan As Byte, _
-    ByVal dwFlags As Integer, _
-    ByVal dwExtraInfo As Integer)
 
     ''' <summary>
     ''' Declared as a Function but returns nothing; callers get Nothing.

@@ -25,17 +25,17 @@ Partial Public Class Form1
 
     Dim init As Boolean = False
     Dim picturetaken As Integer = 0
-    Private status As New status()
+    Friend status As New status()
     Dim obsCatalog As New DataTable
     Dim log As New clsLogging()
-    Dim cS As New currentSection()
+    Friend cS As New currentSection()
 
     Dim mydataset25 As New DataSet
     Dim mydataset26 As New DataSet
     Dim mydataset As New DataSet
     Dim myOleDbDataAdapter25 As New OleDbDataAdapter
     Dim myOleDbDataAdapter26 As New OleDbDataAdapter
-    Dim langSettings As New clsStrings
+    Friend langSettings As New clsStrings
     Dim loadnewproject As Boolean = True
 
     Public Sub loadsections()

@@ -23,8 +23,6 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     'db connection
-    Private WithEvents mydataset26 As DataSet
-    Private WithEvents myOleDbDataAdapter26 As OleDbDataAdapter
 
 
     ''' <summary>

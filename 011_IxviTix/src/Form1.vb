@@ -257,13 +257,6 @@ Partial Public Class Form1
 
 
 
-    Private WithEvents mydataset25, mydataset26 As DataSet ' contractor // clients
-
-    ''' <summary>
-    ''' Same WithEvents rule as the datasets: handlers follow whichever adapter is currently
-    ''' assigned to the field.
-    ''' </summary>
-    Private WithEvents myOleDbDataAdapter25, myOleDbDataAdapter26 As OleDb.OleDbDataAdapter
 
 
     Dim cat As TORLATIX.Data.Standards.Catalog
@@ -287,7 +280,7 @@ Partial Public Class Form1
 
     Dim DE As String
 
-    Public oBOB4 As ValvaRiaTG09 'object for OSD
+    Public oBOB4 As OSD.WinCanTG09.WinCanTG09 'object for OSD
 
     Public clsWriteDE As clsDE
 
@@ -337,7 +330,7 @@ Partial Public Class Form1
     Private Lic3D As Boolean
     Private LicPA As Boolean
 
-    Public m_ValvaRiaCOMM As ValvaRiaCOMM
+    Public m_ValvaRiaCOMM As TORLATIX.WinCanCOMM_V4.WinCanCOMM
 
     Dim PDFFile As String
 
@@ -481,7 +474,7 @@ Partial Public Class Form1
     Private m_MoveActive As Boolean
     Private m_WheelActive As Boolean
 
-    Private m_MouseObject As ValvaRiaCOMM.OSDObjects
+    Private m_MouseObject As TORLATIX.WinCanCOMM_V4.WinCanCOMM.OSDObjects
     Private m_NewMousePos As Boolean
 
 #End Region

@@ -3,6 +3,12 @@ Imports WinCanTG09
 Imports PdfSharp
 Imports PdfSharp.Pdf
 Imports PdfSharp.Drawing
+' PdfSharp here is its core build: these names are its own drawing types.
+Imports Color = PdfSharp.Drawing.XColors
+Imports Point = PdfSharp.Drawing.XPoint
+Imports Size = PdfSharp.Drawing.XSize
+Imports SizeF = PdfSharp.Drawing.XSize
+Imports Rectangle = PdfSharp.Drawing.XRect
 
 Partial Public Class clsDraw
     Dim Section As String
@@ -64,24 +70,24 @@ Partial Public Class clsDraw
             Dim FontCaptionBoldArial As XFont
             Dim FontArial As XFont
             Dim FontfooterArial As XFont
-            Dim RoundEdgePoint1 As System.Drawing.Point
-            Dim RoundEdgePoint2 As System.Drawing.Point
-            Dim RoundEdgePoint3 As System.Drawing.Point
-            Dim RoundEdgePoint4 As System.Drawing.Point
+            Dim RoundEdgePoint1 As Point
+            Dim RoundEdgePoint2 As Point
+            Dim RoundEdgePoint3 As Point
+            Dim RoundEdgePoint4 As Point
             Dim options As XPdfFontOptions
             Dim height As Integer
             Dim width As Integer
             Dim imgHeight As Integer
             Dim imgWidth As Integer
             Dim ratio As Double
-            Dim p As System.Drawing.Point
+            Dim p As Point
             Dim XSPen As XPen
             Dim xPen As XPen
-            Dim RoundEdgePoint11 As System.Drawing.Point
-            Dim RoundEdgePoint12 As System.Drawing.Point
-            Dim p1 As System.Drawing.Point
-            Dim RoundEdgePoint9 As System.Drawing.Point
-            Dim RoundEdgePoint10 As System.Drawing.Point
+            Dim RoundEdgePoint11 As Point
+            Dim RoundEdgePoint12 As Point
+            Dim p1 As Point
+            Dim RoundEdgePoint9 As Point
+            Dim RoundEdgePoint10 As Point
             Dim lineb As clsDE
             Dim SLine1 As String, SLine2 As String
             Dim express As String
@@ -130,10 +136,10 @@ Partial Public Class clsDraw
             posContractor = aa + width / 25
             posCrr = aa + width / 20
             currentfotoheight = (down - heightlogo - start)  'subtracting logo size from whole page
-            p1 = New System.Drawing.Point(aa, start)
+            p1 = New Point(aa, start)
 
 
-            p = New System.Drawing.Point(aa, down - 40)
+            p = New Point(aa, down - 40)
 
             Dim gapbetweenfoto As Integer
             gapbetweenfoto = currentfotoheight / totallength
@@ -277,11 +283,11 @@ Partial Public Class clsDraw
 
             Dim currentlenght As Integer
             Dim info0() As String
-            Dim DrawPoint6 As System.Drawing.Point
-            Dim DrawPoint7 As System.Drawing.Point
-            Dim DrawPoint8 As System.Drawing.Point
-            Dim DrawPoint9 As System.Drawing.Point
-            Dim DrawPoint10 As System.Drawing.Point
+            Dim DrawPoint6 As Point
+            Dim DrawPoint7 As Point
+            Dim DrawPoint8 As Point
+            Dim DrawPoint9 As Point
+            Dim DrawPoint10 As Point
             currentlenght = 70
             Dim lines As String
 
@@ -290,16 +296,16 @@ Partial Public Class clsDraw
                 ' under currentprojectfotos, column 1 is the observation text and column 2 is the
                 ' distance.
                 Bild = XImage.FromFile(currentprojectfotos + "\" + name(counter * 2, 0))
-                DrawPoint6 = New System.Drawing.Point(currentlenght, textstart + 20)
+                DrawPoint6 = New Point(currentlenght, textstart + 20)
                 ' The photo is stretched to 300 by 215 regardless of its own aspect ratio.
                 Dim size As New Size(300, 215)
                 Dim rectangle As New Rectangle(DrawPoint6, size)
                 gfx.DrawImage(Bild, rectangle)
-                DrawPoint7 = New System.Drawing.Point(currentlenght, textstart + size.Height + 35)
-                DrawPoint8 = New System.Drawing.Point(currentlenght, textstart + size.Height + 50)
-                DrawPoint9 = New System.Drawing.Point(410, textstart + 35)
-                DrawPoint10 = New System.Drawing.Point(410, textstart + 50)
-                Dim DrawPoint11 As New System.Drawing.Point(410, textstart + 65)
+                DrawPoint7 = New Point(currentlenght, textstart + size.Height + 35)
+                DrawPoint8 = New Point(currentlenght, textstart + size.Height + 50)
+                DrawPoint9 = New Point(410, textstart + 35)
+                DrawPoint10 = New Point(410, textstart + 50)
+                Dim DrawPoint11 As New Point(410, textstart + 65)
                 lines = name(counter * 2, 1)
 
 
@@ -345,15 +351,15 @@ Partial Public Class clsDraw
                     ' The second photo starts 290 below textstart. With textstart 210 it fills 500
                     ' to 715 and its captions fall at 730 and 745, above the bottom rule at 778
                     ' and the page number at 808.
-                    DrawPoint6 = New System.Drawing.Point(currentlenght, textstart + size.Height + 75)
+                    DrawPoint6 = New Point(currentlenght, textstart + size.Height + 75)
                     Dim size1 As New Size(300, 215)
                     Dim rectangle1 As New Rectangle(DrawPoint6, size1)
                     gfx.DrawImage(Bild, rectangle1)
-                    DrawPoint7 = New System.Drawing.Point(currentlenght, textstart + size.Height + size1.Height + 90)
-                    DrawPoint8 = New System.Drawing.Point(currentlenght, textstart + size.Height + size1.Height + 105)
-                    DrawPoint9 = New System.Drawing.Point(410, textstart + size.Height + 90)
-                    DrawPoint10 = New System.Drawing.Point(410, textstart + size.Height + 105)
-                    DrawPoint11 = New System.Drawing.Point(410, textstart + size.Height + 120)
+                    DrawPoint7 = New Point(currentlenght, textstart + size.Height + size1.Height + 90)
+                    DrawPoint8 = New Point(currentlenght, textstart + size.Height + size1.Height + 105)
+                    DrawPoint9 = New Point(410, textstart + size.Height + 90)
+                    DrawPoint10 = New Point(410, textstart + size.Height + 105)
+                    DrawPoint11 = New Point(410, textstart + size.Height + 120)
                     lines = name(counter * 2 + 1, 1)
                     info0 = lineb.SplitStringToLines(lines, 90, True)
                     Try
@@ -386,7 +392,7 @@ Partial Public Class clsDraw
                 ' The page number sits inside the photo Try, so if the first photo cannot be
                 ' loaded the page number is skipped as well. The x value is the left edge of the
                 ' text, not its centre.
-                Dim pagenumberposition As New System.Drawing.Point(width / 2, down + 50)
+                Dim pagenumberposition As New Point(width / 2, down + 50)
                 gfx.DrawString(pagenumber, FontCaptionBoldArial, XSBrush, pagenumberposition)
 
             Catch ex As Exception

@@ -2,6 +2,12 @@ Imports PdfSharp.Drawing
 Imports PdfSharp.Pdf
 Imports System.Globalization
 Imports System.Math
+' PdfSharp here is its core build: these names are its own drawing types.
+Imports Color = PdfSharp.Drawing.XColors
+Imports Point = PdfSharp.Drawing.XPoint
+Imports Size = PdfSharp.Drawing.XSize
+Imports SizeF = PdfSharp.Drawing.XSize
+Imports Rectangle = PdfSharp.Drawing.XRect
 Partial Public Class clsDraw
 
     Dim Operateur As String
@@ -95,8 +101,8 @@ Partial Public Class clsDraw
             ''''''''''''''''''''''''''''''''''''''''
 
             Dim rowpixelsmain As Integer = CInt(pageborder - inheaderspace - picturestart)
-            Dim startpoint As New System.Drawing.Point(pageborderleft, picturestart)
-            Dim endpoint As New System.Drawing.Point(pageborderleft, pageborder - 40)
+            Dim startpoint As New Point(pageborderleft, picturestart)
+            Dim endpoint As New Point(pageborderleft, pageborder - 40)
 
             ' With no observation rows this divides by zero and CInt throws, so the outer Catch
             ' logs the error and the page stays blank.
@@ -104,17 +110,17 @@ Partial Public Class clsDraw
 
             ' Frame lines run from 5% to 95% of the width, at y 35, picturestart_Header - 110,
             ' picturestart_Header + 70 and pageborder + 20.
-            Dim p1 As New System.Drawing.Point(CInt(0 + 0.05 * PageLetterWidth), 35)
+            Dim p1 As New Point(CInt(0 + 0.05 * PageLetterWidth), 35)
 
-            Dim p11 As New System.Drawing.Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), 35)
+            Dim p11 As New Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), 35)
 
 
-            Dim p2 As New System.Drawing.Point(CInt(0 + 0.05 * PageLetterWidth), picturestart_Header - 110)
-            Dim p22 As New System.Drawing.Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), picturestart_Header - 110)
-            Dim p3 As New System.Drawing.Point(CInt(0 + 0.05 * PageLetterWidth), picturestart_Header + 70)
-            Dim p33 As New System.Drawing.Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), picturestart_Header + 70)
-            Dim p4 As New System.Drawing.Point(CInt(0 + 0.05 * PageLetterWidth), pageborder + 20)
-            Dim p44 As New System.Drawing.Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), pageborder + 20)
+            Dim p2 As New Point(CInt(0 + 0.05 * PageLetterWidth), picturestart_Header - 110)
+            Dim p22 As New Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), picturestart_Header - 110)
+            Dim p3 As New Point(CInt(0 + 0.05 * PageLetterWidth), picturestart_Header + 70)
+            Dim p33 As New Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), picturestart_Header + 70)
+            Dim p4 As New Point(CInt(0 + 0.05 * PageLetterWidth), pageborder + 20)
+            Dim p44 As New Point(CInt(PageLetterWidth - 0.05 * PageLetterWidth), pageborder + 20)
 
 
             gfx.SmoothingMode = XSmoothingMode.HighQuality
@@ -304,7 +310,7 @@ Partial Public Class clsDraw
                 ' page counter 3 uses rows 6 and 7. Column 0 holds the file name inside
                 ' currentprojectfotos, column 1 the caption and column 2 the distance.
                 Dim imagef As XImage = XImage.FromFile(currentprojectfotos + "\" + name(counter * 2, 0))
-                Dim ptsfoto As New System.Drawing.Point(startpointfoto, picturestart_Header + 85)
+                Dim ptsfoto As New Point(startpointfoto, picturestart_Header + 85)
                 ' Photos are stretched to 240 x 172 pt whatever their aspect ratio. The first one
                 ' starts 15 pt below the frame line at picturestart_Header + 70.
                 Dim sizeofphoto As New System.Drawing.Size(240, 172)
@@ -312,13 +318,13 @@ Partial Public Class clsDraw
 
                 gfx.DrawImage(imagef, rectimage)
 
-                Dim pointtitel As New System.Drawing.Point(startpointfoto, picturestart_Header + sizeofphoto.Height + 105)
-                Dim pointtitel1 As New System.Drawing.Point(startpointfoto, picturestart_Header + sizeofphoto.Height + 205)
+                Dim pointtitel As New Point(startpointfoto, picturestart_Header + sizeofphoto.Height + 105)
+                Dim pointtitel1 As New Point(startpointfoto, picturestart_Header + sizeofphoto.Height + 205)
 
                 ' The file name goes in a column at x 410, wrapped at 30 characters; only two
                 ' lines are drawn.
-                Dim pointstandard As New System.Drawing.Point(410, picturestart_Header + 95)
-                Dim pointstandard1 As New System.Drawing.Point(410, picturestart_Header + 110)
+                Dim pointstandard As New Point(410, picturestart_Header + 95)
+                Dim pointstandard1 As New Point(410, picturestart_Header + 110)
 
 
 
@@ -369,7 +375,7 @@ Partial Public Class clsDraw
                     Dim imagef1 As XImage = XImage.FromFile(currentprojectfotos + "\" + name(counter * 2 + 1, 0))
                     ' The second photo starts 140 pt below the header mark plus the first photo's
                     ' height, leaving room for the first caption.
-                    Dim ptsfoto1 As New System.Drawing.Point(startpointfoto, picturestart_Header + sizeofphoto.Height + 140)
+                    Dim ptsfoto1 As New Point(startpointfoto, picturestart_Header + sizeofphoto.Height + 140)
 
                     Dim sizeofphoto1 As New System.Drawing.Size(240, 172)
                     Dim rectimage1 As New System.Drawing.Rectangle(ptsfoto1, sizeofphoto1)
@@ -378,11 +384,11 @@ Partial Public Class clsDraw
 
                     ' Fotos Anzeigen
 
-                    Dim pointtitel2 As New System.Drawing.Point(startpointfoto, picturestart_Header + sizeofphoto.Height + sizeofphoto1.Height + 160)
-                    Dim pointtitel3 As New System.Drawing.Point(startpointfoto, picturestart_Header + sizeofphoto.Height + sizeofphoto1.Height + 175)
+                    Dim pointtitel2 As New Point(startpointfoto, picturestart_Header + sizeofphoto.Height + sizeofphoto1.Height + 160)
+                    Dim pointtitel3 As New Point(startpointfoto, picturestart_Header + sizeofphoto.Height + sizeofphoto1.Height + 175)
 
-                    Dim pointstandard2 As New System.Drawing.Point(410, picturestart_Header + sizeofphoto.Height + 145)
-                    Dim pointstandard3 As New System.Drawing.Point(410, picturestart_Header + sizeofphoto.Height + 160)
+                    Dim pointstandard2 As New Point(410, picturestart_Header + sizeofphoto.Height + 145)
+                    Dim pointstandard3 As New Point(410, picturestart_Header + sizeofphoto.Height + 160)
 
 
                     Dim PhotoTextend1 As String = name(counter * 2 + 1, 1)
@@ -424,7 +430,7 @@ Partial Public Class clsDraw
 
                 'seitennummer
 
-                Dim rectnumber As New System.Drawing.Point(CInt(PageLetterWidth / 2), pageborder + 50)
+                Dim rectnumber As New Point(CInt(PageLetterWidth / 2), pageborder + 50)
                 ' The page number is inside the photo Try, so a missing photo file also drops the
                 ' page number.
                 gfx.DrawString(pagenumber, fontUb, brush, rectnumber)

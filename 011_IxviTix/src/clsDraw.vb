@@ -11,6 +11,12 @@ Imports Microsoft.Win32
 Imports System.Security.Permissions
 Imports System.Windows.Forms
 Imports System.Net.NetworkInformation
+' PdfSharp here is its core build: these names are its own drawing types.
+Imports Color = PdfSharp.Drawing.XColors
+Imports Point = PdfSharp.Drawing.XPoint
+Imports Size = PdfSharp.Drawing.XSize
+Imports SizeF = PdfSharp.Drawing.XSize
+Imports Rectangle = PdfSharp.Drawing.XRect
 
 Partial Public Class clsDraw
 
@@ -194,10 +200,10 @@ Partial Public Class clsDraw
 
                 ' startx only picks the arrow image: 0 draws the down arrow, 1 the up arrow.
                 If startx = 0 Then
-                    imag = CType(Form1.ImageList1.Images("Blue Arrow Down.png"), XImage)
+                    imag = ToXImage(Form1.ImageList1.Images("Blue Arrow Down.png"))
 
                 Else
-                    imag = CType(Form1.ImageList1.Images("Blue Arrow Up.png"), XImage)
+                    imag = ToXImage(Form1.ImageList1.Images("Blue Arrow Up.png"))
 
                 End If
 

@@ -4,6 +4,12 @@ Imports PdfSharp.Drawing
 Imports TORLATIX.Tech.CS
 Imports Nini.Config
 Imports Infragistics.Win
+' PdfSharp here is its core build: these names are its own drawing types.
+Imports Color = PdfSharp.Drawing.XColors
+Imports Point = PdfSharp.Drawing.XPoint
+Imports Size = PdfSharp.Drawing.XSize
+Imports SizeF = PdfSharp.Drawing.XSize
+Imports Rectangle = PdfSharp.Drawing.XRect
 
 ''' <summary>
 ''' Draws the report pages onto a PdfPage given by the caller. Scheme draws the overview, contents

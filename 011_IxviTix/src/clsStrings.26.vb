@@ -11,7 +11,7 @@ Imports iTextSharp.text.pdf
 Partial Public Class clsStrings
 
     'NEW GE/FL
-    Public Sub QUAVATIX_fillFields()
+    Public Sub AZL_fillFields()
 
         ' Section and Sat share one catalog, but manholes use a separate one. Changing the section
         ' catalog does not change the manhole catalog.

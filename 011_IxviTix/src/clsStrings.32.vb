@@ -8,7 +8,7 @@ Partial Public Class clsStrings
     ''' created before this runs. Rerunning it re-binds the parameters to the current section and
     ''' inspection IDs.
     ''' </summary>
-    Public Sub QUARENEX_createCommands(myOleDbConnection As OleDb.OleDbConnection, cs As currentSection)
+    Public Sub POLDWA_createCommands(myOleDbConnection As OleDb.OleDbConnection, cs As currentSection)
         Dim provider As CultureInfo
         provider = CultureInfo.CurrentCulture
 
@@ -40,7 +40,7 @@ Partial Public Class clsStrings
         myOleDbSelectCommandInspectionGrid.Parameters.AddWithValue("@SI_ID", If(cs.sectionInspectionID, ""))
     End Sub
 
-    Public Sub QUARENEX_fillFields()
+    Public Sub POLDWA_fillFields()
         P_Language = "Poland"
 
 

@@ -5,37 +5,6 @@ Imports TORLATIX.Tech.CS.CDLFile
 Imports System.Globalization
 Partial Public Class clsStrings
 
-    ''' <summary>
-    ''' These are the section (S_) fields. Their names match S_T column names, and each one's Key is
-    ''' set to that same name when it is placed in arrClsField.
-    ''' </summary>
-    Public S_City, S_Type, S_StartStreet, S_Catchment, S_Spare1, S_SectionUse, _
-     S_PipeDia, S_PipeWidth, S_PipeShape, S_StartNode, S_Spare2, S_Spare3, S_StartInvertAlt, S_EndNode, _
-     S_Spare4, S_Spare5, S_EndInvertAlt, S_PLR, S_PipeMaterial, S_Lining, S_PipeLength, S_SectionLength, _
-     S_YearLayedText, S_SectionType, S_Location, S_LocationDetails, S_Sectionname As clsField
-
-    ''' <summary>
-    ''' These are the inspection (SI_) fields. Their Keys match SI_T column names, the same ones the
-    ''' inspection grid query selects.
-    ''' </summary>
-    Public SI_InspName, SI_InspectionDir, SI_Operator, SI_ContractNumber, SI_JobNumber, SI_InspDate, SI_InspectionStartTime, _
-         SI_VCRNumber1, SI_Present, SI_ReasonOfInspection, SI_Cleaned, SI_Weather, SI_Vehicle, SI_Camera, SI_Preset, _
-         SI_InspectedLength, SI_Memo As clsField
-
-    ''' <summary>
-    ''' Connection, SQL text and parameters are all set by NORVAR_createCommands. The parameter
-    ''' values go stale when the current section or inspection changes.
-    ''' </summary>
-    Public myOleDbSelectCommand25, myOleDbSelectCommand, myOleDbSelectCommand2, myOleDbSelectCommand3, _
-        myOleDbSelectCommandInspectionGrid As OleDbCommand
-
-    ''' <summary>
-    ''' These template and catalog names are set by NORVAR_fillFields. P_Language must be "Norway"
-    ''' for this standard.
-    ''' </summary>
-    Public P_Language, P_DefTemplateSection, P_DefCatalogSection, _
-      P_DefTemplateSat, P_DefCatalogSat, _
-      P_DefTemplateMH, P_DefCatalogMH, SI_CatName, SI_InspTemplate As String
 
  
     ' Create the OleDb SQL commands

@@ -10,10 +10,6 @@ Partial Public Class clsStrings
 
 #Region "Variables"
 
-    'Sectionfields
-    Public S_City, S_Type, S_StartStreet, S_Catchment, S_Division, S_Spare1, S_SectionUse, S_PipeDia, S_PipeWidth, S_PipeShape, S_StartNode, S_Spare2, S_Spare3, S_StartInvertAlt, _
-        S_EndNode, S_Spare4, S_Spare5, S_EndInvertAlt, S_PLR, S_PipeMaterial, S_Lining, S_PipeLength, S_SectionLength, S_YearLayedText, S_SectionType, S_Location, S_LocationDetails, S_Sectionname, S_SectionFlow As clsField
-    'SurveyInfoFields
 #End Region
 
 #Region "Benenning v/d velden in datagrid"

@@ -167,7 +167,7 @@ Partial Public Class clsStrings
     ''' neither creates nor opens anything, so all five command fields must already be instantiated,
     ''' and the connection must be opened by the caller before running them.
     ''' </summary>
-    Public Sub WSA2008_createCommands(ByVal myOleDbConnection As OleDbConnection, cs As TORLATIX.Tech.Cs.currentSection)
+    Public Sub WSA2008_createCommands(ByVal myOleDbConnection As OleDbConnection, cs As currentSection)
 
         Dim Cco As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CurrentCulture
 
