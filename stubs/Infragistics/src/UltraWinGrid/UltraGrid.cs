@@ -23,6 +23,7 @@ namespace Infragistics.Win.UltraWinGrid
         private bool syncing;
         private bool refreshPosted;
         private bool viewDirty = true;
+        private bool clickEdits = true;
 
         public UltraGrid()
         {
@@ -82,6 +83,9 @@ namespace Infragistics.Win.UltraWinGrid
             }
             activeRow = row;
             activeCell = cell;
+            // The parents of the row open so that the active row shows.
+            for (UltraGridRow p = row?.ParentRow; p != null; p = p.ParentRow)
+                p.Expanded = true;
             if (moveView)
                 ShowCurrent();
             if (rowChanges && row != null)
@@ -360,7 +364,7 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>The rows the view shows, in order: a row, or the band whose child-band caption line stands there.</summary>
-        internal IList<object> ShownItems
+        public IList<object> ShownItems
         {
             get
             {
@@ -432,8 +436,8 @@ namespace Infragistics.Win.UltraWinGrid
             view.RowHeadersVisible = DisplayLayout.Override.RowSelectors != DefaultableBoolean.False;
             CellClickAction click = top.Override.CellClickAction != CellClickAction.Default ? top.Override.CellClickAction : DisplayLayout.Override.CellClickAction;
             view.SelectionMode = click == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect : DataGridViewSelectionMode.CellSelect;
-            view.EditMode = click == CellClickAction.RowSelect || click == CellClickAction.CellSelect || click == CellClickAction.ActivateOnly
-                ? DataGridViewEditMode.EditProgrammatically : DataGridViewEditMode.EditOnEnter;
+            clickEdits = !(click == CellClickAction.RowSelect || click == CellClickAction.CellSelect || click == CellClickAction.ActivateOnly);
+            view.EditMode = clickEdits ? DataGridViewEditMode.EditOnKeystrokeOrF2 : DataGridViewEditMode.EditProgrammatically;
 
             foreach (object item in shown)
             {
@@ -545,8 +549,23 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Moves the view's current cell to the active row and cell.</summary>
         private void ShowCurrent()
         {
-            if (viewDirty || !view.IsHandleCreated)
+            if (!view.IsHandleCreated || syncing)
                 return;
+            if (viewDirty)
+            {
+                try
+                {
+                    RefreshView();
+                }
+                catch (InvalidOperationException)
+                {
+                    // Inside one of the view's own events the rows can't be made again now.
+                    syncing = false;
+                    viewDirty = true;
+                    InvalidateView();
+                }
+                return;
+            }
             int vi = activeRow == null ? -1 : shown.IndexOf(activeRow);
             syncing = true;
             try
@@ -554,7 +573,10 @@ namespace Infragistics.Win.UltraWinGrid
                 if (vi < 0)
                 {
                     if (activeRow == null)
+                    {
+                        view.CurrentCell = null;
                         view.ClearSelection();
+                    }
                     return;
                 }
                 int slot = activeCell != null ? activeRow.Band.VisibleColumns.IndexOf(activeCell.Column) : -1;
@@ -690,7 +712,12 @@ namespace Infragistics.Win.UltraWinGrid
             if (view.Rows[e.RowIndex].Cells[e.ColumnIndex] is DataGridViewButtonCell)
                 ClickCellButton?.Invoke(this, new CellEventArgs(cell));
             else
+            {
+                // A click on a cell edits it when the cell click action says so.
+                if (clickEdits && !(view.Rows[e.RowIndex].Cells[e.ColumnIndex] is DataGridViewCheckBoxCell))
+                    EnterEditMode();
                 ClickCell?.Invoke(this, new ClickCellEventArgs(cell));
+            }
         }
 
         private void ViewCellDoubleClick(DataGridViewCellEventArgs e)

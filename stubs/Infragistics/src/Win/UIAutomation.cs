@@ -42,10 +42,6 @@ namespace Infragistics.Win.UIAutomation.Stubs
         protected virtual bool GetIsKeyboardFocusable() { return false; }
         protected virtual OrientationType GetOrientation() { return OrientationType.None; }
 
-        public string AutomationId { get { return CreateAutomationId(); } }
-        public string Name { get { return GetDefaultName(); } }
-        public bool IsKeyboardFocusable { get { return GetIsKeyboardFocusable(); } }
-        public OrientationType Orientation { get { return GetOrientation(); } }
 
         /// <summary>The provider of the first child element that is a UIA element.</summary>
         public IRawElementProviderFragment GetFirstChild()
@@ -86,11 +82,11 @@ namespace Infragistics.Win.UIAutomation.Stubs
 
             public object GetPropertyValue(int propertyId)
             {
-                if (propertyId == AutomationElementIdentifiers.AutomationIdProperty.Id) return Stub.AutomationId;
-                if (propertyId == AutomationElementIdentifiers.NameProperty.Id) return Stub.Name;
+                if (propertyId == AutomationElementIdentifiers.AutomationIdProperty.Id) return Stub.CreateAutomationId();
+                if (propertyId == AutomationElementIdentifiers.NameProperty.Id) return Stub.GetDefaultName();
                 if (propertyId == AutomationElementIdentifiers.ControlTypeProperty.Id) return Stub.GetControlType().Id;
-                if (propertyId == AutomationElementIdentifiers.IsKeyboardFocusableProperty.Id) return Stub.IsKeyboardFocusable;
-                if (propertyId == AutomationElementIdentifiers.OrientationProperty.Id) return Stub.Orientation;
+                if (propertyId == AutomationElementIdentifiers.IsKeyboardFocusableProperty.Id) return Stub.GetIsKeyboardFocusable();
+                if (propertyId == AutomationElementIdentifiers.OrientationProperty.Id) return Stub.GetOrientation();
                 return null;
             }
 

@@ -38,7 +38,7 @@ namespace Infragistics.Win
     {
         private readonly UIElementsCollection childElements = new UIElementsCollection();
         private bool childElementsDirty = true;
-        private IRawElementProviderFragment automationProvider;
+        private object automationProvider; // an IRawElementProviderFragment, once made
 
         protected UIElement(UIElement parent)
         {
@@ -187,7 +187,7 @@ namespace Infragistics.Win
             {
                 if (automationProvider == null && IsUiaElement)
                     automationProvider = CreateUIAutomationProvider();
-                return automationProvider;
+                return (IRawElementProviderFragment)automationProvider;
             }
         }
     }
