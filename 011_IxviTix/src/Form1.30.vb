@@ -131,7 +131,7 @@ Partial Public Class Form1
                 XFont1 = New PdfSharp.Drawing.XFont("Arial", 15, PdfSharp.Drawing.XFontStyle.Bold, PdfOptions)
                 XFontText = New PdfSharp.Drawing.XFont("Arial", 15, PdfSharp.Drawing.XFontStyle.Regular, PdfOptions)
                 XFont2 = New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyle.Regular, PdfOptions)
-                brush1 = New XSolidBrush(System.Drawing.Color.Black)
+                brush1 = New XSolidBrush(XColors.Black)
                 pageHeight = currenPage.Height
                 pageWidth = currenPage.Width
                 ' The offsets are fractions of the page. On a 595 x 842 point page, x = 595 - 476

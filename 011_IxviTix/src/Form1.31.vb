@@ -61,7 +61,7 @@ Partial Public Class Form1
             count2 = objDataAdapter2.Fill(dt1)
             dbConnection.Close()
             Dim clsDraw_JP As New clsDraw_JP()
-            Dim pdfdoc As New iTextSharp.text.pdf.PdfDocument
+            Dim pdfdoc As New iTextSharp.text.Document
 
             ' FileMode.Create overwrites any earlier file at this fixed path on every run.
             iTextSharp.text.pdf.PdfWriter.GetInstance(pdfdoc, New System.IO.FileStream("c:\cjk.pdf", System.IO.FileMode.Create))

@@ -402,7 +402,7 @@ Partial Public Class Form1
                 ' Create graphics instance 
 
                 Dim g As Graphics = Graphics.FromImage(bmp)
-                Dim rect = New Rectangle(1, 1, 698, 898)
+                Dim rect = New System.Drawing.Rectangle(1, 1, 698, 898)
                 Dim myBrush1 As SolidBrush = New SolidBrush(Color.White)
                 g.FillRectangle(myBrush1, rect)
 

@@ -44,12 +44,12 @@ Partial Public Class Form1
             Dim SourceDirectory2 As New IO.DirectoryInfo(currentproject)
             ' Converts the folder size to decimal gigabytes, rounded to 4 places. For example,
             ' 2,345,678,901 bytes gives 2.3457.
-            Dim DirSize As Decimal = Round(GetFolderSize(currentproject) / 1000000000, 4)
+            Dim DirSize As Decimal = Math.Round(GetFolderSize(currentproject) / 1000000000, 4)
 
             ' A copy starts only if at least 0.1 GB (100 MB) is left on top of the project size.
             ' ComboBox1.Text is joined directly to currentprojectName, so it must end with a path
             ' separator, as a drive root such as "E:\" does.
-            If (Convert.ToDouble(DirSize) + 0.1) < (My.Computer.FileSystem.GetDriveInfo(ComboBox1.Text).AvailableFreeSpace / 1000000000) Then
+            If (System.Convert.ToDouble(DirSize) + 0.1) < (My.Computer.FileSystem.GetDriveInfo(ComboBox1.Text).AvailableFreeSpace / 1000000000) Then
                 Button44.Visible = False
                 Button45.Visible = False
                 ComboBox1.Visible = False

@@ -1274,7 +1274,7 @@ Public Class clsDE
         Do While Len(str) > lCharsPerRow
             ' A leading line feed is dropped only when the previous pass found none in its first
             ' lCharsPerRow characters. bCrFound has no other effect on where lines break.
-            If Left(str, 1) = vbLf And bCrFound = False Then str = Mid(str, 2)
+            If Strings.Left(str, 1) = vbLf And bCrFound = False Then str = Mid(str, 2)
 
             bCrFound = False
 
@@ -1293,10 +1293,10 @@ Public Class clsDE
             Next
 
             If lLastSpace = 0 Then
-                sResult(lCount) = Left(str, lCharsPerRow)
+                sResult(lCount) = Strings.Left(str, lCharsPerRow)
                 str = Mid(str, lCharsPerRow + 1)
             Else
-                sResult(lCount) = Left(str, lLastSpace - 1)
+                sResult(lCount) = Strings.Left(str, lLastSpace - 1)
                 str = Mid(str, lLastSpace + 1)
             End If
             lCount = lCount + 1

@@ -313,8 +313,8 @@ Partial Public Class clsDraw
                 Dim ptsfoto As New Point(startpointfoto, picturestart_Header + 85)
                 ' Photos are stretched to 240 x 172 pt whatever their aspect ratio. The first one
                 ' starts 15 pt below the frame line at picturestart_Header + 70.
-                Dim sizeofphoto As New System.Drawing.Size(240, 172)
-                Dim rectimage As New System.Drawing.Rectangle(ptsfoto, sizeofphoto)
+                Dim sizeofphoto As New Size(240, 172)
+                Dim rectimage As New Rectangle(ptsfoto, sizeofphoto)
 
                 gfx.DrawImage(imagef, rectimage)
 
@@ -377,8 +377,8 @@ Partial Public Class clsDraw
                     ' height, leaving room for the first caption.
                     Dim ptsfoto1 As New Point(startpointfoto, picturestart_Header + sizeofphoto.Height + 140)
 
-                    Dim sizeofphoto1 As New System.Drawing.Size(240, 172)
-                    Dim rectimage1 As New System.Drawing.Rectangle(ptsfoto1, sizeofphoto1)
+                    Dim sizeofphoto1 As New Size(240, 172)
+                    Dim rectimage1 As New Rectangle(ptsfoto1, sizeofphoto1)
                     gfx.DrawImage(imagef1, rectimage1)
 
 

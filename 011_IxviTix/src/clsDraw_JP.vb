@@ -24,7 +24,7 @@ Public Class clsDraw_JP
     ''' <summary>
     ''' Adds section number linecount with its observations to the open document.
     ''' </summary>
-    Public Function draw(ByVal ObservationData() As DataRow, ByVal sectiondata() As DataRow, ByVal doc As iTextSharp.text.pdf.PdfDocument, ByVal linecount As Integer, ByVal status As status, ByVal logo As String)
+    Public Function draw(ByVal ObservationData() As DataRow, ByVal sectiondata() As DataRow, ByVal doc As iTextSharp.text.Document, ByVal linecount As Integer, ByVal status As status, ByVal logo As String)
         Dim header As Font = cjkFont(12, Font.BOLD)
         Dim normal As Font = cjkFont(9, Font.NORMAL)
         Dim sec As DataRow = sectiondata(0)
