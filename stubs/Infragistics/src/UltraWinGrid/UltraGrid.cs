@@ -24,6 +24,7 @@ namespace Infragistics.Win.UltraWinGrid
         private bool refreshPosted;
         private bool viewDirty = true;
         private bool clickEdits = true;
+        private bool keyboardMove;
 
         public UltraGrid()
         {
@@ -189,6 +190,22 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal void OnCellUpdated(UltraGridCell cell)
         {
+            // A value set in code while the cell is edited shows in its editor too.
+            if (IsEditing(cell) && view.IsCurrentCellInEditMode && view.EditingControl != null)
+            {
+                syncing = true;
+                try
+                {
+                    if (view.EditingControl is ComboBox combo && cell.Column.ValueList != null)
+                        combo.Text = cell.Text == string.Empty ? string.Empty : cell.DisplayText(cell.Value);
+                    else
+                        view.EditingControl.Text = cell.DisplayText(cell.Value);
+                }
+                finally
+                {
+                    syncing = false;
+                }
+            }
             RefreshRow(cell.Row);
             AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
         }
@@ -632,9 +649,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         #region View events
 
+        /// <summary>The view's current cell moved: only a move by the keyboard activates (the view also sets a current cell by itself).</summary>
         private void ViewCurrentCellChanged()
         {
-            if (syncing || view.CurrentCell == null)
+            if (syncing || !keyboardMove || view.CurrentCell == null)
                 return;
             int vi = view.CurrentCell.RowIndex;
             if (vi < 0 || vi >= shown.Count)
@@ -643,6 +661,19 @@ namespace Infragistics.Win.UltraWinGrid
             if (row == null)
                 return;
             Activate(row, CellAt(vi, view.CurrentCell.ColumnIndex), false);
+        }
+
+        /// <summary>A mouse press on a cell activates it; on a row selector, the row.</summary>
+        private void ViewCellMouseDown(DataGridViewCellMouseEventArgs e)
+        {
+            if (syncing || e.RowIndex < 0 || e.RowIndex >= shown.Count)
+                return;
+            UltraGridRow row = shown[e.RowIndex] as UltraGridRow;
+            if (row == null)
+                return;
+            UltraGridCell cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (row != activeRow || !Equals(cell, activeCell))
+                Activate(row, cell, false);
         }
 
         private void ViewCellBeginEdit(DataGridViewCellCancelEventArgs e)
@@ -735,7 +766,9 @@ namespace Infragistics.Win.UltraWinGrid
                 img = HeaderAt(-1, e.ColumnIndex)?.Appearance.ShownImage;
             if (img == null)
                 return;
-            e.Paint(e.ClipBounds, DataGridViewPaintParts.All);
+            // An image cell shows only its picture; other cells draw the picture over their text.
+            bool imageOnly = cell != null && (cell.Style == ColumnStyle.Image || cell.Column.Style == ColumnStyle.Image);
+            e.Paint(e.ClipBounds, imageOnly ? DataGridViewPaintParts.All & ~DataGridViewPaintParts.ContentForeground : DataGridViewPaintParts.All);
             Rectangle r = e.CellBounds;
             int size = Math.Min(r.Width, r.Height) - 4;
             if (size > 0)
@@ -810,6 +843,7 @@ namespace Infragistics.Win.UltraWinGrid
                 BackgroundColor = SystemColors.Window;
                 BorderStyle = BorderStyle.None;
                 CurrentCellChanged += (s, e) => owner.ViewCurrentCellChanged();
+                CellMouseDown += (s, e) => owner.ViewCellMouseDown(e);
                 CellBeginEdit += (s, e) => owner.ViewCellBeginEdit(e);
                 CellEndEdit += (s, e) => owner.ViewCellEndEdit(e);
                 CellClick += (s, e) => owner.ViewCellClick(e);
@@ -831,6 +865,19 @@ namespace Infragistics.Win.UltraWinGrid
             private void EditorKeyDown(object sender, KeyEventArgs e) { owner.OnKeyDown(e); }
             private void EditorKeyUp(object sender, KeyEventArgs e) { owner.OnKeyUp(e); }
             private void EditorTextChanged(object sender, EventArgs e) { owner.ViewEditorChanged(); }
+
+            protected override bool ProcessDataGridViewKey(KeyEventArgs e)
+            {
+                owner.keyboardMove = true;
+                try
+                {
+                    return base.ProcessDataGridViewKey(e);
+                }
+                finally
+                {
+                    owner.keyboardMove = false;
+                }
+            }
 
             protected override void OnKeyDown(KeyEventArgs e)
             {
