@@ -62,7 +62,9 @@ namespace System.Data.OleDb
                 if (eq > 0 && part.Substring(0, eq).Trim().Equals("Data Source", StringComparison.OrdinalIgnoreCase))
                     file = part.Substring(eq + 1).Trim().Trim('"');
             }
-            return "Data Source=" + MapPath(file) + ";Version=3;FailIfMissing=True";
+            string path = MapPath(file);
+            if (!File.Exists(path)) throw new FileNotFoundException("Could not find file '" + file + "'.", file);
+            return "Data Source=" + path + ";Version=3;FailIfMissing=True";
         }
 
         public static string MapPath(string file)
