@@ -230,7 +230,9 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal void AddButton(EditorButton button)
         {
-            Button b = new Button { Text = button.Text ?? string.Empty, AutoSize = true, Height = box.Height, Margin = Padding.Empty };
+            Button b = new Button { Text = button.Text ?? string.Empty, AutoSize = button.Width <= 0, Height = box.Height, Margin = Padding.Empty };
+            if (button.Width > 0)
+                b.Width = button.Width;
             if (button.Appearance.ShownImage != null)
                 b.Image = button.Appearance.ShownImage;
             b.Click += (s, e) => EditorButtonClick?.Invoke(this, new EditorButtonEventArgs(button, this));

@@ -185,6 +185,7 @@ namespace Infragistics.Win.UltraWinTabControl
         private readonly ImageList images = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
         private UltraTab lastSelected;
         private bool arranging;
+        private bool initializing;
 
         public UltraTabControl()
         {
@@ -268,13 +269,16 @@ namespace Infragistics.Win.UltraWinTabControl
             set { SelectedTab = value; }
         }
 
-        public void BeginInit() { }
+        public void BeginInit() { initializing = true; }
 
+        /// <summary>The designer's settings are in: the tab selected now is the starting state, not a change.</summary>
         public void EndInit()
         {
             foreach (UltraTab t in Tabs)
                 Arrange(t);
             ShowTabs();
+            initializing = false;
+            lastSelected = SelectedTab;
         }
 
         /// <summary>Moves a tab's page control into its WinForms page.</summary>
@@ -340,7 +344,7 @@ namespace Infragistics.Win.UltraWinTabControl
                 return;
             UltraTab before = lastSelected;
             lastSelected = now;
-            if (now == null)
+            if (now == null || initializing)
                 return;
             ActiveTabChanged?.Invoke(this, new ActiveTabChangedEventArgs(now, before));
             SelectedTabChanged?.Invoke(this, new SelectedTabChangedEventArgs(now, before));
