@@ -1,0 +1,25 @@
+Imports IxviTix
+
+''' <summary>
+''' clsStrings' per-standard members under the names Form1 calls them by.
+''' </summary>
+Public Class StandardsTests
+
+    <Fact>
+    Public Sub PolishStandardBuildsItsSectionQueries()
+        Dim strs As New clsStrings
+        Dim cs As New currentSection
+        strs.POLDWA_createCommands(Nothing, cs)
+        Assert.Contains("S_T", strs.myOleDbSelectCommand.CommandText)
+        strs.POLDWA_fillFields()
+        Assert.Equal("EN13508_polish.mdb", strs.P_DefCatalogSection)
+    End Sub
+
+    <Fact>
+    Public Sub DandasCodesBecomeOsdText()
+        Dim f As New clsGeneralFunctions
+        Assert.Equal("Beton", f.dandasMaterial("W2"))
+        Assert.Equal("X9", f.dandasMaterial("X9"))
+    End Sub
+
+End Class
