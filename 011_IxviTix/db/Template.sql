@@ -1,10 +1,10 @@
 -- Project database template (011 copies Template.mdb for every new project; 008 and 010 read it).
--- Jet's ReplicationID keys are GUID columns holding '{UPPER-CASE}' text, made on insert like Jet's
--- GenGUID(); the X_AutoNumber columns count up on insert like Jet's AutoNumber; text compares
--- without case as in Jet. Flags hold -1 (True) and 0.
+-- Jet's ReplicationID keys are GUID columns holding '{UPPER-CASE}' text (other text is refused, as
+-- Jet refuses it), made on insert like Jet's GenGUID(); the X_AutoNumber columns count up on insert
+-- like Jet's AutoNumber; text compares without case as in Jet. Flags hold -1 (True) and 0.
 
 CREATE TABLE P_T (
-  P_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}'),
+P_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (P_ID IS NULL OR P_ID GLOB '{????????-????-????-????-????????????}' AND NOT P_ID GLOB '*[^-{}0-9A-F]*'),
   P_AutoNumber INT,
   P_Name TEXT COLLATE NOCASE,
   P_Date TEXT COLLATE NOCASE,
@@ -27,10 +27,10 @@ CREATE TRIGGER P_T_AutoNumber AFTER INSERT ON P_T WHEN NEW.P_AutoNumber IS NULL 
 END;
 
 CREATE TABLE S_T (
-  S_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}'),
+S_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (S_ID IS NULL OR S_ID GLOB '{????????-????-????-????-????????????}' AND NOT S_ID GLOB '*[^-{}0-9A-F]*'),
   S_AutoNumber INT,
-  S_Project_ID GUID COLLATE NOCASE,
-  S_Sat_ID GUID COLLATE NOCASE,
+S_Project_ID GUID COLLATE NOCASE CHECK (S_Project_ID IS NULL OR S_Project_ID GLOB '{????????-????-????-????-????????????}' AND NOT S_Project_ID GLOB '*[^-{}0-9A-F]*'),
+S_Sat_ID GUID COLLATE NOCASE CHECK (S_Sat_ID IS NULL OR S_Sat_ID GLOB '{????????-????-????-????-????????????}' AND NOT S_Sat_ID GLOB '*[^-{}0-9A-F]*'),
   S_Counter INT,
   S_Internal_Type INT,
   S_Sectionname TEXT COLLATE NOCASE,
@@ -85,10 +85,10 @@ CREATE TRIGGER S_T_AutoNumber AFTER INSERT ON S_T WHEN NEW.S_AutoNumber IS NULL 
 END;
 
 CREATE TABLE SI_T (
-  SI_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}'),
+SI_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (SI_ID IS NULL OR SI_ID GLOB '{????????-????-????-????-????????????}' AND NOT SI_ID GLOB '*[^-{}0-9A-F]*'),
   SI_AutoNumber INT,
-  SI_Section_ID GUID COLLATE NOCASE,
-  SI_Client_ID GUID COLLATE NOCASE,
+SI_Section_ID GUID COLLATE NOCASE CHECK (SI_Section_ID IS NULL OR SI_Section_ID GLOB '{????????-????-????-????-????????????}' AND NOT SI_Section_ID GLOB '*[^-{}0-9A-F]*'),
+SI_Client_ID GUID COLLATE NOCASE CHECK (SI_Client_ID IS NULL OR SI_Client_ID GLOB '{????????-????-????-????-????????????}' AND NOT SI_Client_ID GLOB '*[^-{}0-9A-F]*'),
   SI_Counter INT,
   SI_CatName TEXT COLLATE NOCASE,
   SI_InspTemplate TEXT COLLATE NOCASE,
@@ -139,9 +139,9 @@ CREATE TRIGGER SI_T_AutoNumber AFTER INSERT ON SI_T WHEN NEW.SI_AutoNumber IS NU
 END;
 
 CREATE TABLE SO_T (
-  SO_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}'),
-  SO_Inspecs_ID GUID COLLATE NOCASE,
-  SO_Sat_ID GUID COLLATE NOCASE,
+SO_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (SO_ID IS NULL OR SO_ID GLOB '{????????-????-????-????-????????????}' AND NOT SO_ID GLOB '*[^-{}0-9A-F]*'),
+SO_Inspecs_ID GUID COLLATE NOCASE CHECK (SO_Inspecs_ID IS NULL OR SO_Inspecs_ID GLOB '{????????-????-????-????-????????????}' AND NOT SO_Inspecs_ID GLOB '*[^-{}0-9A-F]*'),
+SO_Sat_ID GUID COLLATE NOCASE CHECK (SO_Sat_ID IS NULL OR SO_Sat_ID GLOB '{????????-????-????-????-????????????}' AND NOT SO_Sat_ID GLOB '*[^-{}0-9A-F]*'),
   SO_Counter INT,
   SO_Position DOUBLE,
   SO_PositionFeet DOUBLE,
@@ -186,7 +186,7 @@ CREATE TABLE SO_T (
 );
 
 CREATE TABLE C_T (
-  C_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}'),
+C_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (C_ID IS NULL OR C_ID GLOB '{????????-????-????-????-????????????}' AND NOT C_ID GLOB '*[^-{}0-9A-F]*'),
   C_Type TEXT COLLATE NOCASE,
   C_Title TEXT COLLATE NOCASE,
   C_Name TEXT COLLATE NOCASE,
@@ -204,7 +204,7 @@ CREATE TABLE C_T (
 );
 
 CREATE TABLE N_T (
-  N_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}'),
+N_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (N_ID IS NULL OR N_ID GLOB '{????????-????-????-????-????????????}' AND NOT N_ID GLOB '*[^-{}0-9A-F]*'),
   N_NodeName TEXT COLLATE NOCASE,
   N_ChamberShape TEXT COLLATE NOCASE,
   N_ShaftShape TEXT COLLATE NOCASE,
@@ -220,8 +220,8 @@ CREATE TABLE N_T (
 );
 
 CREATE TABLE NE_T (
-  NE_NODE_ID GUID COLLATE NOCASE,
-  NE_SECTION_ID GUID COLLATE NOCASE,
+NE_NODE_ID GUID COLLATE NOCASE CHECK (NE_NODE_ID IS NULL OR NE_NODE_ID GLOB '{????????-????-????-????-????????????}' AND NOT NE_NODE_ID GLOB '*[^-{}0-9A-F]*'),
+NE_SECTION_ID GUID COLLATE NOCASE CHECK (NE_SECTION_ID IS NULL OR NE_SECTION_ID GLOB '{????????-????-????-????-????????????}' AND NOT NE_SECTION_ID GLOB '*[^-{}0-9A-F]*'),
   NE_Drop DOUBLE
 );
 
