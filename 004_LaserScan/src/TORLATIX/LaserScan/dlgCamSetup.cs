@@ -319,7 +319,7 @@ namespace TORLATIX.LaserScan
                 // A name that is empty after trimming cancels the save without writing anything.
                 if (NewConfiguration.Length == 0) return;
 
-                clsConfiguration configs = new clsConfiguration(clsConfiguration.enmLocations.Resources, "LaserScanConfigurations");
+                clsConfiguration configs = new clsConfiguration(clsConfiguration.enmLocations.AppDataUser, "LaserScanConfigurations");
                 // The camera name is wrapped in semicolons so the Contains check in
                 // FillCboConfiguration matches whole names only. For example camera "A" does not
                 // match ";AB;".
@@ -342,7 +342,7 @@ namespace TORLATIX.LaserScan
             if (MessageBox.Show(this, m_msgAskDeleteConfiguration + "\r\n" + "   " + cboConfiguration.Text,
                 this.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes) return;
 
-            clsConfiguration configs = new clsConfiguration(clsConfiguration.enmLocations.Resources, "LaserScanConfigurations");
+            clsConfiguration configs = new clsConfiguration(clsConfiguration.enmLocations.AppDataUser, "LaserScanConfigurations");
             configs.DeleteSection(cboConfiguration.Text);
             LoadConfigurations(configs);
             FillCboConfiguration();

@@ -380,7 +380,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
             clsConfiguration config = new clsConfiguration(cCFGLaserScan);
             m_Manufacturer = config.GetString("ParallelLaser", "Manufacturer", "").ToLower();
 
-            clsConfiguration cameras = new clsConfiguration(clsConfiguration.enmLocations.AppData, cCFGCameras);
+            clsConfiguration cameras = new clsConfiguration(clsConfiguration.enmLocations.Resources, cCFGCameras);
             String[] cams = cameras.GetSectionNames(true);
             if (cams == null)
             {
@@ -425,7 +425,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
         }
         private void LoadCameraSettings(String Camera)
         {
-            clsConfiguration cameras = new clsConfiguration(clsConfiguration.enmLocations.AppData, cCFGCameras);
+            clsConfiguration cameras = new clsConfiguration(clsConfiguration.enmLocations.Resources, cCFGCameras);
 
             // An empty camera list reports error 100 and leaves the earlier settings and
             // m_SettingsCameraLoaded unchanged.
