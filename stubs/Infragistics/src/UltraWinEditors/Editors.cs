@@ -8,8 +8,24 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinEditors
 {
-    public class UltraTextEditor : TextBox
+    public class UltraTextEditor : TextBox, System.ComponentModel.ISupportInitialize
     {
+        private Color backColor = Color.Empty;
+
+        public void BeginInit() { }
+        public void EndInit() { }
+
+        /// <summary>A transparent colour (which a TextBox can't show) shows as the window colour.</summary>
+        public override Color BackColor
+        {
+            get { return backColor.IsEmpty ? base.BackColor : backColor; }
+            set
+            {
+                backColor = value;
+                base.BackColor = value.A < 255 ? SystemColors.Window : value;
+            }
+        }
+
         public Appearance Appearance { get; set; } = new Appearance();
         public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
         public string NullText { get; set; }

@@ -13,15 +13,15 @@ namespace Infragistics.Win.UltraWinGrid
     {
         private readonly List<UltraGridRow> rows = new List<UltraGridRow>();
         private readonly Dictionary<DataRow, UltraGridRow> byDataRow = new Dictionary<DataRow, UltraGridRow>();
-        private readonly Func<DataView> viewSource;
+        private readonly Func<IEnumerable<DataRow>> rowSource;
         private int builtVersion = -1;
 
-        internal RowsCollection(UltraGridBase grid, UltraGridBand band, UltraGridRow parentRow, Func<DataView> viewSource)
+        internal RowsCollection(UltraGridBase grid, UltraGridBand band, UltraGridRow parentRow, Func<IEnumerable<DataRow>> rowSource)
         {
             Grid = grid;
             Band = band;
             ParentRow = parentRow;
-            this.viewSource = viewSource;
+            this.rowSource = rowSource;
         }
 
         internal UltraGridBase Grid { get; }
@@ -47,19 +47,21 @@ namespace Infragistics.Win.UltraWinGrid
         {
             builtVersion = Grid.DataVersion;
             rows.Clear();
-            DataView view = Band == null ? null : viewSource();
-            if (view == null)
+            IEnumerable<DataRow> source = Band == null ? null : rowSource();
+            if (source == null)
             {
                 byDataRow.Clear();
                 return;
             }
             Dictionary<DataRow, UltraGridRow> kept = new Dictionary<DataRow, UltraGridRow>();
-            foreach (DataRowView drv in view)
+            foreach (DataRow dataRow in source)
             {
+                if (dataRow.RowState == DataRowState.Deleted || dataRow.RowState == DataRowState.Detached || kept.ContainsKey(dataRow))
+                    continue;
                 UltraGridRow row;
-                if (!byDataRow.TryGetValue(drv.Row, out row) || row.Band != Band)
-                    row = new UltraGridRow(this, drv.Row);
-                kept[drv.Row] = row;
+                if (!byDataRow.TryGetValue(dataRow, out row) || row.Band != Band)
+                    row = new UltraGridRow(this, dataRow);
+                kept[dataRow] = row;
                 rows.Add(row);
             }
             byDataRow.Clear();
@@ -87,29 +89,12 @@ namespace Infragistics.Win.UltraWinGrid
             Band = band;
             Rows = new RowsCollection(parentRow.Grid, band, parentRow, () =>
                 parentRow.DataRow.RowState == DataRowState.Deleted || parentRow.DataRow.RowState == DataRowState.Detached
-                    ? null : new DataView(band.Table, null, null, DataViewRowState.CurrentRows) { RowFilter = ChildFilter(parentRow.DataRow, band.Relation) });
+                    ? null : parentRow.DataRow.GetChildRows(band.Relation));
         }
 
         public UltraGridRow ParentRow { get; }
         public UltraGridBand Band { get; }
         public RowsCollection Rows { get; }
-
-        private static string ChildFilter(DataRow parent, DataRelation relation)
-        {
-            List<string> parts = new List<string>();
-            for (int i = 0; i < relation.ChildColumns.Length; i++)
-            {
-                object v = parent[relation.ParentColumns[i]];
-                string name = "[" + relation.ChildColumns[i].ColumnName.Replace("]", "\\]") + "]";
-                if (v == DBNull.Value)
-                    parts.Add(name + " IS NULL");
-                else if (v is string || v is Guid || v is DateTime)
-                    parts.Add(name + " = '" + v.ToString().Replace("'", "''") + "'");
-                else
-                    parts.Add(name + " = " + Convert.ToString(v, System.Globalization.CultureInfo.InvariantCulture));
-            }
-            return string.Join(" AND ", parts.ToArray());
-        }
     }
 
     public class ChildBandsCollection : IEnumerable<UltraGridChildBand>

@@ -20,6 +20,7 @@ namespace Infragistics.Win.UltraWinGrid
         private UltraGridCell activeCell;
         private UltraGridCell editingCell;
         private UltraGridCell droppedDownCell;
+        private ComboBox listEditor;
         private bool syncing;
         private bool refreshPosted;
         private bool viewDirty = true;
@@ -120,6 +121,8 @@ namespace Infragistics.Win.UltraWinGrid
         {
             get
             {
+                if (ListEditing)
+                    return listEditor.Text;
                 if (view.IsCurrentCellInEditMode && view.EditingControl != null)
                     return view.EditingControl.Text;
                 return editingCell?.DisplayText(editingCell.Value) ?? string.Empty;
@@ -134,7 +137,9 @@ namespace Infragistics.Win.UltraWinGrid
                 return true;
             editingCell = activeCell;
             ShowCurrent();
-            if (view.IsHandleCreated && view.CurrentCell != null && !view.IsCurrentCellInEditMode)
+            if (activeCell.Column.ValueList != null)
+                ShowListEditor(activeCell);
+            else if (view.IsHandleCreated && view.CurrentCell != null && !view.IsCurrentCellInEditMode)
                 view.BeginEdit(true);
             AfterEnterEditMode?.Invoke(this, EventArgs.Empty);
             return true;
@@ -148,7 +153,18 @@ namespace Infragistics.Win.UltraWinGrid
             UltraGridCell cell = editingCell;
             object newValue = null;
             bool haveValue = false;
-            if (view.IsCurrentCellInEditMode)
+            if (ListEditing)
+            {
+                if (!cancel)
+                {
+                    newValue = listEditor.SelectedItem is ListItem li ? li.Value : listEditor.Text;
+                    haveValue = true;
+                }
+                syncing = true;
+                try { listEditor.Visible = false; }
+                finally { syncing = false; }
+            }
+            else if (view.IsCurrentCellInEditMode)
             {
                 if (!cancel)
                 {
@@ -188,16 +204,75 @@ namespace Infragistics.Win.UltraWinGrid
             return view.CurrentCell?.EditedFormattedValue;
         }
 
+        private bool ListEditing
+        {
+            get { return listEditor != null && listEditor.Visible; }
+        }
+
+        /// <summary>Edits a value-list cell with a drop-down list laid over the cell.</summary>
+        private void ShowListEditor(UltraGridCell cell)
+        {
+            int vi = shown.IndexOf(cell.Row);
+            int slot = cell.Row.Band.VisibleColumns.IndexOf(cell.Column);
+            if (!view.IsHandleCreated || viewDirty || vi < 0 || slot < 0 || slot >= view.Columns.Count)
+                return;
+            if (listEditor == null)
+            {
+                listEditor = new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList, Visible = false };
+                listEditor.SelectedIndexChanged += (s, e) => { if (!syncing && editingCell != null) CellChange?.Invoke(this, new CellEventArgs(editingCell)); };
+                listEditor.KeyDown += (s, e) => OnKeyDown(e);
+                listEditor.KeyUp += (s, e) => OnKeyUp(e);
+                // Leaving the list (focus elsewhere) ends the edit, as a grid does when it loses focus.
+                listEditor.Leave += (s, e) => BeginInvoke((MethodInvoker)delegate { if (ListEditing && !listEditor.Focused) ExitEditMode(false); });
+                view.Controls.Add(listEditor);
+            }
+            syncing = true;
+            try
+            {
+                listEditor.Items.Clear();
+                IValueList list = cell.Column.ValueList;
+                for (int i = 0; i < list.ItemCount; i++)
+                    listEditor.Items.Add(new ListItem(Convert.ToString(list.GetValue(i)), list.GetText(i)));
+                SelectListItem(Convert.ToString(cell.Value), cell.Text);
+                listEditor.Font = view.Font;
+                listEditor.Bounds = view.GetCellDisplayRectangle(slot, vi, false);
+                listEditor.Visible = true;
+                listEditor.BringToFront();
+                listEditor.Focus();
+            }
+            finally
+            {
+                syncing = false;
+            }
+        }
+
+        private void SelectListItem(string value, string text)
+        {
+            for (int i = 0; i < listEditor.Items.Count; i++)
+                if (((ListItem)listEditor.Items[i]).Value == value)
+                {
+                    listEditor.SelectedIndex = i;
+                    return;
+                }
+            if (value.Length > 0)
+            {
+                listEditor.Items.Add(new ListItem(value, text));
+                listEditor.SelectedIndex = listEditor.Items.Count - 1;
+            }
+            else
+                listEditor.SelectedIndex = -1;
+        }
+
         internal void OnCellUpdated(UltraGridCell cell)
         {
             // A value set in code while the cell is edited shows in its editor too.
-            if (IsEditing(cell) && view.IsCurrentCellInEditMode && view.EditingControl != null)
+            if (IsEditing(cell) && (ListEditing || (view.IsCurrentCellInEditMode && view.EditingControl != null)))
             {
                 syncing = true;
                 try
                 {
-                    if (view.EditingControl is ComboBox combo && cell.Column.ValueList != null)
-                        combo.Text = cell.Text == string.Empty ? string.Empty : cell.DisplayText(cell.Value);
+                    if (ListEditing)
+                        SelectListItem(Convert.ToString(cell.Value), cell.DisplayText(cell.Value));
                     else
                         view.EditingControl.Text = cell.DisplayText(cell.Value);
                 }
@@ -223,8 +298,8 @@ namespace Infragistics.Win.UltraWinGrid
                 if (IsDroppedDown(cell))
                 {
                     droppedDownCell = null;
-                    if (view.EditingControl is ComboBox c)
-                        c.DroppedDown = false;
+                    if (ListEditing)
+                        listEditor.DroppedDown = false;
                 }
                 return;
             }
@@ -234,8 +309,8 @@ namespace Infragistics.Win.UltraWinGrid
                 ActiveCell = cell;
             EnterEditMode();
             droppedDownCell = cell;
-            if (view.EditingControl is ComboBox combo && combo.Visible)
-                combo.DroppedDown = true;
+            if (ListEditing)
+                listEditor.DroppedDown = true;
         }
 
         #endregion
@@ -497,22 +572,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (style == ColumnStyle.Button)
                 vc = new DataGridViewButtonCell { Value = cell.Text, FlatStyle = FlatStyle.Standard };
             else if (col.ValueList != null)
-            {
-                DataGridViewComboBoxCell cc = new DataGridViewComboBoxCell { DisplayMember = "Text", ValueMember = "Value", FlatStyle = FlatStyle.Flat };
-                IValueList list = col.ValueList;
-                bool found = false;
-                string current = Convert.ToString(cell.Value);
-                for (int i = 0; i < list.ItemCount; i++)
-                {
-                    ListItem li = new ListItem(Convert.ToString(list.GetValue(i)), list.GetText(i));
-                    found |= li.Value == current;
-                    cc.Items.Add(li);
-                }
-                if (!found)
-                    cc.Items.Add(new ListItem(current, cell.Text));
-                cc.Value = current;
-                vc = cc;
-            }
+                vc = new DataGridViewTextBoxCell { Value = cell.Text, ReadOnly = true };
             else if (col.DataType == typeof(bool))
                 vc = new DataGridViewCheckBoxCell { Value = cell.Value is bool b && b };
             else
@@ -611,7 +671,12 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 syncing = false;
             }
-            if (editingCell != null && !view.IsCurrentCellInEditMode && view.CurrentCell != null)
+            if (editingCell != null && editingCell.Column.ValueList != null)
+            {
+                if (!ListEditing)
+                    ShowListEditor(editingCell);
+            }
+            else if (editingCell != null && !view.IsCurrentCellInEditMode && view.CurrentCell != null)
             {
                 syncing = true;
                 try { view.BeginEdit(true); }
@@ -853,6 +918,8 @@ namespace Infragistics.Win.UltraWinGrid
                 DataError += (s, e) => e.ThrowException = false;
                 EditingControlShowing += (s, e) =>
                 {
+                    if (e.Control == null)
+                        return;
                     e.Control.KeyDown -= EditorKeyDown;
                     e.Control.KeyDown += EditorKeyDown;
                     e.Control.KeyUp -= EditorKeyUp;

@@ -74,12 +74,20 @@ namespace Infragistics.Win.UltraWinGrid
                 top = DisplayLayout.TakeBand(0, topView.Table.TableName, null);
                 MakeBand(top, topView.Table, null);
             }
-            rows = new RowsCollection(this, top, null, () => topView);
+            rows = new RowsCollection(this, top, null, () => RowsOf(topView));
             DataVersion++;
             OnDataBound();
             if (top != null)
                 OnInitializeLayout(new InitializeLayoutEventArgs(DisplayLayout));
             InvalidateView();
+        }
+
+        private static IEnumerable<DataRow> RowsOf(DataView view)
+        {
+            if (view == null)
+                yield break;
+            foreach (DataRowView drv in view)
+                yield return drv.Row;
         }
 
         private static DataView ResolveView(object source, string member)
