@@ -30,6 +30,7 @@ static class Program
 
         WinCanCOMM wc = new WinCanCOMM();
         wc.Init();
+        wc.SetDeviceEnabled(WinCanCOMM.Devices.LASER_DEVICE, true);
         using (clsVCR grabber = new clsVCR())
         {
             foreach (double radius in radii)

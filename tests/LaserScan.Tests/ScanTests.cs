@@ -1,0 +1,108 @@
+using System;
+using System.Collections.Generic;
+using System.Threading;
+using TORLATIX.LaserScan.ParallelLaser;
+using TORLATIX.WinCanCOMM_V4;
+using Xunit;
+using Msg = TORLATIX.LaserScan.ParallelLaser.clsLaserScanSelviNix.enmLaserScanMessages;
+
+namespace LaserScan.Tests
+{
+    public class ScanTests
+    {
+        [Fact]
+        public void ScanOverStandInFramesCompletes()
+        {
+            TestEnvironment.SelectCamera(TestEnvironment.Camera);
+            Environment.SetEnvironmentVariable("SELVINIX_PIPE_RADIUS_MM", "200");
+            WinCanCOMM wc = new WinCanCOMM();
+            wc.Init();
+            wc.SetDeviceEnabled(WinCanCOMM.Devices.LASER_DEVICE, true);
+            clsLaserScanSelviNix scan = new clsLaserScanSelviNix(wc);
+            List<LaserScanMeasurementData> result = null;
+            List<clsLaserScanSelviNix.enmLaserScanState> states = new List<clsLaserScanSelviNix.enmLaserScanState>();
+            ManualResetEvent done = new ManualResetEvent(false);
+            scan.MessageEvt += (m, o) =>
+            {
+                if (m == Msg.SingleMeasurement)
+                {
+                    var s = ((clsLaserScanSelviNix.MeasurementResult)o).ScanState;
+                    lock (states) if (states.Count == 0 || states[states.Count - 1] != s) states.Add(s);
+                }
+                if (m == Msg.ScanCompleted) { result = new List<LaserScanMeasurementData>((List<LaserScanMeasurementData>)o); done.Set(); }
+            };
+            try
+            {
+                Assert.True(scan.Init());
+                scan.ScanStart();
+                Assert.True(done.WaitOne(15000), "scan did not complete");
+            }
+            finally
+            {
+                scan.Close();
+            }
+            Assert.Equal(1, wc.GetLastCall(WinCanCOMM.Functions.wvhFuncLaserScan)[0]);
+            lock (states)
+            {
+                int w2 = states.IndexOf(clsLaserScanSelviNix.enmLaserScanState.Waiting2);
+                Assert.True(w2 >= 0 && states.IndexOf(clsLaserScanSelviNix.enmLaserScanState.Scanning) > w2);
+            }
+            Assert.True(result.Count >= 2);
+            Assert.Equal(0, result[0].time);
+            Assert.Equal(0, result[0].angle);
+            for (int i = 0; i < result.Count; i++)
+            {
+                Assert.InRange(result[i].radius, 198, 202);
+                if (i > 0) Assert.True(result[i].angle > result[i - 1].angle);
+            }
+            Assert.True(result[result.Count - 1].angle < 2 * Math.PI);
+        }
+
+        [Fact]
+        public void AbortTellsTheHostOnlyWhenAScanRuns()
+        {
+            TestEnvironment.SelectCamera(TestEnvironment.Camera);
+            WinCanCOMM wc = new WinCanCOMM();
+            wc.Init();
+            wc.SetDeviceEnabled(WinCanCOMM.Devices.LASER_DEVICE, true);
+            clsLaserScanSelviNix scan = new clsLaserScanSelviNix(wc);
+            int aborted = 0;
+            scan.MessageEvt += (m, o) => { if (m == Msg.ScanAborted) aborted++; };
+
+            scan.ScanAbort();
+            Assert.Equal(0, aborted);
+
+            scan.ScanStart();
+            Assert.Equal(1, wc.GetLastCall(WinCanCOMM.Functions.wvhFuncLaserScan)[0]);
+            scan.ScanAbort();
+            Assert.Equal(1, aborted);
+            Assert.Equal(0, wc.GetLastCall(WinCanCOMM.Functions.wvhFuncLaserScan)[0]);
+        }
+
+        [Fact]
+        public void WithoutCameraTheFramesReportNoCamera()
+        {
+            TestEnvironment.SelectCamera("");
+            clsLaserScanSelviNix scan = new clsLaserScanSelviNix(null);
+            List<object> errors = new List<object>();
+            ManualResetEvent measured = new ManualResetEvent(false);
+            clsLaserScanSelviNix.enmLaserScanState result = clsLaserScanSelviNix.enmLaserScanState.Idle;
+            scan.MessageEvt += (m, o) =>
+            {
+                if (m == Msg.Error) errors.Add(o);
+                if (m == Msg.SingleMeasurement) { result = ((clsLaserScanSelviNix.MeasurementResult)o).result; measured.Set(); }
+            };
+            try
+            {
+                Assert.True(scan.Init());
+                Assert.True(measured.WaitOne(5000));
+            }
+            finally
+            {
+                scan.Close();
+            }
+            Assert.Contains(clsLaserScanSelviNix.enmLaserScanError.NoCameraSelected, errors);
+            Assert.Equal(clsLaserScanSelviNix.enmLaserScanState.ErrNoCameraSelected, result);
+        }
+    }
+}
