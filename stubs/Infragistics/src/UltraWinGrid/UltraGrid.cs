@@ -24,7 +24,6 @@ namespace Infragistics.Win.UltraWinGrid
         private bool syncing;
         private bool refreshPosted;
         private bool viewDirty = true;
-        private bool clickEdits = true;
         private bool keyboardMove;
 
         public UltraGrid()
@@ -528,8 +527,7 @@ namespace Infragistics.Win.UltraWinGrid
             view.RowHeadersVisible = DisplayLayout.Override.RowSelectors != DefaultableBoolean.False;
             CellClickAction click = top.Override.CellClickAction != CellClickAction.Default ? top.Override.CellClickAction : DisplayLayout.Override.CellClickAction;
             view.SelectionMode = click == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect : DataGridViewSelectionMode.CellSelect;
-            clickEdits = !(click == CellClickAction.RowSelect || click == CellClickAction.CellSelect || click == CellClickAction.ActivateOnly);
-            view.EditMode = clickEdits ? DataGridViewEditMode.EditOnKeystrokeOrF2 : DataGridViewEditMode.EditProgrammatically;
+            view.EditMode = ClickEdits ? DataGridViewEditMode.EditOnKeystrokeOrF2 : DataGridViewEditMode.EditProgrammatically;
 
             foreach (object item in shown)
             {
@@ -746,7 +744,8 @@ namespace Infragistics.Win.UltraWinGrid
             if (syncing)
                 return;
             UltraGridCell cell = CellAt(e.RowIndex, e.ColumnIndex);
-            if (cell == null || cell.Activation == Activation.NoEdit || cell.Activation == Activation.Disabled)
+            // Only the active cell is edited; the view starts editing a clicked cell before it is activated.
+            if (cell == null || !cell.Equals(activeCell) || cell.Activation == Activation.NoEdit || cell.Activation == Activation.Disabled)
             {
                 e.Cancel = true;
                 return;
@@ -801,19 +800,65 @@ namespace Infragistics.Win.UltraWinGrid
                 return;
             }
             UltraGridCell cell = CellAt(e.RowIndex, e.ColumnIndex);
-            if (cell == null)
-                return;
+            if (cell != null)
+                ClickCellCore(cell, false);
+        }
+
+        /// <summary>
+        /// What a click on a cell does: the cell becomes active; a button cell raises
+        /// ClickCellButton, another cell enters edit mode (when the cell click action edits) and
+        /// raises ClickCell.
+        /// </summary>
+        private void ClickCellCore(UltraGridCell cell, bool moveView)
+        {
             if (!Equals(activeCell, cell))
-                Activate(cell.Row, cell, false);
-            if (view.Rows[e.RowIndex].Cells[e.ColumnIndex] is DataGridViewButtonCell)
+                Activate(cell.Row, cell, moveView);
+            ColumnStyle style = cell.Style != ColumnStyle.Default ? cell.Style : cell.Column.Style;
+            if (style == ColumnStyle.Button)
                 ClickCellButton?.Invoke(this, new CellEventArgs(cell));
             else
             {
-                // A click on a cell edits it when the cell click action says so.
-                if (clickEdits && !(view.Rows[e.RowIndex].Cells[e.ColumnIndex] is DataGridViewCheckBoxCell))
+                if (ClickEdits && cell.Column.DataType != typeof(bool))
                     EnterEditMode();
                 ClickCell?.Invoke(this, new ClickCellEventArgs(cell));
             }
+        }
+
+        private bool ClickEdits
+        {
+            get
+            {
+                UltraGridBand top = Rows.Band;
+                CellClickAction click = top != null && top.Override.CellClickAction != CellClickAction.Default ? top.Override.CellClickAction : DisplayLayout.Override.CellClickAction;
+                return !(click == CellClickAction.RowSelect || click == CellClickAction.CellSelect || click == CellClickAction.ActivateOnly);
+            }
+        }
+
+        /// <summary>A user's click on <paramref name="cell"/> (left button): the click's events, then MouseUp over the cell.</summary>
+        public void PerformCellClick(UltraGridCell cell)
+        {
+            RefreshView();
+            ClickCellCore(cell, true);
+            MouseUpOver(new GridElement(new GridElement(DisplayLayout.UIElement, cell.Row, Rectangle.Empty), cell, Rectangle.Empty));
+        }
+
+        /// <summary>A user's double click on <paramref name="cell"/>: a click, then DoubleClickCell.</summary>
+        public void PerformCellDoubleClick(UltraGridCell cell)
+        {
+            PerformCellClick(cell);
+            DoubleClickCell?.Invoke(this, new DoubleClickCellEventArgs(cell));
+        }
+
+        /// <summary>A user's tap on a column header: MouseUp over the header.</summary>
+        public void PerformHeaderClick(ColumnHeader header)
+        {
+            MouseUpOver(new GridElement(DisplayLayout.UIElement, header, Rectangle.Empty));
+        }
+
+        private void MouseUpOver(UIElement element)
+        {
+            DisplayLayout.UIElement.LastElementEntered = element;
+            OnMouseUp(new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
         }
 
         private void ViewCellDoubleClick(DataGridViewCellEventArgs e)
@@ -929,12 +974,33 @@ namespace Infragistics.Win.UltraWinGrid
                 };
             }
 
-            private void EditorKeyDown(object sender, KeyEventArgs e) { owner.OnKeyDown(e); }
+            private void EditorKeyDown(object sender, KeyEventArgs e) { RaiseKeyDown(e); }
             private void EditorKeyUp(object sender, KeyEventArgs e) { owner.OnKeyUp(e); }
             private void EditorTextChanged(object sender, EventArgs e) { owner.ViewEditorChanged(); }
 
+            private Keys? keyRaised;
+
+            /// <summary>
+            /// Hands a key press to the grid's KeyDown once: the view sees a key in more than one
+            /// place (its own key handling, the editor's KeyDown) while one key message is handled.
+            /// </summary>
+            private void RaiseKeyDown(KeyEventArgs e)
+            {
+                if (keyRaised == e.KeyData)
+                    return;
+                keyRaised = e.KeyData;
+                if (IsHandleCreated)
+                    BeginInvoke((MethodInvoker)delegate { keyRaised = null; });
+                owner.OnKeyDown(e);
+                if (!IsHandleCreated)
+                    keyRaised = null;
+            }
+
             protected override bool ProcessDataGridViewKey(KeyEventArgs e)
             {
+                RaiseKeyDown(e);
+                if (e.Handled)
+                    return true;
                 owner.keyboardMove = true;
                 try
                 {
@@ -948,7 +1014,7 @@ namespace Infragistics.Win.UltraWinGrid
 
             protected override void OnKeyDown(KeyEventArgs e)
             {
-                owner.OnKeyDown(e);
+                RaiseKeyDown(e);
                 if (!e.Handled)
                     base.OnKeyDown(e);
             }
