@@ -58,7 +58,8 @@ namespace Infragistics.Win.UltraWinGrid
         public void SetDataBinding(object dataSource, string dataMember, bool hideNewColumns)
         {
             dataMember = dataMember ?? string.Empty;
-            if (ReferenceEquals(dataSource, this.dataSource) && dataMember == this.dataMember && (dataSource == null || rows.Band != null))
+            bool plainList = dataSource is System.Collections.IList && !(dataSource is DataView);
+            if (ReferenceEquals(dataSource, this.dataSource) && dataMember == this.dataMember && !plainList && (dataSource == null || rows.Band != null))
             {
                 DataChanged(true);
                 return;
@@ -104,7 +105,40 @@ namespace Infragistics.Win.UltraWinGrid
             }
             if (source is IListSource ls && ls.GetList() is DataView lv)
                 return lv;
+            if (source is System.Collections.IList list)
+                return ListTable(list).DefaultView;
             return null;
+        }
+
+        /// <summary>
+        /// A table showing a plain list: one "Value" column for strings and other simple items,
+        /// else a column for each public property of the item type (a copy; the list is only shown).
+        /// </summary>
+        private static DataTable ListTable(System.Collections.IList list)
+        {
+            DataTable table = new DataTable("List");
+            Type itemType = null;
+            foreach (object item in list)
+                if (item != null) { itemType = item.GetType(); break; }
+            bool simple = itemType == null || itemType.IsPrimitive || itemType == typeof(string) || itemType == typeof(decimal) || itemType == typeof(DateTime);
+            PropertyDescriptorCollection props = simple ? null : TypeDescriptor.GetProperties(itemType);
+            if (simple)
+                table.Columns.Add("Value", itemType ?? typeof(string));
+            else
+                foreach (PropertyDescriptor pd in props)
+                    table.Columns.Add(pd.Name, Nullable.GetUnderlyingType(pd.PropertyType) ?? pd.PropertyType);
+            foreach (object item in list)
+            {
+                DataRow r = table.NewRow();
+                if (simple)
+                    r[0] = item ?? DBNull.Value;
+                else
+                    foreach (PropertyDescriptor pd in props)
+                        r[pd.Name] = pd.GetValue(item) ?? DBNull.Value;
+                table.Rows.Add(r);
+            }
+            table.AcceptChanges();
+            return table;
         }
 
         private void MakeBand(UltraGridBand band, DataTable table, DataRelation relation)
