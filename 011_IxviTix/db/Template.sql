@@ -2,6 +2,9 @@
 -- Jet's ReplicationID keys are GUID columns holding '{UPPER-CASE}' text (other text is refused, as
 -- Jet refuses it), made on insert like Jet's GenGUID(); the X_AutoNumber columns count up on insert
 -- like Jet's AutoNumber; text compares without case as in Jet. Flags hold -1 (True) and 0.
+-- WAL journal: a reader left open on one connection does not lock out a writer on another (Jet
+-- allows that; SQLite's default journal would make the writer wait and fail).
+PRAGMA journal_mode=WAL;
 
 CREATE TABLE P_T (
 P_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (P_ID IS NULL OR P_ID GLOB '{????????-????-????-????-????????????}' AND NOT P_ID GLOB '*[^-{}0-9A-F]*'),

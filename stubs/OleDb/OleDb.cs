@@ -52,7 +52,8 @@ namespace System.Data.OleDb
             return v;
         }
 
-        // "Provider=...;Data Source=C:\x\y.mdb" gives the file; '\' and letter case are mapped.
+        // "Provider=...;Data Source=C:\x\y.mdb" gives the file; '\' and letter case are mapped. A missing
+        // file is refused as Jet refuses it; the file keeps its own journal mode (the project template's is WAL).
         public static string SqliteConnectionString(string oleDb)
         {
             string file = "";
@@ -64,7 +65,7 @@ namespace System.Data.OleDb
             }
             string path = MapPath(file);
             if (!File.Exists(path)) throw new FileNotFoundException("Could not find file '" + file + "'.", file);
-            return "Data Source=" + path + ";Version=3;FailIfMissing=True";
+            return "Data Source=" + path + ";Version=3;FailIfMissing=True;Journal Mode=Default";
         }
 
         public static string MapPath(string file)
