@@ -9,6 +9,6 @@ out=${1:-$here/../../008_PeldeVan/src/bin/Debug/net48}
 rm -rf "$out/Sample"
 mkdir -p "$out/Sample/DB"
 cp -r "$here/Sample/Video" "$here/Sample/Viewer_PDF" "$here/Sample/ProjectDrawing.png" "$out/Sample/"
-cat "$here/../../011_IxviTix/db/Template.sql" "$here/Sample.sql" | sqlite3 -bail "$out/Sample/DB/Sample.mdb"
+cat "$here/../../011_IxviTix/db/Template.sql" "$here/Sample.sql" | sqlite3 -bail "$out/Sample/DB/Sample.mdb" > /dev/null
 printf 'Sample' > "$out/Viewer.txt"
 echo "Sample export made in $out"
