@@ -511,6 +511,11 @@ namespace Infragistics.Win.UltraWinGrid
                 if (i < topCols.Count)
                 {
                     c.HeaderText = topCols[i].Header.Caption;
+                    if (!topCols[i].Header.Appearance.BackColor.IsEmpty)
+                    {
+                        view.EnableHeadersVisualStyles = false;
+                        c.HeaderCell.Style.BackColor = topCols[i].Header.Appearance.BackColor;
+                    }
                     c.Width = Math.Max(topCols[i].Width, 5);
                     if (topCols[i].CellMultiLine == DefaultableBoolean.True)
                         c.DefaultCellStyle.WrapMode = DataGridViewTriState.True;
@@ -524,7 +529,10 @@ namespace Infragistics.Win.UltraWinGrid
             view.ColumnHeadersVisible = top.ColHeadersVisible && slots > 0;
             view.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing;
             view.ColumnHeadersHeight = Math.Max(20, view.Font.Height * Math.Max(1, top.ColHeaderLines) + 8);
-            view.RowHeadersVisible = DisplayLayout.Override.RowSelectors != DefaultableBoolean.False;
+            view.RowHeadersVisible = DisplayLayout.Override.RowSelectors != DefaultableBoolean.False || DisplayLayout.Bands.Count > 1;
+            Color activeBack = DisplayLayout.Override.ActiveRowAppearance.BackColor;
+            if (!activeBack.IsEmpty)
+                view.DefaultCellStyle.SelectionBackColor = activeBack;
             CellClickAction click = top.Override.CellClickAction != CellClickAction.Default ? top.Override.CellClickAction : DisplayLayout.Override.CellClickAction;
             view.SelectionMode = click == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect : DataGridViewSelectionMode.CellSelect;
             view.EditMode = ClickEdits ? DataGridViewEditMode.EditOnKeystrokeOrF2 : DataGridViewEditMode.EditProgrammatically;
@@ -732,7 +740,8 @@ namespace Infragistics.Win.UltraWinGrid
             if (syncing || e.RowIndex < 0 || e.RowIndex >= shown.Count)
                 return;
             UltraGridRow row = shown[e.RowIndex] as UltraGridRow;
-            if (row == null)
+            // The selector of a parent row is its expansion indicator: a click there only opens or closes it.
+            if (row == null || (e.ColumnIndex < 0 && row.HasChild()))
                 return;
             UltraGridCell cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (row != activeRow || !Equals(cell, activeCell))
@@ -789,16 +798,6 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (syncing)
                 return;
-            if (e.RowIndex >= 0 && e.RowIndex < shown.Count && e.ColumnIndex < 0)
-            {
-                // A click on a parent row's selector opens or closes its child rows.
-                if (shown[e.RowIndex] is UltraGridRow r && r.HasChild())
-                {
-                    r.Expanded = !r.Expanded;
-                    RefreshView();
-                }
-                return;
-            }
             UltraGridCell cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell != null)
                 ClickCellCore(cell, false);
@@ -859,6 +858,18 @@ namespace Infragistics.Win.UltraWinGrid
         {
             DisplayLayout.UIElement.LastElementEntered = element;
             OnMouseUp(new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
+        }
+
+        /// <summary>A click on a parent row's selector opens or closes its child rows.</summary>
+        private void ViewRowHeaderClick(int rowIndex)
+        {
+            if (syncing || rowIndex < 0 || rowIndex >= shown.Count)
+                return;
+            if (shown[rowIndex] is UltraGridRow r && r.HasChild())
+            {
+                r.Expanded = !r.Expanded;
+                RefreshView();
+            }
         }
 
         private void ViewCellDoubleClick(DataGridViewCellEventArgs e)
@@ -1049,6 +1060,9 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 owner.TrackMouse(e.Location);
                 base.OnMouseUp(e);
+                HitTestInfo hit = HitTest(e.X, e.Y);
+                if (e.Button == MouseButtons.Left && hit.Type == DataGridViewHitTestType.RowHeader)
+                    owner.ViewRowHeaderClick(hit.RowIndex);
                 owner.OnMouseUp(e);
             }
 
