@@ -211,6 +211,7 @@ Partial Public Class Form1
             If DE = "TG09" Then
                 esi = 1
                 Button41.Visible = True
+                If oBOB4 Is Nothing Then oBOB4 = New OSD.WinCanTG09.WinCanTG09
 
             ElseIf DE = "CS4" Then
                 esi = 3

@@ -15,6 +15,8 @@ Public Class frmNumPad
     Private editor1 As UltraTextEditor
     Private flag As Integer
     Private title As String
+    ' the number shown at the start is replaced by the first key
+    Private typed As Boolean
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents ButtonOK As System.Windows.Forms.Button
     Friend WithEvents ButtonCancel As System.Windows.Forms.Button
@@ -89,10 +91,13 @@ Public Class frmNumPad
     End Sub
 
     Private Sub digit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Not typed Then TextBox1.Text = ""
+        typed = True
         TextBox1.Text &= CType(sender, System.Windows.Forms.Button).Text
     End Sub
 
     Private Sub ButtonBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBack.Click
+        typed = True
         If TextBox1.Text.Length > 0 Then TextBox1.Text = TextBox1.Text.Substring(0, TextBox1.Text.Length - 1)
     End Sub
 
