@@ -1,20 +1,21 @@
 #!/usr/bin/env bash
 # Builds the whole solution and runs every test project in it under Mono and Xvfb.
+# The xunit console runner is copied into each test project's output folder and started from
+# there, so Application.StartupPath is that folder (the programs read their data beside the exe).
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build Enterprise.sln -c Debug -nologo -v q
-runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
-dlls=()
+runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472"
+out=$(mktemp)
+rc=0
 for p in $(dotnet sln Enterprise.sln list | tr '\\' '/' | grep '^tests/'); do
   n=$(basename "$p" | sed 's/\.[a-z]*proj$//')
-  dlls+=("$(dirname "$p")/bin/Debug/net48/$n.dll")
+  bin="$(dirname "$p")/bin/Debug/net48"
+  cp -u "$runner"/xunit.console.exe "$runner"/xunit.console.exe.config "$runner"/xunit.runner.*.dll "$bin/"
+  [ -e "$bin/xunit.abstractions.dll" ] || cp "$runner/xunit.abstractions.dll" "$bin/"
+  (cd "$bin" && xvfb-run -a mono xunit.console.exe "$n.dll" -noshadow -parallel none) 2>&1 | tee -a "$out" || rc=1
 done
-out=$(mktemp)
-set +e
-xvfb-run -a mono "$runner" "${dlls[@]}" -noshadow -parallel none 2>&1 | tee "$out"
-rc=${PIPESTATUS[0]}
-set -e
 awk -F'[:,]' '/Total: /{t+=$2; f+=$4+$6} END{print t-f " passed, " f " failed"}' "$out"
 rm -f "$out"
 exit "$rc"
