@@ -290,7 +290,12 @@ namespace Infragistics.Win.UltraWinGrid
         public Appearance CellAppearance { get; set; } = new Appearance();
         public Appearance CellButtonAppearance { get; set; } = new Appearance();
         public ButtonDisplayStyle ButtonDisplayStyle { get; set; }
-        public SortIndicator SortIndicator { get; set; }
+        private SortIndicator sortIndicator;
+        public SortIndicator SortIndicator
+        {
+            get { return sortIndicator; }
+            set { sortIndicator = value; Band.Changed(); }
+        }
         public DefaultableBoolean CellMultiLine { get; set; }
         public string Format { get; set; }
         public int MaxLength { get; set; }

@@ -89,6 +89,7 @@ namespace Infragistics.Win.UltraWinGrid
             Band = band;
             Rows = new RowsCollection(parentRow.Grid, band, parentRow, () =>
                 parentRow.DataRow.RowState == DataRowState.Deleted || parentRow.DataRow.RowState == DataRowState.Detached
+                    || parentRow.DataRow.Table.ChildRelations.IndexOf(band.Relation) < 0
                     ? null : parentRow.DataRow.GetChildRows(band.Relation));
         }
 

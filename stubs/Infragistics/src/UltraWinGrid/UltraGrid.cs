@@ -511,6 +511,13 @@ namespace Infragistics.Win.UltraWinGrid
                 if (i < topCols.Count)
                 {
                     c.HeaderText = topCols[i].Header.Caption;
+                    SortIndicator sort = topCols[i].SortIndicator;
+                    if (sort == SortIndicator.Ascending || sort == SortIndicator.Descending)
+                    {
+                        // the arrow only; the rows keep the order of the bound view
+                        c.SortMode = DataGridViewColumnSortMode.Programmatic;
+                        c.HeaderCell.SortGlyphDirection = sort == SortIndicator.Ascending ? SortOrder.Ascending : SortOrder.Descending;
+                    }
                     if (!topCols[i].Header.Appearance.BackColor.IsEmpty)
                     {
                         view.EnableHeadersVisualStyles = false;

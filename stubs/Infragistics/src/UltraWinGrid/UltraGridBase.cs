@@ -59,7 +59,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             dataMember = dataMember ?? string.Empty;
             bool plainList = dataSource is System.Collections.IList && !(dataSource is DataView);
-            if (ReferenceEquals(dataSource, this.dataSource) && dataMember == this.dataMember && !plainList && (dataSource == null || rows.Band != null))
+            if (ReferenceEquals(dataSource, this.dataSource) && dataMember == this.dataMember && !plainList && (dataSource == null || (rows.Band != null && SameStructure())))
             {
                 DataChanged(true);
                 return;
@@ -81,6 +81,31 @@ namespace Infragistics.Win.UltraWinGrid
             if (top != null)
                 OnInitializeLayout(new InitializeLayoutEventArgs(DisplayLayout));
             InvalidateView();
+        }
+
+        /// <summary>Whether the bound tables still have the columns and relations the bands were made from.</summary>
+        private bool SameStructure()
+        {
+            int index = 0;
+            return SameStructure(topView.Table, null, ref index) && index == DisplayLayout.Bands.Count;
+        }
+
+        private bool SameStructure(DataTable table, DataRelation relation, ref int index)
+        {
+            if (index >= DisplayLayout.Bands.Count)
+                return false;
+            UltraGridBand band = DisplayLayout.Bands[index++];
+            if (band.Table != table || band.Relation != relation || band.Columns.Count != table.Columns.Count)
+                return false;
+            for (int i = 0; i < table.Columns.Count; i++)
+                if (band.Columns[i].Key != table.Columns[i].ColumnName)
+                    return false;
+            if (DisplayLayout.Bands.Count > 8)
+                return true;
+            foreach (DataRelation rel in table.ChildRelations)
+                if (!SameStructure(rel.ChildTable, rel, ref index))
+                    return false;
+            return true;
         }
 
         private static IEnumerable<DataRow> RowsOf(DataView view)
