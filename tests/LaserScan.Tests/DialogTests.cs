@@ -45,5 +45,46 @@ namespace LaserScan.Tests
                 Assert.InRange(dlg.CalculatedDiameter, 348, 352);
             }
         }
+    
+        [Fact]
+        public void CameraSetupLoadsASavedConfiguration()
+        {
+            TestEnvironment.SelectCamera(TestEnvironment.Camera);
+            TORLATIX.Core.clsConfiguration configs = new TORLATIX.Core.clsConfiguration(TORLATIX.Core.clsConfiguration.enmLocations.AppDataUser, "LaserScanConfigurations");
+            configs.Set("other camera", "Cameras", ";Another;");
+            configs.Set("other camera", "Contrast", 5);
+            configs.Set("General", "FileVersion", 1);
+            TORLATIX.LaserScan.ParallelLaser.clsLaserScanSelviNix scan = new TORLATIX.LaserScan.ParallelLaser.clsLaserScanSelviNix(null);
+            Assert.True(scan.Init());
+            scan.Contrast = 31;
+            scan.SaveConfiguration("pipes");
+            scan.CameraConfiguration = "";
+            scan.Close();
+
+            string[] offered = null;
+            using (dlgLaserScan dlg = new dlgLaserScan(null, null))
+            {
+                Timer driver = new Timer { Interval = 200 };
+                driver.Tick += (s, e) =>
+                {
+                    dlgCamSetup setup = Application.OpenForms.OfType<dlgCamSetup>().FirstOrDefault();
+                    if (setup == null) { driver.Stop(); dlg.BeginInvoke((Action)(() => Find(dlg, "btnCamSetup").PerformClick())); driver.Start(); return; }
+                    driver.Stop();
+                    ComboBox cbo = (ComboBox)setup.Controls.Find("cboConfiguration", true)[0];
+                    offered = cbo.Items.Cast<object>().Select(o => o.ToString()).ToArray();
+                    cbo.SelectedItem = "pipes";
+                    Find(setup, "btnClose").PerformClick();
+                    dlg.Close();
+                };
+                dlg.Shown += (s, e) => driver.Start();
+                dlg.ShowDialog();
+                driver.Dispose();
+            }
+            // only the sets of the chosen camera are offered; the chosen one is active afterwards
+            Assert.Equal(new[] { "manual", "pipes" }, offered);
+            TORLATIX.Core.clsConfiguration config = new TORLATIX.Core.clsConfiguration("LaserScan");
+            Assert.Equal("pipes", config.GetString("ParallelLaser", "Configuration", ""));
+            Assert.Equal(31, configs.GetInt("pipes", "Contrast", 0));
+        }
     }
 }
