@@ -71,17 +71,24 @@ namespace LaserScan.Tests
             Photo(Path.Combine(folder, "3.bmp"), -15, 15);
             string xml = Path.Combine(folder, "params.xml");
 
-            Assert.True(new clsCameraCalibratorEmgu().Calibrate2(folder, 8, 6, xml));
+            try
+            {
+                Assert.True(new clsCameraCalibratorEmgu().Calibrate2(folder, 8, 6, xml));
 
-            clsCameraCalibratorEmgu loaded = new clsCameraCalibratorEmgu(xml);
-            loaded.LoadIntrinsicCameraParametersFromXML(xml);
-            Assert.True(loaded.IsCalibrated);
-            Assert.InRange(loaded.IntrinsicMatrix[0, 0], Focal * 0.97, Focal * 1.03);
-            Assert.InRange(loaded.IntrinsicMatrix[1, 1], Focal * 0.97, Focal * 1.03);
-            Assert.Equal(319.5, loaded.CenterX(), 3);
-            // 2*atan(319.5/520) = 63.1 degrees
-            Assert.InRange(loaded.FOVX(), 62, 64.5);
-            Assert.Equal(8, loaded.DistortionCoeffs.Rows);
+                clsCameraCalibratorEmgu loaded = new clsCameraCalibratorEmgu(xml);
+                loaded.LoadIntrinsicCameraParametersFromXML(xml);
+                Assert.True(loaded.IsCalibrated);
+                Assert.InRange(loaded.IntrinsicMatrix[0, 0], Focal * 0.97, Focal * 1.03);
+                Assert.InRange(loaded.IntrinsicMatrix[1, 1], Focal * 0.97, Focal * 1.03);
+                Assert.Equal(319.5, loaded.CenterX(), 3);
+                // 2*atan(319.5/520) = 63.1 degrees
+                Assert.InRange(loaded.FOVX(), 62, 64.5);
+                Assert.Equal(8, loaded.DistortionCoeffs.Rows);
+            }
+            finally
+            {
+                Directory.Delete(folder, true);
+            }
         }
     }
 }

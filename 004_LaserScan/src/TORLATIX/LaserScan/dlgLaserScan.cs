@@ -264,6 +264,8 @@ namespace TORLATIX.LaserScan
 
         private void InitializeComponent()
         {
+            // the size first: anchors keep the distances to the edges the form has when a control is added
+            ClientSize = new Size(626, 450);
             picImage = new PictureBox { Name = "picImage", Left = 12, Top = 12, Width = 480, Height = 360, SizeMode = PictureBoxSizeMode.Zoom, BackColor = Color.Black, Anchor = AnchorStyles.Top | AnchorStyles.Left | AnchorStyles.Right | AnchorStyles.Bottom };
             lblMeasurement = new Label { Name = "lblMeasurement", Left = 12, Top = 380, Width = 480, Height = 20, Anchor = AnchorStyles.Left | AnchorStyles.Right | AnchorStyles.Bottom };
             lblStatus = new Label { Name = "lblStatus", Left = 12, Top = 402, Width = 480, Height = 36, Anchor = AnchorStyles.Left | AnchorStyles.Right | AnchorStyles.Bottom };
@@ -275,7 +277,6 @@ namespace TORLATIX.LaserScan
             Controls.AddRange(new Control[] { picImage, lblMeasurement, lblStatus, btnStart, btnAbort, btnCamSetup, btnOK, btnCancel });
             AcceptButton = btnOK;
             CancelButton = btnCancel;
-            ClientSize = new Size(626, 450);
             MinimizeBox = false;
             StartPosition = FormStartPosition.CenterParent;
         }
