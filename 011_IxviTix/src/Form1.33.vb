@@ -323,6 +323,7 @@ Partial Public Class Form1
                     configfile1.Configs("Settings").Set("ProjectPath", e.Cell.Row.Cells("Text").Value)
                     configfile1.Save()
                     projectpath = e.Cell.Row.Cells("Text").Value
+                    GetDirectories()
                 Else
                     MessageBox.Show("This is not a valid Project Path.")
                 End If

@@ -264,6 +264,7 @@ Partial Public Class Form1
 
             projectpath = source.Configs("Settings").Get("ProjectPath")
             GetDirectories()
+            getContractorSettings()
 
             ' The default project name uses the format yyyyMMdd_HHmmss, which is 15 characters.
             TextBox1.Text = Date.Now.ToString("yyyyMMdd_HHmmss")

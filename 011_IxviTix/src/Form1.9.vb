@@ -302,6 +302,7 @@ Partial Public Class Form1
                         ' The new folder is saved to the config file before the in-memory
                         ' projectpath changes. A failed save leaves projectpath unchanged.
                         projectpath = e.Cell.Row.Cells("Text").Value
+                        GetDirectories()
                     Else
                         MessageBox.Show("This is not a valid Project Path.")
                     End If

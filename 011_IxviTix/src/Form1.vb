@@ -287,7 +287,7 @@ Partial Public Class Form1
 
     'new in VideoVTR -----------------------------------------------
     Dim Timer As Integer
-    Dim statusRecording As Integer
+    Dim statusRecording As Integer = 1 ' 1: stopped (as ButtonStop sets it), 0: recording, 2: paused
 
     Private m_elcard_player As clsVideoPlayback
 
