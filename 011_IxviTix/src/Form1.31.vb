@@ -63,8 +63,9 @@ Partial Public Class Form1
             Dim clsDraw_JP As New clsDraw_JP()
             Dim pdfdoc As New iTextSharp.text.Document
 
-            ' FileMode.Create overwrites any earlier file at this fixed path on every run.
-            iTextSharp.text.pdf.PdfWriter.GetInstance(pdfdoc, New System.IO.FileStream("c:\cjk.pdf", System.IO.FileMode.Create))
+            ' FileMode.Create overwrites any earlier file at this fixed path on every run. The path is the
+            ' project folder (a drive root such as c:\ is no folder under Mono).
+            iTextSharp.text.pdf.PdfWriter.GetInstance(pdfdoc, New System.IO.FileStream(mydocpath & "\cjk.pdf", System.IO.FileMode.Create))
             pdfdoc.Open()
             Dim osdid As String = ""
             ' Built-in Japanese font and CMap from iTextSharp's CJK support. NOT_EMBEDDED means
@@ -619,6 +620,24 @@ Partial Public Class Form1
         Catch ex As Exception
             log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
 
+        End Try
+    End Sub
+
+    ' Previous/next row of the section grid, across sections and the observations of the open
+    ' section; AfterRowActivate then takes the row's IDs.
+    Private Sub ButtonUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonUp.Click
+        Try
+            Me.UltraGridSec.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.PrevRow)
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
+    End Sub
+
+    Private Sub ButtonDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonDown.Click
+        Try
+            Me.UltraGridSec.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.NextRow)
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
     End Sub
 

@@ -274,7 +274,7 @@ Partial Public Class Form1
 
     Public fotocounter As Integer
 
-    Public CObs As clsCurrentObservation
+    Public CObs As New clsCurrentObservation
     Public lang As String
     Dim pa As TORLATIX.PhotoAssistant.clsInterface
 
@@ -319,7 +319,7 @@ Partial Public Class Form1
     ''' Same SortedList rule: a duplicate key passed to Add throws, and assigning through the
     ''' indexer overwrites the old value.
     ''' </summary>
-    Public arr As SortedList
+    Public arr As New SortedList
 
     ''' <summary>
     ''' Long keeps a counter incremented on every tick from wrapping within any realistic run time.
@@ -362,7 +362,7 @@ Partial Public Class Form1
     ''' SortedList keys must be unique and non-null. Add with an existing key throws
     ''' ArgumentException, so updating a stored distance has to go through the indexer.
     ''' </summary>
-    Public pressureDistArr As SortedList ' to store pressure code and current distance
+    Public pressureDistArr As SortedList = arr ' to store pressure code and current distance (the list Button49 clears)
     Public VisibleID As String
     Public UpdateIndicator As Integer
     Public WorkMaskSet As Boolean
