@@ -533,4 +533,32 @@ Partial Public Class Form1
         End Try
 
     End Sub
+    ''' <summary>
+    ''' The twelve clock buttons around the live video enter their hour into the current clock
+    ''' parameter (the active row of the parameter grid) and hide again.
+    ''' </summary>
+    Private Sub ClockButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click, Button8.Click, Button9.Click, Button10.Click, Button11.Click, Button12.Click, Button13.Click, Button14.Click, Button15.Click, Button16.Click, Button4.Click, Button6.Click
+        Try
+            UltraGridObs.ActiveRow.Cells("Value").Value = CType(sender, Button).Text
+            UltraGridObs.ActiveRow.Cells("Value_Key").Value = CType(sender, Button).Text
+            ShowClock(2)
+            Me.validate()
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Caption is a button column, so the mandatory colour of colorGrid and the camera image of the
+    ''' photo row (ButtonAppearance) show; touch-sized rows as in UltraGridCV.
+    ''' </summary>
+    Private Sub UltraGridObs_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles UltraGridObs.InitializeLayout
+        Try
+            e.Layout.Bands(0).Columns("Caption").Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Button
+            e.Layout.Bands(0).Columns("Caption").ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.Always
+            e.Layout.Override.DefaultRowHeight = 45
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
+    End Sub
 End Class

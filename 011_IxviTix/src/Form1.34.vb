@@ -618,4 +618,33 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Starts a new observation: as Button17 but without a stored row, at the code classes of the
+    ''' catalog (a programmatic Expanded raises no GroupClick).
+    ''' </summary>
+    Private Sub ButtonAddObs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddObs.Click
+        Try
+            UpdateIndicator = 0
+            CDCloseNr = ""
+            SO_ContinousDefect = ""
+            If statusRecording = 0 Then
+                bpause()
+                statusRecording = 2
+            End If
+            If Standard = "ISY_XML" Or Standard = "Dandas" Then
+                Button5.Visible = True
+            Else
+                Button5.Visible = False
+            End If
+            UltraExplorerBar1.Groups.Item("AO").Expanded = True
+            UltraExplorerBar1.Groups.Item("AO").EnsureGroupInView()
+            UltraTabControl3.Tabs.Item("TabVideo").Visible = True
+            UltraTabControl3.Tabs.Item("TabVideo").Selected = True
+            stephirarchy = 1
+            getBaseCodes(cat.Key)
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe(), "Error Information.")
+        End Try
+    End Sub
+
 End Class

@@ -73,6 +73,16 @@ Partial Public Class Form1
         Catch ex As Exception
             log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
+
+        Try
+            ' The observation catalog of the standard: SI_CatName "x.mdb" is read from Catalogs\x.xml.
+            base1 = New TORLATIX.Data.Standards.CatalogBase()
+            base1.CatalogDirectory = IO.Path.Combine(Application.StartupPath, "Catalogs")
+            base1.LoadFromFile(IO.Path.GetFileNameWithoutExtension(langSettings.SI_CatName), False)
+            cat = base1.CatalogByIndex(0)
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
     End Sub
 
     ''' <summary>
