@@ -467,7 +467,7 @@ Partial Public Class Form1
                             End Try
 
                             ' Bitmap.FromFile keeps the file open for as long as the image lives.
-                            PictureBox2.Image = Bitmap.FromFile(currentprojectfotos + "\" + UltraGridObs.Rows(flag).Cells("Value").Value.ToString)
+                            PictureBox2.Image = Bitmap.FromFile((currentprojectfotos + "\" + UltraGridObs.Rows(flag).Cells("Value").Value.ToString).Replace("\"c, IO.Path.DirectorySeparatorChar))
                             fotocounter = 0
 
                             PictureBox2.Visible = True

@@ -609,7 +609,7 @@ weiter:
             End If
 
             'this is for Dandas and has no direct statement in standard
-            If Standard = "Dandas" And SO_Text.Contains("Start i") Or SO_Text.Contains("Slut i") Or SO_Text.Contains("Stop") Then
+            If Standard = "Dandas" And (SO_Text.Contains("Start i") Or SO_Text.Contains("Slut i") Or SO_Text.Contains("Stop")) Then
                 ' Only the first marker found is put in front of the remark. For example, remark
                 ' "x" becomes "Start i, x".
                 If SO_Text.Contains("Start i") Then

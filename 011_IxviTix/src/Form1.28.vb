@@ -441,6 +441,23 @@ Partial Public Class Form1
 
 
     ''' <summary>
+    ''' Stores an observation position changed in the section grid (number pad) and renumbers the
+    ''' observations; the section length follows as after a save.
+    ''' </summary>
+    Public Sub updateObsPosition(ByVal SO_ID As String, ByVal position As Double)
+        Try
+            Using cn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & currentproject & "\DB\" & currentprojectDB & ";")
+                cn.Open()
+                CreateCommand("Update SO_T set SO_Position=? where SO_ID=?;", cn, Math.Round(position, 2), "{" & SO_ID & "}").ExecuteNonQuery()
+            End Using
+            correctSecLength(currentprojectDB)
+            correctSortOrder(currentprojectDB)
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Rewrites SO_Counter as 1..n in position order for every observation of the current section
     ''' inspection.
     ''' </summary>

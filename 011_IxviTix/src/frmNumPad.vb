@@ -130,6 +130,7 @@ Public Class frmNumPad
                 Else
                     grid1.ActiveCell.Value = TextBox1.Text
                     Me.Close()
+                    If grid1.ActiveCell.Column.Key = "SO_Position" Then formmain.updateObsPosition(grid1.ActiveCell.Row.Cells("SO_ID").Text, number)
                 End If
             ElseIf Not IsNothing(editor1) Then
                 editor1.Text = TextBox1.Text
