@@ -155,6 +155,9 @@ Partial Public Class Form1
             dt.Rows.Add(row12)
             UltraGridClient.DataSource = dt
             UltraGridClient.DisplayLayout.Bands(0).CardSettings.AutoFit = True
+            ' An address book entry now stored in the project is shown as the project's copy (its
+            ' C_ID in row 0), so that changeClient updates that row.
+            If ID <> 0 Then getClientSettings(0)
 
 
 
