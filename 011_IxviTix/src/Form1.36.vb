@@ -264,6 +264,39 @@ Partial Public Class Form1
             End Try
         End If
     End Sub
+
+    Private osdTicks As Integer
+
+    ''' <summary>
+    ''' While the masks are shown only a missing first line is written again. Once they are gone
+    ''' (an observation text from clsDE.Obs, or a clear) the text stays OSDTime ticks, is cleared,
+    ''' and with the OSD on (Button30 red) the masks are written again; with it off the timer
+    ''' stops until the next observation text starts it.
+    ''' </summary>
+    Private Sub TimerOSD_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerOSD.Tick
+        Try
+            If SectionMaskSet And WorkMaskSet Then
+                osdTicks = 0
+                If Not firstline AndAlso New IniConfigSource(configfile).Configs("General").Get("OSD_First_Line_Work_Mask_On") <> "0" Then
+                    clsWriteDE.WriteFirstLine()
+                    firstline = True
+                End If
+                Exit Sub
+            End If
+            osdTicks += 1
+            If osdTicks < OSDTime Then Exit Sub
+            osdTicks = 0
+            clsWriteDE.cls()
+            If Button30.BackColor = Color.Red Then
+                writeDE("", 1)
+            Else
+                TimerOSD.Enabled = False
+            End If
+        Catch ex As Exception
+            TimerOSD.Enabled = False
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
+    End Sub
 #End Region
 
     Private Sub Button37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button37.Click
