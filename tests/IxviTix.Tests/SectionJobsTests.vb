@@ -1,0 +1,127 @@
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Infragistics.Win.UltraWinGrid
+Imports IxviTix
+
+''' <summary>
+''' Issue 16: sections and inspection data (Video tab: explorer group "S" with UltraGridSec, TabData
+''' with the section and inspection detail grids) on a project made and opened by Form1's own code.
+''' </summary>
+Public Class SectionJobsTests
+
+    ''' <summary>
+    ''' The started main window with a new project open. <paramref name="std"/> is the standard a
+    ''' licence would give (spell sets Standard, then Setlanguage); "" is the unlicensed default.
+    ''' </summary>
+    Private Shared Function OpenProject(ByVal name As String, Optional ByVal std As String = "", Optional ByVal touchKeyboard As String = "1") As Form1
+        Dim f As Form1 = StartMainForm()
+        f.Standard = std
+        f.TouchKeyboard = touchKeyboard
+        f.Setlanguage("en")
+        OpenNewProject(f, name)
+        f.UltraTabControl1.SelectedTab = f.UltraTabControl1.Tabs("Video")
+        f.UltraTabControl3.SelectedTab = f.UltraTabControl3.Tabs("TabData")
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Private Shared Function Rows(ByVal f As Form1, ByVal sql As String) As DataRow()
+        Return Query(f, sql).Rows.Cast(Of DataRow)().ToArray()
+    End Function
+
+    Private Shared Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault()
+    End Function
+
+    ''' <summary>A tap on the caption of <paramref name="key"/> in a detail grid (card caption or header).</summary>
+    Private Shared Sub TapHeader(ByVal grid As UltraGrid, ByVal key As String)
+        grid.PerformHeaderClick(grid.DisplayLayout.Bands(0).Columns(key).Header)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types <paramref name="text"/> on the open on-screen keyboard and presses its Enter key.</summary>
+    Private Shared Sub KeyboardEnter(ByVal text As String)
+        Dim kb As frmKeyboard = OpenForm(Of frmKeyboard)()
+        Assert.NotNull(kb)
+        kb.UltraCombo1.Text = text
+        Click(kb.ButtonR59)
+    End Sub
+
+    <Fact>
+    Public Sub AddSectionCarriesOverThePreviousSection()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("AddSec")
+                f.UltraGridSectionDetails.Rows(0).Cells("S_City").Value = "Bern"
+                f.UltraGrid4.Rows(0).Cells("SI_Operator").Value = "Hans"
+                Click(f.Button29)
+                Click(f.Button29)
+
+                Dim s = Rows(f, "SELECT S_ID, S_Counter, S_City FROM S_T ORDER BY S_Counter")
+                Assert.Equal({1, 2, 3}, s.Select(Function(r) CInt(r("S_Counter"))).ToArray())
+                Assert.All(s, Sub(r) Assert.Equal("Bern", r("S_City")))
+                For Each sec In s.Skip(1)
+                    Dim si = Rows(f, "SELECT SI_ID, SI_Operator, SI_InspectionDir, SI_CatName FROM SI_T WHERE SI_Section_ID='" & sec("S_ID").ToString() & "'").Single()
+                    Assert.Equal("Hans", si("SI_Operator"))
+                    Assert.Equal("D", si("SI_InspectionDir"))
+                    Assert.Equal(f.langSettings.SI_CatName, si("SI_CatName"))
+                    Assert.Equal(1, Query(f, "SELECT SO_ID FROM SO_T WHERE SO_Counter=1 AND SO_Inspecs_ID='" & si("SI_ID").ToString() & "'").Rows.Count)
+                Next
+                Assert.Equal(3, f.UltraGridSec.Rows.Count)
+                Assert.Equal(2, f.UltraGridSec.ActiveRow.Index)
+                Assert.Equal("TabData", f.UltraTabControl3.SelectedTab.Key)
+            End Sub)
+    End Sub
+
+    ''' <summary>The value list laid over the cell being edited: picks the item whose value is <paramref name="value"/>, then the edit ends.</summary>
+    Private Shared Sub PickFromList(ByVal grid As UltraGrid, ByVal value As String)
+        Dim list As ComboBox = grid.View.Controls.OfType(Of ComboBox)().Single(Function(c) c.Visible)
+        For i As Integer = 0 To list.Items.Count - 1
+            If CType(list.Items(i), Object).Value.ToString() = value Then list.SelectedIndex = i
+        Next
+        grid.PerformAction(UltraGridAction.ExitEditMode)
+    End Sub
+
+    <Fact>
+    Public Sub DetailsFilledByTapAreSavedAndReadBackAfterARestart()
+        Dim folder As String = Nothing
+        Dim today As String = Date.Today.ToString()
+        Dim started As TimeSpan = Date.Now.TimeOfDay
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Details")
+                Click(f.Button29)
+                For i As Integer = 0 To 1
+                    f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(i)
+                    TapHeader(f.UltraGridSectionDetails, "S_City")       ' text: the on-screen keyboard
+                    KeyboardEnter("Town " & i)
+                    TapHeader(f.UltraGrid8, "S_PipeDia")                 ' number: the number pad
+                    Dim pad As frmNumPad = OpenForm(Of frmNumPad)()
+                    pad.TextBox1.Text = CStr(200 + 100 * i)
+                    Click(pad.ButtonOK)
+                    TapHeader(f.UltraGrid6, "S_PipeMaterial")            ' list: the grid's value list
+                    PickFromList(f.UltraGrid6, If(i = 0, "VC", "CO"))
+                    TapHeader(f.UltraGrid4, "SI_InspDate")               ' today's date
+                    TapHeader(f.UltraGrid4, "SI_InspectionStartTime")    ' the time now
+                Next
+                folder = f.projectpath
+                f.Close()
+            End Sub)
+        Sta(Sub()
+                Dim f As Form1 = StartMainForm()
+                f.Setlanguage("en")
+                f.projectpath = folder
+                OpenListedProject(f, "Details")
+                Dim s = Rows(f, "SELECT S_City, S_PipeDia, S_PipeMaterial, SI_InspDate, SI_InspectionStartTime FROM S_T INNER JOIN SI_T ON S_ID=SI_Section_ID ORDER BY S_Counter")
+                For i As Integer = 0 To 1
+                    Assert.Equal("Town " & i, s(i)("S_City"))
+                    Assert.Equal(CStr(200 + 100 * i), s(i)("S_PipeDia").ToString())
+                    Assert.Equal(If(i = 0, "VC", "CO"), s(i)("S_PipeMaterial"))
+                    Assert.Equal(today, CDate(s(i)("SI_InspDate")).ToString())
+                    Assert.InRange(CDate(s(i)("SI_InspectionStartTime")).TimeOfDay, started.Subtract(TimeSpan.FromSeconds(1)), Date.Now.TimeOfDay)
+                Next
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(1)
+                Assert.Equal("Town 1", f.UltraGridSectionDetails.Rows(0).Cells("S_City").Text)
+                Assert.Equal("300", f.UltraGrid8.Rows(0).Cells("S_PipeDia").Text)
+            End Sub)
+    End Sub
+
+End Class
