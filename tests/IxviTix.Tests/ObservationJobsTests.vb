@@ -288,4 +288,16 @@ Public Class ObservationJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CharacterisationCodeReplacesTheBaseCodeInTheListedStandards()
+        Sta(Sub()
+                Dim f As Form1 = OpenSection("Obs11")
+                f.Standard = "WRC3"
+                AddObs(f, "Structural defects", "Joint displaced", "Medium")
+                Pad("20")
+                Click(f.Button5)
+                Assert.Equal("JDM", Observations(f).Single()("SO_OpCode"))
+            End Sub)
+    End Sub
+
 End Class
