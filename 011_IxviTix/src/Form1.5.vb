@@ -433,8 +433,11 @@ Partial Public Class Form1
         'translate Information
         Dim reader As New StreamReader(licensefile.FullName)
         Dim Licensecontent As String = reader.ReadToEnd()
-        Dim buffer As String
-        buffer = LicenseC.Decrypt(Convert.FromBase64String(Licensecontent))
+        Dim buffer As String = ""
+        Try
+            buffer = LicenseC.Decrypt(Convert.FromBase64String(Licensecontent))
+        Catch ex As Exception
+        End Try
         'now the value of buffer has all allowed lines
 
         If buffer.Contains(";;;MiniLite") Then
@@ -488,8 +491,8 @@ licensenotokmessage:
                 Catch ex As Exception
                     GoTo messageboxwasnotopen
                 End Try
-                ' Leaving here skips the standard selection, the feature flags and Setlanguage.
-                Exit Sub
+                ' Without a licence no standard is chosen; the feature flags and Setlanguage below still apply.
+                GoTo messageboxwasnotopen
 
             ElseIf LicenseStatus = "4" Then
                 TopMost = True
