@@ -26,6 +26,7 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub GetPrintData(ByVal flag As Integer, Optional ByVal ViewerProject As String = "")
         Try
+            clsFontResolver.Install()
 
             Dim cmdString As String
             Dim con As OleDbConnection

@@ -133,11 +133,11 @@ Partial Public Class clsDraw
     End Sub
 
     ''' <summary>
-    ''' A picture of the program (an ImageList image) for the page, handed over as JPEG.
+    ''' A picture of the program (an ImageList image) for the page, handed over as PNG (it keeps its resolution; a JPEG written under Mono has none and gives an endless size).
     ''' </summary>
     Public Shared Function ToXImage(ByVal img As System.Drawing.Image) As XImage
         Dim ms As New System.IO.MemoryStream
-        img.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
+        img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
         ms.Position = 0
         Return XImage.FromStream(ms)
     End Function

@@ -1,0 +1,121 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Linq
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports IxviTix
+
+''' <summary>
+''' Printing tab and Panel3 jobs: the PDF report, the viewer export, 3D, laser and PhotoAssistant,
+''' each through the handler its button calls, on a project with two sections.
+''' </summary>
+Public Class ReportJobsTests
+
+    ''' <summary>
+    ''' The main window with a new project of two sections (the second added by Button29); the first
+    ''' has three observations, two of them with photos, the second only its first observation.
+    ''' </summary>
+    Private Function TwoSections(ByVal name As String) As Form1
+        Dim f As Form1 = StartMainForm()
+        f.configfile = Path.Combine(NewFolder(), "SelviNix.ini")
+        Dim logo As String = Path.Combine(NewFolder(), "logo.jpg")
+        Using bmp As New Bitmap(200, 50)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                g.FillEllipse(Brushes.DarkRed, 5, 5, 40, 40)
+            End Using
+            bmp.Save(logo, Imaging.ImageFormat.Jpeg)
+        End Using
+        File.WriteAllText(f.configfile, "[General]" & vbLf & "MiniLite=0" & vbLf & "NUMPAD=0" & vbLf & "[Settings]" & vbLf & "ContractorName=Pipe Ltd" & vbLf & "ContractorStreet=Main Road 1" & vbLf & "ContractorPC=3000" & vbLf & "ContractorCity=Bern" & vbLf & "ContractorTel=" & vbLf & "ContractorMail=" & vbLf & "ContractorURL=" & vbLf & "Logo=" & logo & vbLf & "ProjectPath=" & NewFolder() & vbLf)
+        f.getContractorSettings()
+        OpenNewProject(f, name)
+        Dim si As String = Query(f, "SELECT SI_ID FROM SI_T").Rows(0)(0).ToString
+        For n As Integer = 1 To 2
+            Using bmp As New Bitmap(320, 240)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(If(n = 1, Color.SteelBlue, Color.DarkOliveGreen))
+                End Using
+                bmp.Save(Path.Combine(f.currentprojectfotos.Replace("\"c, "/"c), "obs" & n & ".jpg"), Imaging.ImageFormat.Jpeg)
+            End Using
+            Execute(f, "INSERT INTO SO_T (SO_Inspecs_ID, SO_Counter, SO_Position, SO_Text, SO_PhotoFlag1, SO_PhotoFilename1) VALUES (?, ?, ?, ?, '-1', ?)", si, CStr(n + 1), CStr(n * 10), "Crack " & n, "obs" & n & ".jpg")
+        Next
+        Click(f.Button29)
+        ' the manholes as the user types them into the section grid
+        Execute(f, "UPDATE S_T SET S_StartNode = ?, S_EndNode = ?, S_Sectionlength = ? WHERE S_Counter = '1'", "MH1", "MH2", "25.0")
+        Execute(f, "UPDATE S_T SET S_StartNode = ?, S_EndNode = ?, S_Sectionlength = ? WHERE S_Counter = '2'", "MH2", "MH3", "0.0")
+        Click(f.Button22)
+        Return f
+    End Function
+
+    ''' <summary>A statement with ? parameters on the open project's database, through the program's own Jet connection.</summary>
+    Private Sub Execute(ByVal f As Form1, ByVal sql As String, ByVal ParamArray values() As String)
+        Dim type As Type = GetType(Form1).Assembly.GetType("System.Data.OleDb.OleDbConnection")
+        Using c As IDbConnection = CType(Activator.CreateInstance(type, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ProjectDb(f)), IDbConnection)
+            c.Open()
+            Using cmd As IDbCommand = c.CreateCommand()
+                cmd.CommandText = sql
+                For Each v As String In values
+                    Dim p As IDbDataParameter = cmd.CreateParameter()
+                    p.Value = v
+                    cmd.Parameters.Add(p)
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Answers the message boxes shown while <paramref name="body"/> runs, and hands back their texts.
+    ''' <paramref name="onForm"/> is shown every other form that opens (a dialog the job shows).
+    ''' </summary>
+    Private Function Answering(ByVal body As Action, Optional ByVal onForm As Action(Of Form) = Nothing) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                       If open.GetType().Name = "MessageBoxForm" Then
+                                           texts.Add(CStr(open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(open)))
+                                           open.Close()
+                                       ElseIf onForm IsNot Nothing AndAlso Not TypeOf open Is Form1 AndAlso open.Visible Then
+                                           onForm(open)
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            body()
+        Finally
+            timer.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    Private Function Pages(ByVal pdf As String) As Integer
+        Return PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import).PageCount
+    End Function
+
+    <Fact>
+    Public Sub Button23WritesTheReportOfAllSectionsWithTheAddedPdf()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Report1")
+                Dim extra As String = Path.Combine(NewFolder(), "extra.pdf")
+                Dim doc As New PdfSharp.Pdf.PdfDocument
+                doc.AddPage()
+                doc.Save(extra)
+                ' "+ PDF": the file is chosen in Button54's open dialog
+                Answering(Sub() Click(f.Button54), Sub(dlg)
+                                                      Dim fd As FieldInfo() = {GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance), GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance)}
+                                                      CType(fd(0).GetValue(f.OpenFileDialog2), ComboBox).Text = extra
+                                                      CType(fd(1).GetValue(f.OpenFileDialog2), Button).PerformClick()
+                                                  End Sub)
+                f.RadioButton1.PerformClick()
+                Dim shown As List(Of String) = Answering(Sub() Click(f.Button23))
+                Dim reports As String() = Directory.GetFiles(Path.Combine(f.currentproject.Replace("\"c, "/"c), "PDF"), "WinCan_SelviNix_Report*.pdf")
+                Assert.Single(reports)
+                ' cover, two overview schemes, section 1: graph and one page of two photos, then the added page
+                Assert.Equal(6, Pages(reports(0)))
+                Assert.Contains(shown, Function(t) t.StartsWith("Section 2 has less than 2 observations"))
+            End Sub)
+    End Sub
+
+End Class
