@@ -69,6 +69,7 @@ Public Class PanelJobsTests
                 Click(f.Button70)       ' camera home
                 Click(f.Button61)       ' laser on
                 Click(f.Button71)       ' zoom +
+                Click(f.Button74)       ' focus +
                 Click(f.Button85)       ' camera mode pan -> up/down
                 Click(f.Button75)       ' autofocus on
                 Click(f.Button82)       ' tracking on
@@ -78,6 +79,7 @@ Public Class PanelJobsTests
                 Click(f.Button78)       ' J-
                 f.TrackBar1.Value = 30
                 Raise(f.TrackBar1, "OnScroll")
+                Click(f.Button77)       ' shutter +
                 Raise(f.TimerIBAKJS, "OnTick")
 
                 Dim comm As WinCanCOMM = f.m_WinCanCOMM
@@ -91,8 +93,11 @@ Public Class PanelJobsTests
                 Assert.Equal("up/down", lines(0))
                 Assert.Contains("Laser Status: 1", lines)
                 Assert.Contains("Rotate Position: 1.000", lines)
-                Assert.Contains("Camera Light: 30", lines)
+                Assert.Contains("Pan Position: 1.000", lines)
+                Assert.Contains("Camera Light: 31", lines)
                 Assert.False(f.Button74.Enabled)  ' manual focus off while autofocus is on
+                Click(f.Button79)       ' joint counter 0
+                Assert.Equal(0.0, comm.GetValue(WinCanCOMM.Values.JoystickJointCounter, valid))
             End Sub)
     End Sub
 
