@@ -157,6 +157,20 @@ Public Class StartJobsTests
     End Sub
 
     <Fact>
+    Public Sub RenewalRefusedByTheLicenceServerKeepsTheRequestFile()
+        Sta(Sub()
+                ResourcesLicence(Nothing)
+                Dim f As Form1 = MainForm()
+                Dim lic As String = f.Checkfile().FullName
+                Dim request As String = File.ReadAllText(lic)
+                f.prolonglic()
+                Assert.Contains(f.LabelTRL.Text, {"License was already enabled. Please check with you reseller.", "Lizenz ist bereits belegt. Bitte wenden Sie sich an Ihren WinCan - Händler."})
+                Assert.Equal(request, File.ReadAllText(lic))
+                f.Dispose()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SetlanguageTranslatesCaptionsAndStatusTexts()
         Sta(Sub()
                 Dim f As Form1 = MainForm()
