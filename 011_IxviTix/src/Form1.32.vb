@@ -409,7 +409,8 @@ Partial Public Class Form1
                 ' Draw image to screen.
                 g.DrawImage(bmp, rect)
                 g.Save()
-                bmp.Save(currentproject & scratchname, System.Drawing.Imaging.ImageFormat.Png)
+                ' GDI+ writes the file itself, so the path gets the system's separator (Mono maps "\" only for .NET file IO).
+                bmp.Save((currentproject & scratchname).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
             End If
 
             Dim openbild As New Process

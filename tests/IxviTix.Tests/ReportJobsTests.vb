@@ -94,6 +94,19 @@ Public Class ReportJobsTests
         Return PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import).PageCount
     End Function
 
+    ''' <summary>How many images each page of a PDF draws.</summary>
+    Private Function Images(ByVal pdf As String) As Integer()
+        Dim doc As PdfSharp.Pdf.PdfDocument = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.ReadOnly)
+        Return doc.Pages.Cast(Of PdfSharp.Pdf.PdfPage)().Select(Function(pg)
+                                                                    Dim x As PdfSharp.Pdf.PdfDictionary = pg.Resources.Elements.GetDictionary("/XObject")
+                                                                    Return If(x Is Nothing, 0, x.Elements.Count)
+                                                                End Function).ToArray()
+    End Function
+
+    Private Function Report(ByVal f As Form1) As String
+        Return Directory.GetFiles(Path.Combine(f.currentproject.Replace("\"c, "/"c), "PDF"), "WinCan_SelviNix_Report*.pdf").Single()
+    End Function
+
     <Fact>
     Public Sub Button23WritesTheReportOfAllSectionsWithTheAddedPdf()
         Sta(Sub()
@@ -115,6 +128,47 @@ Public Class ReportJobsTests
                 ' cover, two overview schemes, section 1: graph and one page of two photos, then the added page
                 Assert.Equal(6, Pages(reports(0)))
                 Assert.Contains(shown, Function(t) t.StartsWith("Section 2 has less than 2 observations"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CurrentSectionReportWithDrawingAndInclinationReplacesTheEarlierOne()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Report2")
+                Dim proj As String = f.currentproject.Replace("\"c, "/"c)
+                Directory.CreateDirectory(Path.Combine(proj, "PDF"))
+                File.WriteAllText(Path.Combine(proj, "PDF", "earlier.pdf"), "")
+                ' Button25: the blank drawing (its editor, mspaint, does not start here)
+                Click(f.Button25)
+                Using drawing As Image = Image.FromFile(Path.Combine(proj, "ProjectDrawing.png"))
+                    Assert.Equal(New Size(500, 800), drawing.Size)
+                End Using
+                File.WriteAllText(Path.Combine(f.currentprojectinclination.Replace("\"c, "/"c), "s1.inc"), "Date:" & vbCrLf & "Values..." & vbCrLf & "0;0.5" & vbCrLf & "10;1.5" & vbCrLf & "20;0.8" & vbCrLf)
+                Execute(f, "UPDATE SI_T SET SI_InclinationFlag = '-1', SI_InclinationFileName = ? WHERE SI_Section_ID = (SELECT S_ID FROM S_T WHERE S_Counter = '1')", "s1.inc")
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                f.CheckBox2.Checked = True
+                f.CheckBox3.Checked = True
+                Answering(Sub() Click(f.Button23))
+                Assert.False(File.Exists(Path.Combine(proj, "PDF", "earlier.pdf")))
+                ' cover, contents, project, drawing; the section's graph, photos and inclination curve
+                Dim drawn As Integer() = Images(Report(f))
+                Assert.Equal(7, drawn.Length)
+                Assert.True(drawn(3) >= 2)
+                Assert.True(drawn(5) >= 3)
+                Assert.True(drawn(6) >= 2)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AcStandardDrawsTheCurrentSectionWithItsOwnPages()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Report3")
+                f.Standard = "AC"
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                Answering(Sub() Click(f.Button23))
+                Dim drawn As Integer() = Images(Report(f))
+                Assert.Equal(5, drawn.Length)
+                Assert.True(drawn(4) >= 3)
             End Sub)
     End Sub
 
