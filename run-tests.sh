@@ -14,7 +14,7 @@ for p in $(dotnet sln Enterprise.sln list | tr '\\' '/' | grep '^tests/'); do
   bin="$(dirname "$p")/bin/Debug/net48"
   cp -u "$runner"/xunit.console.exe "$runner"/xunit.console.exe.config "$runner"/xunit.runner.*.dll "$bin/"
   [ -e "$bin/xunit.abstractions.dll" ] || cp "$runner/xunit.abstractions.dll" "$bin/"
-  (cd "$bin" && xvfb-run -a mono xunit.console.exe "$n.dll" -noshadow -parallel none) 2>&1 | tee -a "$out" || rc=1
+  (cd "$bin" && timeout 1500 xvfb-run -a mono xunit.console.exe "$n.dll" -noshadow -parallel none) 2>&1 | tee -a "$out" || rc=1
 done
 awk -F'[:,]' '/Total: /{t+=$2; f+=$4+$6} END{print t-f " passed, " f " failed"}' "$out"
 rm -f "$out"
