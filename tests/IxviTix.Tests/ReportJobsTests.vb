@@ -172,4 +172,36 @@ Public Class ReportJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Button44ExportsProjectViewerAndPdfsToTheChosenDrive()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Export1")
+                f.UltraTabControl1.Tabs("Video").Selected = True
+                f.UltraTabControl3.Tabs("Printing").Selected = True
+                Click(f.Button43)
+                Assert.True(f.ComboBox1.Visible)
+                Assert.Contains(Environment.GetLogicalDrives()(0), f.ComboBox1.Items.Cast(Of String)())
+                ' the stick the user picks (under Mono a drive is any folder; its free space is the file system's)
+                Dim drive As String = NewFolder() & "/"
+                f.ComboBox1.Items.Add(drive)
+                f.ComboBox1.SelectedItem = drive
+                Assert.True(f.Button44.Visible)
+                Dim shown As List(Of String) = Answering(Sub() Click(f.Button44))
+                Assert.DoesNotContain("Error copying the files.", shown)
+                Dim dest As String = Path.Combine(drive, "Export1")
+                Assert.Equal("Export1", File.ReadAllText(Path.Combine(dest, "Viewer.txt")))
+                Assert.True(File.Exists(Path.Combine(dest, "PeldeVan.exe")))
+                Assert.True(File.Exists(Path.Combine(dest, "AxInterop.WMPLib.dll")))
+                Assert.True(File.Exists(Path.Combine(dest, "Export1", "DB", "Export1.mdb")))
+                Assert.True(File.Exists(Path.Combine(dest, "Export1", "Picture", "obs2.jpg")))
+                ' the overview is named after the last section; each section has its own file
+                Dim sections As String() = Query(f, "SELECT S_ID FROM S_T ORDER BY S_Counter").Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString).ToArray()
+                Dim pdfs As String = Path.Combine(dest, "Export1", "Viewer_PDF")
+                Assert.Equal(5, Pages(Path.Combine(pdfs, "Overview__" & sections(1) & ".pdf")))
+                Assert.Equal(2, Pages(Path.Combine(pdfs, sections(0) & ".pdf")))
+                Assert.Equal(1, Pages(Path.Combine(pdfs, sections(1) & ".pdf")))
+                Assert.False(f.Button44.Visible)
+            End Sub)
+    End Sub
+
 End Class
