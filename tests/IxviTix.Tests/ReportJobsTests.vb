@@ -204,4 +204,18 @@ Public Class ReportJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Button40ShowsTheCurrentInspectionIn3D()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("ThreeD")
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                Click(f.Button40)
+                Dim viewer As TORLATIX.WinCan3D.clsInterface = TORLATIX.WinCan3D.clsInterface.Last
+                Assert.True(viewer.IsOpen)
+                Assert.StartsWith(Path.Combine(f.currentproject.Replace("\"c, "/"c), "WinCan3D"), viewer.LoadedFile.Replace("\"c, "/"c))
+                Assert.True(File.Exists(viewer.LoadedFile.Replace("\"c, "/"c)))
+                Assert.Contains(f.cS.sectionInspectionID.Trim("{"c, "}"c).ToUpper(), File.ReadAllText(viewer.LoadedFile.Replace("\"c, "/"c)).ToUpper())
+            End Sub)
+    End Sub
+
 End Class
