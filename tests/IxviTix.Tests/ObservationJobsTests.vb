@@ -10,10 +10,12 @@ Imports IxviTix
 ''' </summary>
 Public Class ObservationJobsTests
 
-    ''' <summary>The main window on the Video tab with a new project and a new section (Button29) active.</summary>
+    ''' <summary>
+    ''' The main window (its start loads the catalog with the language) on the Video tab with a new
+    ''' project and a new section (Button29) active; the on-screen number pad and keyboard switched on.
+    ''' </summary>
     Private Shared Function OpenSection(ByVal name As String) As Form1
         Dim f As Form1 = StartMainForm()
-        f.Setlanguage("en")
         f.TouchKeyboard = "1"
         OpenNewProject(f, name)
         Click(f.ButtonVideo)
