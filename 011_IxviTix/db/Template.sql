@@ -187,6 +187,14 @@ SO_Sat_ID GUID COLLATE NOCASE CHECK (SO_Sat_ID IS NULL OR SO_Sat_ID GLOB '{?????
   SO_ClipFlag1 SMALLINT,
   SO_SatFlag SMALLINT
 );
+-- Jet's relationships S_T -> SI_T -> SO_T delete in cascade: 011 deletes a section by its S_T row
+-- only (deleteSec), and an observation left without its inspection breaks the grid's relation.
+CREATE TRIGGER S_T_Cascade AFTER DELETE ON S_T BEGIN
+  DELETE FROM SI_T WHERE SI_Section_ID = OLD.S_ID;
+END;
+CREATE TRIGGER SI_T_Cascade AFTER DELETE ON SI_T BEGIN
+  DELETE FROM SO_T WHERE SO_Inspecs_ID = OLD.SI_ID;
+END;
 
 CREATE TABLE C_T (
 C_ID GUID COLLATE NOCASE PRIMARY KEY NOT NULL DEFAULT ('{' || hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)) || '}') CHECK (C_ID IS NULL OR C_ID GLOB '{????????-????-????-????-????????????}' AND NOT C_ID GLOB '*[^-{}0-9A-F]*'),

@@ -72,6 +72,25 @@ Public Class SectionJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub DeleteSectionAfterTheQuestion()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("DelSec")
+                Click(f.Button29)
+                Click(f.Button29)
+                Dim s = Rows(f, "SELECT S_ID, SI_ID FROM S_T INNER JOIN SI_T ON S_ID=SI_Section_ID ORDER BY S_Counter")
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(1)
+                Click(f.Button32)
+                Click(OpenForm(Of frmQuestion)().ButtonYes)
+
+                Assert.Equal({s(0)("S_ID").ToString(), s(2)("S_ID").ToString()}, Rows(f, "SELECT S_ID FROM S_T ORDER BY S_Counter").Select(Function(r) r("S_ID").ToString()).ToArray())
+                Assert.Equal(0, Query(f, "SELECT SO_ID FROM SO_T WHERE SO_Inspecs_ID='" & s(1)("SI_ID").ToString() & "'").Rows.Count)
+                Assert.Equal(2, f.UltraGridSec.Rows.Count)
+                Assert.Equal(s(0)("S_ID").ToString(), f.UltraGridSec.ActiveRow.Cells("S_ID").Text)
+                Assert.Equal(s(0)("S_ID").ToString(), f.cS.sectionID)
+            End Sub)
+    End Sub
+
     ''' <summary>The value list laid over the cell being edited: picks the item whose value is <paramref name="value"/>, then the edit ends.</summary>
     Private Shared Sub PickFromList(ByVal grid As UltraGrid, ByVal value As String)
         Dim list As ComboBox = grid.View.Controls.OfType(Of ComboBox)().Single(Function(c) c.Visible)
