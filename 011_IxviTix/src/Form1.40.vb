@@ -100,6 +100,8 @@ Partial Public Class Form1
     ''' on), mode 2 the observation text.
     ''' </summary>
     Public Sub writeDE(ByVal text As String, ByVal mode As Integer)
+        ' TimerOSD counts the time of what is written now from zero.
+        osdTicks = 0
         Try
             If mode = 2 Then
                 clsWriteDE.Obs(text, mydataset25, mydataset26)

@@ -75,7 +75,7 @@ Public Class frmVideoPlayback
             Dim file As String = MediaFile()
             Me.Text = IO.Path.GetFileName(file)
             If mode = 1 Then
-                Using img As Image = Image.FromFile(file)
+                Using img As Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(file)))
                     PictureBox1.Image = New Bitmap(img)
                 End Using
             Else
