@@ -143,4 +143,56 @@ Public Class SectionJobsTests
             End Sub)
     End Sub
 
+    Private Shared Function VisibleColumns(ByVal grid As UltraGrid) As String()
+        Return grid.DisplayLayout.Bands(0).Columns.Cast(Of UltraGridColumn)().Where(Function(c) Not c.Hidden).Select(Function(c) c.Key).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub NorsokLayoutsAndListsOnTwoSections()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Norsok", "Norsok")
+                Assert.Equal({"S_Sectionname", "S_StartStreet", "S_Catchment", "S_StartNode", "S_EndNode", "S_PipeMaterial"}, VisibleColumns(f.UltraGridSectionDetails))
+                Assert.Equal(f.langSettings.S_StartNode.Caption, f.UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartNode").Header.Caption)
+                Assert.False(f.UltraGrid2.Visible)
+                Assert.False(f.UltraGrid7.Visible)
+                Assert.Contains("S_PipeDia", VisibleColumns(f.UltraGrid5))
+                Click(f.Button29)
+                For i As Integer = 0 To 1
+                    f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(i)
+                    TapHeader(f.UltraGridSectionDetails, "S_PipeMaterial")
+                    PickFromList(f.UltraGridSectionDetails, If(i = 0, "PVC", "BET"))
+                Next
+                Assert.Equal({"PVC", "BET"}, Rows(f, "SELECT S_PipeMaterial FROM S_T ORDER BY S_Counter").Select(Function(r) r(0).ToString()).ToArray())
+                Assert.Equal("Betong", f.UltraGridSectionDetails.Rows(0).Cells("S_PipeMaterial").Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DandasLayoutsPickListsAndReportNumberOnTwoSections()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Dandas", "Dandas")
+                Assert.Equal({"S_EndNode", "S_EndNodeType", "S_StartNode", "S_StartNodeType"}, VisibleColumns(f.UltraGridSectionDetails))
+                Assert.Equal({"SI_RapportNumber", "SI_MediaNumber1", "SI_Memo"}, VisibleColumns(f.UltraGrid2))
+                Assert.Equal("Rapport nr.", f.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_RapportNumber").Header.Caption)
+                Click(f.Button29)
+                For i As Integer = 0 To 1
+                    f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(i)
+                    TapHeader(f.UltraGridSectionDetails, "S_StartNode")
+                    KeyboardEnter("A" & i)
+                    TapHeader(f.UltraGridSectionDetails, "S_EndNode")
+                    KeyboardEnter("B" & i)
+                    TapHeader(f.UltraGrid7, "SI_InspectionDir")          ' the standard's pick list (frmObsList)
+                    Dim list As frmObsList = OpenForm(Of frmObsList)()
+                    Dim choice As UltraGridRow = list.UltraGrid1.Rows.Cast(Of UltraGridRow)().Single(Function(r) r.Cells("Value").Text = If(i = 0, "Medstrøms", "Modstrøms"))
+                    list.UltraGrid1.PerformCellClick(choice.Cells("Value"))
+                    TapHeader(f.UltraGrid2, "SI_RapportNumber")          ' nodes in the direction of travel and the time
+                Next
+                Dim si = Rows(f, "SELECT SI_InspectionDir, SI_RapportNumber FROM S_T INNER JOIN SI_T ON S_ID=SI_Section_ID ORDER BY S_Counter")
+                Assert.Equal("J", si(0)("SI_InspectionDir"))
+                Assert.Equal("N", si(1)("SI_InspectionDir"))
+                Assert.Matches("^A0 - B0 - \d{4}$", si(0)("SI_RapportNumber").ToString())
+                Assert.Matches("^B1 - A1 - \d{4}$", si(1)("SI_RapportNumber").ToString())
+            End Sub)
+    End Sub
+
 End Class
