@@ -139,6 +139,9 @@ Public Class PanelJobsTests
         Sta(Sub()
                 Dim f As Form1 = Opened("Jp1")
                 f.Standard = "JP"
+                f.clsWriteDE = New clsDE(f.langSettings, f, 3)      ' as Form1_Load makes it for DE=CS4
+                f.configfile = Path.Combine(NewFolder(), "SelviNix.ini")
+                File.WriteAllText(f.configfile, "[General]" & vbLf & "OSDY = 7" & vbLf)
                 f.UltraTabControl1.Tabs("Video").Selected = True
                 Click(f.Button62)
                 Assert.True(f.TabControl1.Visible)
@@ -148,7 +151,7 @@ Public Class PanelJobsTests
                 Assert.Equal("Crack Root", f.Label3.Text)
                 Click(f.Button67)
 
-                Assert.Equal("Crack Root", f.m_WinCanCOMM.GetOSDText(5))
+                Assert.Equal("Crack Root", f.m_WinCanCOMM.GetOSDText(7))     ' first line from ini OSDY
                 Dim so As DataRow = Query(f, "SELECT SO_OpCode, SO_Text, SO_Other1 FROM SO_T WHERE SO_OpCode LIKE 'FREET%'").Rows(0)
                 Assert.Equal("FREET", so("SO_OpCode"))
                 Assert.Equal("Crack Root", so("SO_Text"))
