@@ -61,6 +61,30 @@ Public Class VideoJobsTests
         Return seen
     End Function
 
+    ''' <summary>Runs click, choosing file in the open-file dialog it shows (its file name box and Open button).</summary>
+    Private Shared Sub ChooseFile(ByVal file As String, ByVal click As Action)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                   If frm.Modal Then
+                                       t.Stop()
+                                       Dim all As New List(Of Control)
+                                       Dim walk As Action(Of Control) = Nothing
+                                       walk = Sub(c)
+                                                  all.Add(c)
+                                                  For Each k As Control In c.Controls : walk(k) : Next
+                                              End Sub
+                                       walk(frm)
+                                       all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                       all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        click()
+        t.Stop()
+    End Sub
+
     <Fact>
     Public Sub LiveVideoRunsOnTheVideoTabAndFullSize()
         Sta(Sub()
@@ -167,6 +191,21 @@ Public Class VideoJobsTests
                 shown = Application.OpenForms.OfType(Of frmVideoPlayback)().Single()
                 Assert.Equal(obs.Cells("SO_ClipFileName1").Text, shown.Text)
                 shown.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOnAnEmptyPhotoCellLinksAChosenFile()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Link")
+                Dim chosen As String = Path.Combine(NewFolder(), "manhole.jpg")
+                f.Grabber.GrabPicture(chosen, TORLATIX.Tech.Multimedia.enmPictureTypes.Jpeg)
+                Dim obs = f.UltraGridSec.Rows(0).ChildBands(0).Rows(0)
+                ChooseFile(chosen, Sub() f.UltraGridSec.PerformCellDoubleClick(obs.Cells("SO_PhotoFlag1")))
+                Assert.True(File.Exists(Path.Combine(Local(f.currentprojectfotos), "manhole.jpg")))
+                Dim so = Query(f, "SELECT SO_PhotoFlag1, SO_PhotoFileName1 FROM SO_T")
+                Assert.Equal("-1", so.Rows(0)(0).ToString)
+                Assert.Equal("manhole.jpg", so.Rows(0)(1))
             End Sub)
     End Sub
 
