@@ -218,4 +218,43 @@ Public Class ReportJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ButtonLaserScansAndShowsTheDiameter()
+        Dim config As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            ' the simulated camera and its spot search as chosen once in the dialog's camera setup; the stand-in frames show a 350 mm pipe
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", NewFolder())
+            Environment.SetEnvironmentVariable("SELVINIX_PIPE_RADIUS_MM", "175")
+            Dim laser As New TORLATIX.Core.clsConfiguration("LaserScan")
+            laser.Set("ParallelLaser", "Camera", "SelviNix Simulated Camera")
+            laser.Set("ParallelLaser", "Contrast", 25)
+            laser.Set("ParallelLaser", "Threshold", 200)
+            laser.Set("ParallelLaser", "Median", 0)
+            laser.Set("ParallelLaser", "MinSpotSize", 4)
+            Sta(Sub()
+                    Dim f As Form1 = TwoSections("Laser")
+                    Dim started As Boolean = False
+                    Dim begun As DateTime = DateTime.Now
+                    Dim shown As List(Of String) = Answering(Sub() Click(f.ButtonLaser), Sub(dlg)
+                                                                                             If dlg.GetType().Name <> "dlgLaserScan" Then Return
+                                                                                             Dim start As Button = CType(dlg.Controls.Find("btnStart", True)(0), Button)
+                                                                                             Dim ok As Button = CType(dlg.Controls.Find("btnOK", True)(0), Button)
+                                                                                             If Not started Then
+                                                                                                 started = True
+                                                                                                 start.PerformClick()
+                                                                                             ElseIf ok.Enabled Or (DateTime.Now - begun).TotalSeconds > 30 Then
+                                                                                                 ok.PerformClick()
+                                                                                                 dlg.Close()
+                                                                                             End If
+                                                                                         End Sub)
+                    Dim diameter As Double = Double.Parse(shown.Single().Replace("Diameter: ", "").Replace(" [mm]", ""))
+                    Assert.InRange(diameter, 348, 352)
+                    Assert.Equal("Ø = " & diameter.ToString & " [mm]", f.LabelObsText.Text)
+                End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", config)
+            Environment.SetEnvironmentVariable("SELVINIX_PIPE_RADIUS_MM", Nothing)
+        End Try
+    End Sub
+
 End Class
