@@ -332,11 +332,12 @@ Partial Public Class Form1
 
             demoString = "WINCAN"
 
-            If Thread.CurrentThread.CurrentCulture.Name.Substring(0, 2).ToUpper = "DE" Then
+            ' The culture's language (Mono without LANG runs the invariant culture, whose name is empty).
+            If Thread.CurrentThread.CurrentCulture.TwoLetterISOLanguageName.ToUpper = "DE" Then
                 demoString = demoString & ";GERMANY"
-            ElseIf Thread.CurrentThread.CurrentCulture.Name.Substring(0, 2).ToUpper = "IT" Then
+            ElseIf Thread.CurrentThread.CurrentCulture.TwoLetterISOLanguageName.ToUpper = "IT" Then
                 demoString = demoString & ";USA"
-            ElseIf Thread.CurrentThread.CurrentCulture.Name.Substring(0, 2).ToUpper = "NB" Then
+            ElseIf Thread.CurrentThread.CurrentCulture.TwoLetterISOLanguageName.ToUpper = "NB" Then
                 demoString = demoString & ";NORWAY"
             Else
                 demoString = demoString & ";USA"

@@ -257,4 +257,54 @@ Public Class ReportJobsTests
         End Try
     End Sub
 
+    ''' <summary>Measures 45° in the PhotoAssistant's dialog (pipe axis, then the deviating line) and closes it.</summary>
+    Private Sub Measure45(ByVal dlg As Form, ByVal title As List(Of String))
+        If dlg.GetType().Name <> "dlgMeasure" Then Return
+        title.Add(dlg.Text & " | " & dlg.Controls.Find("lblInfo", True)(0).Text)
+        Dim pic As Control = dlg.Controls.Find("picPhoto", True)(0)
+        Dim cx As Integer = pic.ClientSize.Width \ 2, cy As Integer = pic.ClientSize.Height \ 2
+        For Each p As Point In {New Point(cx - 50, cy), New Point(cx + 50, cy), New Point(cx, cy), New Point(cx + 50, cy - 50)}
+            GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pic, New Object() {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+        Next
+        dlg.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Button39OpensThePhotoAssistantOnAGrabbedPicture()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Photo1")
+                Execute(f, "UPDATE S_T SET S_PipeDia = ? WHERE S_Counter = '1'", "300")
+                Click(f.Button22)
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                Dim opened As New List(Of String)
+                Dim shown As List(Of String) = Answering(Sub() Click(f.Button39), Sub(dlg) Measure45(dlg, opened))
+                Assert.Empty(shown)
+                Assert.StartsWith("PhotoAssistant - PA_TEMP.jpg | Ø 300 mm", opened.Single())
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PhotoAssistantPutsTheBendAngleIntoTheParameterGrid()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Photo2")
+                Execute(f, "UPDATE S_T SET S_PipeDia = ? WHERE S_Counter = '1'", "300")
+                Click(f.Button22)
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                ' the bend angle row of the observation being entered, as fillParameterGrid leaves it
+                Dim rows As New DataTable
+                For Each c As String In {"ID", "Caption", "Value", "Man", "TF", "Value_Key", "Unit"}
+                    rows.Columns.Add(c)
+                Next
+                rows.Rows.Add("COL_ID_BENDANGLE", "Bend angle", Nothing, "1", "64", Nothing, "°")
+                f.UltraGridObs.DataSource = rows
+                f.UltraGridObs.ActiveCell = f.UltraGridObs.Rows(0).Cells("Value")
+                GetType(Form1).GetField("Parameter", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, "BENDANGLE_DEG")
+                Dim opened As New List(Of String)
+                Answering(Sub() f.startPA("BENDANGLE_DEG"), Sub(dlg) Measure45(dlg, opened))
+                Assert.Contains("BENDANGLE_DEG", opened.Single())
+                Assert.Equal("45", f.UltraGridObs.Rows(0).Cells("Value").Value.ToString)
+                Assert.Equal("45", f.UltraGridObs.Rows(0).Cells("Value_Key").Value.ToString)
+            End Sub)
+    End Sub
+
 End Class
