@@ -235,6 +235,26 @@ Public Class VideoJobsTests
     End Sub
 
     <Fact>
+    Public Sub ASavedObservationsTextComesOnTheOsd()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Saved")
+                f.TouchKeyboard = "1"
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                Click(f.ButtonAddObs)
+                For Each code As String In {"Structural defects", "Crack circumferential"}
+                    f.UltraGridCV.PerformCellClick(f.UltraGridCV.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells("Value").Text = code).Cells("Value"))
+                Next
+                Click(f.Button9)
+                f.UltraGridObs.PerformCellClick(f.UltraGridObs.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells("ID").Text = "COL_ID_CLK2").Cells("Caption"))
+                Click(f.Button12)
+                f.UltraTextEditor2.Value = "1.5"
+                Click(f.Button5)
+                Assert.Equal("Crack circumferential 3 -", f.m_WinCanCOMM.GetOSDText(5))
+                Assert.Equal("6 o'clock", f.m_WinCanCOMM.GetOSDText(6))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FirstLineMaskIsSavedAndWrittenWhileTheMasksShow()
         Sta(Sub()
                 Dim f As Form1 = OpenProject("First")
