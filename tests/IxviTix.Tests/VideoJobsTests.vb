@@ -190,6 +190,7 @@ Public Class VideoJobsTests
                 Application.DoEvents()
                 shown = Application.OpenForms.OfType(Of frmVideoPlayback)().Single()
                 Assert.Equal(obs.Cells("SO_ClipFileName1").Text, shown.Text)
+                Assert.NotNull(shown.PictureBox1.Image)
                 shown.Close()
             End Sub)
     End Sub
