@@ -143,6 +143,51 @@ Public Class SectionJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub EditPendingAtExitEditModeIsSavedBeforeItIsAccepted()
+        Sta(Sub()
+                ' The grid leaves the edited row in a pending edit; AfterExitEditMode's AcceptChanges
+                ' ends it, RowChanged (row_changed) writes it through the command builder, then it is accepted.
+                Dim f As Form1 = OpenProject("Pending", "", "0")
+                Dim row As DataRow = CType(f.UltraGrid4.Rows(0).ListObject, DataRow)
+                row.BeginEdit()
+                row("SI_Operator") = "Pending"
+                GetType(Form1).GetMethod("UltraGrid4_AfterExitEditMode", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f.UltraGrid4, EventArgs.Empty})
+                Assert.Equal(DataRowState.Unchanged, row.RowState)
+                Assert.Equal("Pending", Query(f, "SELECT SI_Operator FROM SI_T").Rows(0)(0))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NumericColumnsDiscardOtherKeys()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Numeric", "", "0")
+                f.UltraGrid8.ActiveCell = f.UltraGrid8.Rows(0).Cells("S_PipeDia")
+                Dim onKeyDown = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dim letter As New KeyEventArgs(Keys.A)
+                Dim digit As New KeyEventArgs(Keys.D4)
+                onKeyDown.Invoke(f.UltraGrid8, New Object() {letter})
+                onKeyDown.Invoke(f.UltraGrid8, New Object() {digit})
+                Assert.True(letter.SuppressKeyPress)
+                Assert.False(digit.SuppressKeyPress)
+                f.UltraGrid8.ActiveCell = f.UltraGrid8.Rows(0).Cells("S_PipeShape")
+                Dim text As New KeyEventArgs(Keys.A)
+                onKeyDown.Invoke(f.UltraGrid8, New Object() {text})
+                Assert.False(text.SuppressKeyPress)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FlowTogglesOnATapUnderFinnishStandard()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Flow", "FIN")
+                Dim flow As UltraGridCell = f.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow")   ' the arrow picture
+                f.UltraGridSectionDetails.PerformCellClick(flow)
+                Assert.Equal("0", Query(f, "SELECT S_SectionFlow FROM S_T").Rows(0)(0).ToString())
+
+            End Sub)
+    End Sub
+
     Private Shared Function VisibleColumns(ByVal grid As UltraGrid) As String()
         Return grid.DisplayLayout.Bands(0).Columns.Cast(Of UltraGridColumn)().Where(Function(c) Not c.Hidden).Select(Function(c) c.Key).ToArray()
     End Function
