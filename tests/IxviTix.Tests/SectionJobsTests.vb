@@ -73,6 +73,23 @@ Public Class SectionJobsTests
     End Sub
 
     <Fact>
+    Public Sub ReloadKeepsTheActiveSection()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("Reload")
+                Click(f.Button29)
+                Click(f.Button29)
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(1)
+                Dim id As String = f.UltraGridSec.ActiveRow.Cells("S_ID").Text
+                f.UltraGridSectionDetails.Rows(0).Cells("S_City").Value = "Second"
+                Click(f.Button22)
+                Assert.Equal(1, f.UltraGridSec.ActiveRow.Index)
+                Assert.Equal(id, f.UltraGridSec.ActiveRow.Cells("S_ID").Text)
+                Assert.Equal(id, f.cS.sectionID)
+                Assert.Equal("Second", f.UltraGridSectionDetails.Rows(0).Cells("S_City").Text)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DeleteSectionAfterTheQuestion()
         Sta(Sub()
                 Dim f As Form1 = OpenProject("DelSec")
