@@ -249,6 +249,11 @@ Public Class SectionJobsTests
                     list.UltraGrid1.PerformCellClick(choice.Cells("Value"))
                     TapHeader(f.UltraGrid2, "SI_RapportNumber")          ' nodes in the direction of travel and the time
                 Next
+                TapHeader(f.UltraGrid4, "SI_Material")                   ' the pipe material of the inspection goes to the section too
+                Dim materials As frmObsList = OpenForm(Of frmObsList)()
+                materials.UltraGrid1.PerformCellClick(materials.UltraGrid1.Rows.Cast(Of UltraGridRow)().Single(Function(r) r.Cells("Value").Text = "Beton").Cells("Value"))
+                Assert.Equal("W2", Rows(f, "SELECT SI_Material FROM SI_T WHERE SI_ID='" & f.cS.sectionInspectionID & "'")(0)(0))
+                Assert.Equal("W2", Rows(f, "SELECT S_PipeMaterial FROM S_T WHERE S_ID='" & f.cS.sectionID & "'")(0)(0))
                 Dim si = Rows(f, "SELECT SI_InspectionDir, SI_RapportNumber FROM S_T INNER JOIN SI_T ON S_ID=SI_Section_ID ORDER BY S_Counter")
                 Assert.Equal("J", si(0)("SI_InspectionDir"))
                 Assert.Equal("N", si(1)("SI_InspectionDir"))
