@@ -181,6 +181,11 @@ Public Class ReportJobsTests
                 Click(f.Button43)
                 Assert.True(f.ComboBox1.Visible)
                 Assert.Contains(Environment.GetLogicalDrives()(0), f.ComboBox1.Items.Cast(Of String)())
+                ' Button45 cancels a chosen drive; Button43 lists the drives again
+                f.ComboBox1.SelectedIndex = 0
+                Click(f.Button45)
+                Assert.False(f.ComboBox1.Visible Or f.Button44.Visible)
+                Click(f.Button43)
                 ' the stick the user picks (under Mono a drive is any folder; its free space is the file system's)
                 Dim drive As String = NewFolder() & "/"
                 f.ComboBox1.Items.Add(drive)
