@@ -312,4 +312,17 @@ Public Class ReportJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub DechStandardDrawsItsOwnGraphAndPhotoPages()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Report4")
+                f.Standard = "DECH"
+                f.RadioButton1.PerformClick()
+                Answering(Sub() Click(f.Button23))
+                Dim drawn As Integer() = Images(Report(f))
+                Assert.Equal(5, drawn.Length)
+                Assert.True(drawn(4) >= 3)
+            End Sub)
+    End Sub
+
 End Class
