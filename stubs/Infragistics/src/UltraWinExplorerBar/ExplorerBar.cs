@@ -162,6 +162,7 @@ namespace Infragistics.Win.UltraWinExplorerBar
     {
         private readonly Panel content = new Panel { Dock = DockStyle.Fill };
         private bool arranging;
+        private bool created;
 
         public UltraExplorerBar()
         {
@@ -226,7 +227,19 @@ namespace Infragistics.Win.UltraWinExplorerBar
             Arrange();
         }
 
-        /// <summary>Headers at the bottom, the expanded group's container in the remaining space.</summary>
+        /// <summary>The window is made (the form's font scaling is done): the containers fill the bar from now on.</summary>
+        protected override void OnCreateControl()
+        {
+            created = true;
+            Arrange();
+            base.OnCreateControl();
+        }
+
+        /// <summary>
+        /// Headers at the bottom, the expanded group's container in the remaining space. Until the
+        /// bar's window is made a container keeps its designer size, so its anchored children keep
+        /// their distances to its edges (Mono takes them from the sizes of the moment).
+        /// </summary>
         internal void Arrange()
         {
             if (arranging)
@@ -249,7 +262,8 @@ namespace Infragistics.Win.UltraWinExplorerBar
                         continue;
                     if (c.Parent != content)
                         content.Controls.Add(c);
-                    c.Dock = DockStyle.Fill;
+                    if (created)
+                        c.Dock = DockStyle.Fill;
                     c.Visible = g.Expanded;
                 }
                 content.BringToFront();

@@ -21,6 +21,8 @@ namespace Infragistics.Win.UltraWinGrid
         private UltraGridCell editingCell;
         private UltraGridCell droppedDownCell;
         private ComboBox listEditor;
+        private DateTimePicker dateEditor;
+        private CalendarDropDown calendar;
         private bool syncing;
         private bool refreshPosted;
         private bool viewDirty = true;
@@ -122,6 +124,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (ListEditing)
                     return listEditor.Text;
+                if (DateEditing)
+                    return dateEditor.Text;
                 if (view.IsCurrentCellInEditMode && view.EditingControl != null)
                     return view.EditingControl.Text;
                 return editingCell?.DisplayText(editingCell.Value) ?? string.Empty;
@@ -138,6 +142,8 @@ namespace Infragistics.Win.UltraWinGrid
             ShowCurrent();
             if (activeCell.Column.ValueList != null)
                 ShowListEditor(activeCell);
+            else if (IsDate(activeCell))
+                ShowDateEditor(activeCell);
             else if (view.IsHandleCreated && view.CurrentCell != null && !view.IsCurrentCellInEditMode)
                 view.BeginEdit(true);
             AfterEnterEditMode?.Invoke(this, EventArgs.Empty);
@@ -161,6 +167,19 @@ namespace Infragistics.Win.UltraWinGrid
                 }
                 syncing = true;
                 try { listEditor.Visible = false; }
+                finally { syncing = false; }
+            }
+            else if (DateEditing)
+            {
+                // the day as the editor shows it (text for a text column); an unchanged day writes nothing
+                DateTime day = dateEditor.Value.Date;
+                if (!cancel && !(TryDate(cell.Value, out DateTime before) && before.Date == day))
+                {
+                    newValue = cell.Row.DataRow.Table.Columns[cell.Column.Key]?.DataType == typeof(string) ? (object)dateEditor.Text : day;
+                    haveValue = true;
+                }
+                syncing = true;
+                try { calendar.Visible = false; dateEditor.Visible = false; }
                 finally { syncing = false; }
             }
             else if (view.IsCurrentCellInEditMode)
@@ -206,6 +225,81 @@ namespace Infragistics.Win.UltraWinGrid
         private bool ListEditing
         {
             get { return listEditor != null && listEditor.Visible; }
+        }
+
+        private bool DateEditing
+        {
+            get { return dateEditor != null && dateEditor.Visible; }
+        }
+
+        private static bool IsDate(UltraGridCell cell)
+        {
+            return (cell.Style != ColumnStyle.Default ? cell.Style : cell.Column.Style) == ColumnStyle.Date;
+        }
+
+        private static bool TryDate(object value, out DateTime day)
+        {
+            if (value is DateTime d)
+            {
+                day = d;
+                return true;
+            }
+            return DateTime.TryParse(Convert.ToString(value), out day);
+        }
+
+        /// <summary>Edits a date cell with a date editor laid over the cell; its drop-down is a month calendar.</summary>
+        private void ShowDateEditor(UltraGridCell cell)
+        {
+            int vi = shown.IndexOf(cell.Row);
+            int slot = cell.Row.Band.VisibleColumns.IndexOf(cell.Column);
+            if (!view.IsHandleCreated || viewDirty || vi < 0 || slot < 0 || slot >= view.Columns.Count)
+                return;
+            if (dateEditor == null)
+            {
+                dateEditor = new DateTimePicker { Format = DateTimePickerFormat.Short, Visible = false };
+                dateEditor.ValueChanged += (s, e) => { if (!syncing && editingCell != null) CellChange?.Invoke(this, new CellEventArgs(editingCell)); };
+                dateEditor.KeyDown += (s, e) => OnKeyDown(e);
+                dateEditor.KeyUp += (s, e) => OnKeyUp(e);
+                dateEditor.Leave += (s, e) => BeginInvoke((MethodInvoker)delegate { if (DateEditing && !dateEditor.Focused) ExitEditMode(false); });
+                view.Controls.Add(dateEditor);
+                calendar = new CalendarDropDown { Visible = false };
+                calendar.DatePicked += (s, e) =>
+                {
+                    dateEditor.Value = calendar.Value;
+                    calendar.Visible = false;
+                    droppedDownCell = null;
+                    dateEditor.Focus();
+                };
+            }
+            syncing = true;
+            try
+            {
+                dateEditor.Value = TryDate(cell.Value, out DateTime day) ? day : DateTime.Today;
+                dateEditor.Font = view.Font;
+                dateEditor.Bounds = view.GetCellDisplayRectangle(slot, vi, false);
+                dateEditor.Visible = true;
+                dateEditor.BringToFront();
+                dateEditor.Focus();
+            }
+            finally
+            {
+                syncing = false;
+            }
+        }
+
+        /// <summary>Opens the calendar below the date editor, on the form so that the grid's edges don't cut it.</summary>
+        private void ShowCalendar()
+        {
+            Control host = FindForm() ?? (Control)this;
+            if (calendar.Parent != host)
+                host.Controls.Add(calendar);
+            Point at = host.PointToClient(dateEditor.PointToScreen(new Point(0, dateEditor.Height)));
+            if (at.Y + calendar.Height > host.ClientSize.Height)
+                at.Y -= dateEditor.Height + calendar.Height;
+            calendar.Location = new Point(Math.Max(0, Math.Min(at.X, host.ClientSize.Width - calendar.Width)), Math.Max(0, at.Y));
+            calendar.Value = dateEditor.Value;
+            calendar.Visible = true;
+            calendar.BringToFront();
         }
 
         /// <summary>Edits a value-list cell with a drop-down list laid over the cell.</summary>
@@ -265,13 +359,15 @@ namespace Infragistics.Win.UltraWinGrid
         internal void OnCellUpdated(UltraGridCell cell)
         {
             // A value set in code while the cell is edited shows in its editor too.
-            if (IsEditing(cell) && (ListEditing || (view.IsCurrentCellInEditMode && view.EditingControl != null)))
+            if (IsEditing(cell) && (ListEditing || DateEditing || (view.IsCurrentCellInEditMode && view.EditingControl != null)))
             {
                 syncing = true;
                 try
                 {
                     if (ListEditing)
                         SelectListItem(Convert.ToString(cell.Value), cell.DisplayText(cell.Value));
+                    else if (DateEditing)
+                        dateEditor.Value = TryDate(cell.Value, out DateTime day) ? day : DateTime.Today;
                     else
                         view.EditingControl.Text = cell.DisplayText(cell.Value);
                 }
@@ -299,10 +395,12 @@ namespace Infragistics.Win.UltraWinGrid
                     droppedDownCell = null;
                     if (ListEditing)
                         listEditor.DroppedDown = false;
+                    if (DateEditing)
+                        calendar.Visible = false;
                 }
                 return;
             }
-            if (cell.Column.ValueList == null)
+            if (cell.Column.ValueList == null && !IsDate(cell))
                 return;
             if (!Equals(activeCell, cell))
                 ActiveCell = cell;
@@ -310,6 +408,8 @@ namespace Infragistics.Win.UltraWinGrid
             droppedDownCell = cell;
             if (ListEditing)
                 listEditor.DroppedDown = true;
+            if (DateEditing)
+                ShowCalendar();
         }
 
         #endregion
@@ -369,12 +469,21 @@ namespace Infragistics.Win.UltraWinGrid
                 case UltraGridAction.NextRow:
                 case UltraGridAction.PrevRow:
                     {
-                        UltraGridRow from = activeRow;
-                        UltraGridRow r = from == null ? (Rows.Count > 0 ? Rows[0] : null)
-                            : from.GetSibling(action == UltraGridAction.NextRow ? SiblingRow.Next : SiblingRow.Previous);
-                        if (r == null)
+                        // the next/previous visible row in display order, across bands
+                        List<object> items = new List<object>();
+                        CollectRows(Rows, items);
+                        items.RemoveAll(o => !(o is UltraGridRow));
+                        int i = 0;
+                        if (activeRow != null)
+                        {
+                            i = items.IndexOf(activeRow);
+                            if (i < 0)
+                                return false;
+                            i += action == UltraGridAction.NextRow ? 1 : -1;
+                        }
+                        if (i < 0 || i >= items.Count)
                             return false;
-                        ActiveRow = r;
+                        ActiveRow = (UltraGridRow)items[i];
                         return true;
                     }
                 case UltraGridAction.FirstRowInGrid:
@@ -688,6 +797,13 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (!ListEditing)
                     ShowListEditor(editingCell);
+            }
+            else if (editingCell != null && IsDate(editingCell))
+            {
+                if (!DateEditing)
+                    ShowDateEditor(editingCell);
+                if (DateEditing && droppedDownCell != null && !calendar.Visible)
+                    ShowCalendar();
             }
             else if (editingCell != null && !view.IsCurrentCellInEditMode && view.CurrentCell != null)
             {

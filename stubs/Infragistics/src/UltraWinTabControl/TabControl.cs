@@ -186,6 +186,7 @@ namespace Infragistics.Win.UltraWinTabControl
         private UltraTab lastSelected;
         private bool arranging;
         private bool initializing;
+        private bool created;
 
         public UltraTabControl()
         {
@@ -281,17 +282,37 @@ namespace Infragistics.Win.UltraWinTabControl
             lastSelected = SelectedTab;
         }
 
-        /// <summary>Moves a tab's page control into its WinForms page.</summary>
+        /// <summary>The window is made (the form's font scaling is done): the page controls fill their pages from now on.</summary>
+        protected override void OnCreateControl()
+        {
+            created = true;
+            foreach (UltraTab t in Tabs)
+                Arrange(t);
+            base.OnCreateControl();
+        }
+
+        /// <summary>
+        /// Moves a tab's page control into its WinForms page. Until this control's window is made the
+        /// page control keeps its designer size, so its anchored children keep their distances to its
+        /// edges (Mono takes them from the sizes of the moment, also when the form scales its fonts).
+        /// </summary>
         internal void Arrange(UltraTab tab)
         {
             UltraTabPageControl pc = tab.TabPage;
-            if (pc == null || pc.Parent == tab.Page)
+            if (pc == null)
                 return;
+            if (pc.Parent != tab.Page)
+            {
+                pc.Location = Point.Empty;
+                tab.Page.Controls.Add(pc);
+                if (Appearance.ShownImage != null && tab.Appearance.ShownImage == null)
+                    SetImage(tab, Appearance.ShownImage);
+            }
+            if (!created || pc.Dock == DockStyle.Fill)
+                return;
+            if (tab.Page.Parent == null)
+                tab.Page.Size = strip.DisplayRectangle.Size;
             pc.Dock = DockStyle.Fill;
-            pc.Location = Point.Empty;
-            tab.Page.Controls.Add(pc);
-            if (Appearance.ShownImage != null && tab.Appearance.ShownImage == null)
-                SetImage(tab, Appearance.ShownImage);
         }
 
         internal void SetImage(UltraTab tab, Image image)
