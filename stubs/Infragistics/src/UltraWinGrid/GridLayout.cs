@@ -216,6 +216,14 @@ namespace Infragistics.Win.UltraWinGrid
         {
             Layout?.Grid.InvalidateView();
         }
+
+        internal void TakeSettings(UltraGridBand from)
+        {
+            Hidden = from.Hidden;
+            CardView = from.CardView;
+            colHeaderLines = from.colHeaderLines;
+            colHeadersVisible = from.colHeadersVisible;
+        }
     }
 
     public class ColumnsCollection : IEnumerable<UltraGridColumn>
@@ -258,7 +266,7 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridBand Band { get { return Column.Band; } }
         public Appearance Appearance { get; set; } = new Appearance();
 
-        private string caption;
+        internal string caption;
         public string Caption
         {
             get { return caption ?? Column.Key; }
@@ -323,6 +331,23 @@ namespace Infragistics.Win.UltraWinGrid
         {
             get { return valueList; }
             set { valueList = value; Band.Changed(); }
+        }
+
+        internal void TakeSettings(UltraGridColumn from)
+        {
+            hidden = from.hidden;
+            width = from.width;
+            style = from.style;
+            valueList = from.valueList;
+            sortIndicator = from.sortIndicator;
+            Header.caption = from.Header.caption;
+            Header.Appearance = from.Header.Appearance;
+            CellAppearance = from.CellAppearance;
+            CellButtonAppearance = from.CellButtonAppearance;
+            ButtonDisplayStyle = from.ButtonDisplayStyle;
+            CellMultiLine = from.CellMultiLine;
+            Format = from.Format;
+            MaxLength = from.MaxLength;
         }
     }
 }

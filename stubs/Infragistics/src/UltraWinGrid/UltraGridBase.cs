@@ -67,6 +67,8 @@ namespace Infragistics.Win.UltraWinGrid
             this.dataSource = dataSource;
             this.dataMember = dataMember;
             Unwatch();
+            List<UltraGridBand> bandsBefore = new List<UltraGridBand>(DisplayLayout.Bands);
+            List<UltraGridColumn[]> columnsBefore = bandsBefore.ConvertAll(b => new List<UltraGridColumn>(b.Columns).ToArray());
             DisplayLayout.Bands.Clear();
             topView = ResolveView(dataSource, dataMember);
             UltraGridBand top = null;
@@ -75,12 +77,40 @@ namespace Infragistics.Win.UltraWinGrid
                 top = DisplayLayout.TakeBand(0, topView.Table.TableName, null);
                 MakeBand(top, topView.Table, null);
             }
+            KeepLayout(bandsBefore, columnsBefore);
             rows = new RowsCollection(this, top, null, () => RowsOf(topView));
             DataVersion++;
             OnDataBound();
             if (top != null)
                 OnInitializeLayout(new InitializeLayoutEventArgs(DisplayLayout));
             InvalidateView();
+        }
+
+        /// <summary>
+        /// A new source of the same structure (band by band the same column keys) keeps the layout:
+        /// the bands and columns take the settings of those before; another structure starts afresh.
+        /// </summary>
+        private void KeepLayout(List<UltraGridBand> bands, List<UltraGridColumn[]> columns)
+        {
+            if (bands.Count == 0 || bands.Count != DisplayLayout.Bands.Count)
+                return;
+            for (int i = 0; i < bands.Count; i++)
+            {
+                ColumnsCollection now = DisplayLayout.Bands[i].Columns;
+                if (now.Count != columns[i].Length)
+                    return;
+                for (int j = 0; j < now.Count; j++)
+                    if (!string.Equals(now[j].Key, columns[i][j].Key, StringComparison.OrdinalIgnoreCase))
+                        return;
+            }
+            for (int i = 0; i < bands.Count; i++)
+            {
+                UltraGridBand band = DisplayLayout.Bands[i];
+                if (band != bands[i])
+                    band.TakeSettings(bands[i]);
+                for (int j = 0; j < band.Columns.Count; j++)
+                    band.Columns[j].TakeSettings(columns[i][j]);
+            }
         }
 
         /// <summary>Whether the bound tables still have the columns and relations the bands were made from.</summary>
