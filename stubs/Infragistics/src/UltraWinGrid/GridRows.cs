@@ -335,7 +335,18 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool IsActiveCell { get { return Grid != null && Grid.ActiveCell == this; } }
         public bool IsInEditMode { get { return Grid != null && Grid.IsEditing(this); } }
-        public bool Activated { get { return IsActiveCell; } set { if (value) Activate(); } }
+        /// <summary>Whether this is the active cell; false makes the grid have no active cell (its row stays active).</summary>
+        public bool Activated
+        {
+            get { return IsActiveCell; }
+            set
+            {
+                if (value)
+                    Activate();
+                else if (IsActiveCell)
+                    Grid.ActiveCell = null;
+            }
+        }
 
         /// <summary>Makes this the grid's active cell (and its row the active row).</summary>
         public bool Activate()

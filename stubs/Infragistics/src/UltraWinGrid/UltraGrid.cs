@@ -648,7 +648,12 @@ namespace Infragistics.Win.UltraWinGrid
             view.RowHeadersVisible = DisplayLayout.Override.RowSelectors != DefaultableBoolean.False || DisplayLayout.Bands.Count > 1;
             Color activeBack = DisplayLayout.Override.ActiveRowAppearance.BackColor;
             if (!activeBack.IsEmpty)
+            {
+                // the active row's colours; its text keeps the cells' colour unless the appearance sets one
+                Color activeFore = DisplayLayout.Override.ActiveRowAppearance.ForeColor;
                 view.DefaultCellStyle.SelectionBackColor = activeBack;
+                view.DefaultCellStyle.SelectionForeColor = activeFore.IsEmpty ? view.DefaultCellStyle.ForeColor : activeFore;
+            }
             CellClickAction click = top.Override.CellClickAction != CellClickAction.Default ? top.Override.CellClickAction : DisplayLayout.Override.CellClickAction;
             view.SelectionMode = click == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect : DataGridViewSelectionMode.CellSelect;
             view.EditMode = ClickEdits ? DataGridViewEditMode.EditOnKeystrokeOrF2 : DataGridViewEditMode.EditProgrammatically;
