@@ -183,8 +183,12 @@ Partial Public Class Form1
                 If Not cS.SectionInspectionObservationID.Equals(UltraGridSec.ActiveRow.Cells("SO_ID").Text) Then
                     cS.SectionInspectionObservationID = UltraGridSec.ActiveRow.Cells("SO_ID").Text
                     cS.sectionInspectionID = UltraGridSec.ActiveRow.ParentRow.Cells("SI_ID").Text
-                    cS.sectionID = UltraGridSec.ActiveRow.ParentRow.Cells("S_ID").Text
-
+                    ' An observation of another section brings that section's data into the
+                    ' detail grids, as selecting the section row does.
+                    If Not cS.sectionID.Equals(UltraGridSec.ActiveRow.ParentRow.Cells("S_ID").Text) Then
+                        cS.sectionID = UltraGridSec.ActiveRow.ParentRow.Cells("S_ID").Text
+                        getData(currentproject + "\DB\" + currentprojectDB)
+                    End If
                 End If
 
                 If Not IsDBNull(UltraGridSec.DisplayLayout.Rows(uR.ParentRow.Index).ChildBands(0).Rows(uR.Index).Cells("SO_ClipFlag1")) And UltraGridSec.DisplayLayout.Rows(uR.ParentRow.Index).ChildBands(0).Rows(uR.Index).Cells("SO_ClipFlag1").Value.ToString = "-1" Then

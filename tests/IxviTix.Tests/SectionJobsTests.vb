@@ -73,6 +73,45 @@ Public Class SectionJobsTests
     End Sub
 
     <Fact>
+    Public Sub UpAndDownWalkSectionsAndObservations()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("UpDown")
+                Click(f.Button29)
+                Dim s = Rows(f, "SELECT S_ID, SI_ID, SO_ID FROM (S_T INNER JOIN SI_T ON S_ID=SI_Section_ID) INNER JOIN SO_T ON SI_ID=SO_Inspecs_ID ORDER BY S_Counter")
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                f.UltraGridSectionDetails.Rows(0).Cells("S_City").Value = "First"
+
+                Click(f.ButtonDown) ' into the observation of the first section
+                Assert.True(f.UltraGridSec.ActiveRow.HasParent())
+                Assert.Equal(s(0)("SO_ID").ToString(), f.cS.SectionInspectionObservationID)
+                Click(f.ButtonDown) ' on to the second section, whose data the detail grids now show
+                Assert.Equal(1, f.UltraGridSec.ActiveRow.Index)
+                Assert.False(f.UltraGridSec.ActiveRow.HasParent())
+                Assert.Equal(s(1)("S_ID").ToString(), f.cS.sectionID)
+                Assert.Equal(s(1)("SI_ID").ToString(), f.cS.sectionInspectionID)
+                Assert.Equal(s(1)("S_ID").ToString(), f.UltraGridSectionDetails.Rows(0).Cells("S_ID").Text)
+                Assert.True(f.UltraGridSec.ActiveRow.Expanded)
+                Click(f.ButtonDown) ' into the second section's observation, then no further
+                Click(f.ButtonDown)
+                Assert.Equal(s(1)("SO_ID").ToString(), f.cS.SectionInspectionObservationID)
+
+                Click(f.ButtonUp)
+                Click(f.ButtonUp) ' leaving the second section closes it
+                Assert.False(f.UltraGridSec.Rows(1).Expanded)
+                Assert.Equal(s(0)("SO_ID").ToString(), f.cS.SectionInspectionObservationID)
+                Click(f.ButtonUp)
+                Assert.Equal(s(0)("S_ID").ToString(), f.cS.sectionID)
+                Assert.Equal("First", f.UltraGridSectionDetails.Rows(0).Cells("S_City").Text)
+
+                ' reload keeps the active section
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(1)
+                Click(f.Button22)
+                Assert.Equal(1, f.UltraGridSec.ActiveRow.Index)
+                Assert.Equal(s(1)("S_ID").ToString(), f.UltraGridSec.ActiveRow.Cells("S_ID").Text)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ReloadKeepsTheActiveSection()
         Sta(Sub()
                 Dim f As Form1 = OpenProject("Reload")
@@ -195,12 +234,14 @@ Public Class SectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub FlowTogglesOnATapUnderFinnishStandard()
+    Public Sub FlowTogglesOnEachTapUnderFinnishStandard()
         Sta(Sub()
                 Dim f As Form1 = OpenProject("Flow", "FIN")
                 Dim flow As UltraGridCell = f.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow")   ' the arrow picture
                 f.UltraGridSectionDetails.PerformCellClick(flow)
                 Assert.Equal("0", Query(f, "SELECT S_SectionFlow FROM S_T").Rows(0)(0).ToString())
+                f.UltraGridSectionDetails.PerformCellClick(flow)
+                Assert.Equal("1", Query(f, "SELECT S_SectionFlow FROM S_T").Rows(0)(0).ToString())
 
             End Sub)
     End Sub
