@@ -302,4 +302,16 @@ Public Class ObservationJobsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub WaterLevelSavesItsPercentageInTheText()
+        Sta(Sub()
+                Dim f As Form1 = OpenSection("Obs12")
+                AddObs(f, "Miscellaneous", "Water level")
+                Pad("25")
+                f.UltraTextEditor2.Value = "3"
+                Click(f.Button5)
+                Assert.Equal("Water level 25 %", Observations(f).Single()("SO_Text"))
+            End Sub)
+    End Sub
+
 End Class

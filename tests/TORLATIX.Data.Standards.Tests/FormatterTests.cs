@@ -41,7 +41,7 @@ namespace TORLATIX.Data.Standards.Tests
             ParamFormatter f = new ParamFormatter(wl.ObsText, cat);
 
             Assert.Equal("", f.FormatClock(wl.Params()[0], 3, null, null));
-            Assert.Equal("Water level {Q1}", f.FormattedText);
+            Assert.Equal("Water level @NUM", f.FormattedText);
         }
 
         [Fact]
