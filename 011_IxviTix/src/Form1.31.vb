@@ -642,4 +642,24 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    Private Sub Button19_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button19.Click
+        Try
+            Dim uR As Infragistics.Win.UltraWinGrid.UltraGridRow = Me.UltraGridSec.ActiveRow
+            If uR.HasParent() Then uR = uR.ParentRow
+            If uR.Index > 0 Then Me.UltraGridSec.ActiveRow = Me.UltraGridSec.Rows(uR.Index - 1)
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
+    End Sub
+
+    Private Sub Button18_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button18.Click
+        Try
+            Dim uR As Infragistics.Win.UltraWinGrid.UltraGridRow = Me.UltraGridSec.ActiveRow
+            If uR.HasParent() Then uR = uR.ParentRow
+            If uR.Index < Me.UltraGridSec.Rows.Count - 1 Then Me.UltraGridSec.ActiveRow = Me.UltraGridSec.Rows(uR.Index + 1)
+        Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        End Try
+    End Sub
+
 End Class

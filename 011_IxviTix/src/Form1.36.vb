@@ -486,34 +486,34 @@ Partial Public Class Form1
                 Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Material").Hidden = True
 
             Else
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_ID").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Section_ID").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_InspName").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_InspectionDir").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Operator").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_ContractNumber").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_JobNumber").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_InspDate").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_InspectionStartTime").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_VCRNumber1").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Present").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_ID").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Section_ID").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_InspName").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_InspectionDir").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Operator").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_ContractNumber").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_JobNumber").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_InspDate").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_InspectionStartTime").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_VCRNumber1").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Present").Hidden = True
 
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_ReasonOfInspection").Header.Caption = langSettings.SI_ReasonOfInspection.Caption
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_ReasonOfInspection").ValueList = strings.UKFillCombo("SI_ReasonOfInspection")
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_ReasonOfInspection").Width = 80
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_ReasonOfInspection").Header.Caption = langSettings.SI_ReasonOfInspection.Caption
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_ReasonOfInspection").ValueList = strings.UKFillCombo("SI_ReasonOfInspection")
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_ReasonOfInspection").Width = 80
 
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Cleaned").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Weather").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Vehicle").Hidden = True
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Camera").Header.Caption = langSettings.SI_Camera.Caption
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Camera").Width = 80
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Preset").Header.Caption = langSettings.SI_Preset.Caption
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Preset").Width = 80
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_InspectedLength").Header.Caption = langSettings.SI_InspectedLength.Caption
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_InspectedLength").Width = 120
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Memo").Header.Caption = langSettings.SI_Memo.Caption
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Cleaned").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Weather").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Vehicle").Hidden = True
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Camera").Header.Caption = langSettings.SI_Camera.Caption
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Camera").Width = 80
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Preset").Header.Caption = langSettings.SI_Preset.Caption
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Preset").Width = 80
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_InspectedLength").Header.Caption = langSettings.SI_InspectedLength.Caption
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_InspectedLength").Width = 120
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Memo").Header.Caption = langSettings.SI_Memo.Caption
 
-                Me.UltraGrid9.DisplayLayout.Bands(0).Columns("SI_Memo").Width = 100
+                Me.UltraGrid2.DisplayLayout.Bands(0).Columns("SI_Memo").Width = 100
             End If
 
         Catch ex As Exception

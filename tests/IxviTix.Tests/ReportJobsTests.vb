@@ -289,27 +289,40 @@ Public Class ReportJobsTests
             End Sub)
     End Sub
 
+    ''' <summary>ButtonAddObs, then the sample catalog's bend code (Miscellaneous, Line deviates left), whose bend angle opens at once.</summary>
+    Private Sub AddBend(ByVal f As Form1)
+        Click(f.ButtonAddObs)
+        For Each text As String In {"Miscellaneous", "Line deviates left"}
+            f.UltraGridCV.PerformCellClick(f.UltraGridCV.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells("Value").Text = text).Cells("Value"))
+        Next
+    End Sub
+
     <Fact>
-    Public Sub PhotoAssistantPutsTheBendAngleIntoTheParameterGrid()
+    Public Sub BendAngleOfACatalogCodeFromThePhotoAssistantOrTheNumberPad()
         Sta(Sub()
                 Dim f As Form1 = TwoSections("Photo2")
                 Execute(f, "UPDATE S_T SET S_PipeDia = ? WHERE S_Counter = '1'", "300")
                 Click(f.Button22)
                 f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
-                ' the bend angle row of the observation being entered, as fillParameterGrid leaves it
-                Dim rows As New DataTable
-                For Each c As String In {"ID", "Caption", "Value", "Man", "TF", "Value_Key", "Unit"}
-                    rows.Columns.Add(c)
-                Next
-                rows.Rows.Add("COL_ID_BENDANGLE", "Bend angle", Nothing, "1", "64", Nothing, "°")
-                f.UltraGridObs.DataSource = rows
-                f.UltraGridObs.ActiveCell = f.UltraGridObs.Rows(0).Cells("Value")
-                GetType(Form1).GetField("Parameter", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, "BENDANGLE_DEG")
+                Dim source As FieldInfo = GetType(Form1).GetField("source", BindingFlags.NonPublic Or BindingFlags.Instance)
+                source.SetValue(f, New Nini.Config.IniConfigSource(f.configfile)) ' the ini's [General] NUMPAD=0, as the start reads it
                 Dim opened As New List(Of String)
-                Answering(Sub() f.startPA("BENDANGLE_DEG"), Sub(dlg) Measure45(dlg, opened))
+                Answering(Sub() AddBend(f), Sub(dlg) Measure45(dlg, opened))
                 Assert.Contains("BENDANGLE_DEG", opened.Single())
                 Assert.Equal("45", f.UltraGridObs.Rows(0).Cells("Value").Value.ToString)
-                Assert.Equal("45", f.UltraGridObs.Rows(0).Cells("Value_Key").Value.ToString)
+                Click(f.Button5)
+
+                File.WriteAllText(f.configfile, File.ReadAllText(f.configfile).Replace("NUMPAD=0", "NUMPAD=1"))
+                source.SetValue(f, New Nini.Config.IniConfigSource(f.configfile))
+                AddBend(f)
+                Dim pad As frmNumPad = Application.OpenForms.OfType(Of frmNumPad)().Last()
+                pad.TextBox1.Text = "12"
+                Click(pad.ButtonOK)
+                Click(f.Button5)
+
+                Dim bends As DataTable = Query(f, "SELECT SO_BendAngleDeg, SO_Text FROM SO_T WHERE SO_OpCode = 'LL' ORDER BY SO_Counter")
+                Assert.Equal({"45", "12"}, bends.Rows.Cast(Of DataRow).Select(Function(r) r("SO_BendAngleDeg").ToString()).ToArray())
+                Assert.Equal({"Line deviates left 45 °", "Line deviates left 12 °"}, bends.Rows.Cast(Of DataRow).Select(Function(r) r("SO_Text").ToString()).ToArray())
             End Sub)
     End Sub
 

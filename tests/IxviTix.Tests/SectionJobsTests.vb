@@ -112,6 +112,40 @@ Public Class SectionJobsTests
     End Sub
 
     <Fact>
+    Public Sub Button18And19StepFromSectionToSectionOverTheObservations()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("SecSteps")
+                Click(f.Button29)
+                Click(f.Button29)
+                Dim s = Rows(f, "SELECT S_ID FROM S_T ORDER BY S_Counter").Select(Function(r) r("S_ID").ToString()).ToArray()
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0).ChildBands(0).Rows(0) ' the first section's observation
+                For Each expected As Integer In {1, 2, 2}
+                    Click(f.Button18)
+                    Assert.False(f.UltraGridSec.ActiveRow.HasParent())
+                    Assert.Equal(expected, f.UltraGridSec.ActiveRow.Index)
+                    Assert.Equal(s(expected), f.cS.sectionID)
+                    Assert.Equal(s(expected), f.UltraGridSectionDetails.Rows(0).Cells("S_ID").Text)
+                Next
+                For Each expected As Integer In {1, 0, 0}
+                    Click(f.Button19)
+                    Assert.Equal(expected, f.UltraGridSec.ActiveRow.Index)
+                    Assert.Equal(s(expected), f.UltraGridSectionDetails.Rows(0).Cells("S_ID").Text)
+                Next
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InspectionGridHidesItsIdsUnderTheDefaultStandard()
+        Sta(Sub()
+                Dim f As Form1 = OpenProject("InspGrid")
+                Dim columns = f.UltraGrid2.DisplayLayout.Bands(0).Columns
+                Assert.True(columns("SI_ID").Hidden)
+                Assert.True(columns("SI_Section_ID").Hidden)
+                Assert.Equal(f.langSettings.SI_Memo.Caption, columns("SI_Memo").Header.Caption)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ReloadKeepsTheActiveSection()
         Sta(Sub()
                 Dim f As Form1 = OpenProject("Reload")
