@@ -36,7 +36,7 @@ namespace WC3D.Example
             Directory.CreateDirectory(Path.GetDirectoryName(DbFile));
             string schema = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Template.sql"));
 
-            using (SqliteConnection c = new SqliteConnection("Data Source=" + DbFile + ";Version=3"))
+            using (SqliteConnection c = new SqliteConnection("Data Source=" + DbFile + ";Version=3;Journal Mode=Default"))
             {
                 c.Open();
                 Exec(c, schema);
@@ -78,7 +78,7 @@ namespace WC3D.Example
         /// <summary>Runs one statement on the project database (values as parameters).</summary>
         public void Execute(string sql, params object[] values)
         {
-            using (SqliteConnection c = new SqliteConnection("Data Source=" + DbFile + ";Version=3"))
+            using (SqliteConnection c = new SqliteConnection("Data Source=" + DbFile + ";Version=3;Journal Mode=Default"))
             {
                 c.Open();
                 Exec(c, sql, values);
@@ -88,7 +88,7 @@ namespace WC3D.Example
         /// <summary>The first column of the first row, as text.</summary>
         public string Query(string sql, params object[] values)
         {
-            using (SqliteConnection c = new SqliteConnection("Data Source=" + DbFile + ";Version=3"))
+            using (SqliteConnection c = new SqliteConnection("Data Source=" + DbFile + ";Version=3;Journal Mode=Default"))
             {
                 c.Open();
                 return Scalar(c, sql, values);

@@ -141,12 +141,42 @@ namespace WC3D.Tests
             Assert.Equal(new[] { "Section " + Upper(db.Insp1), "Observation " + Upper(db.Obs["1@5.5"]) }, events);
         }
 
+        [Fact]
+        public void ProjectDb_ReadsWhileTheHandlerHoldsTheDatabase()
+        {
+            Start(db.Insp1);
+
+            Assert.Equal("5", db.Query("SELECT COUNT(*) FROM SO_T WHERE SO_Inspecs_ID = ?", db.Insp1));
+        }
+
+        [Fact]
+        public void PosChange_AgainstTheFlow_FindsTheObservationAtAPositionOfTwoDecimals()
+        {
+            db.Execute("UPDATE SO_T SET SO_Position = ? WHERE SO_ID = ?", 5.1, db.Obs["2@3"]);
+            db.Execute("UPDATE SO_T SET SO_Position = ? WHERE SO_ID = ?", 2.4, db.Obs["2@1.25"]);
+            clsInterface viewer = Start(db.Insp1);
+
+            viewer.MovePosition("{" + Upper(db.Insp2) + "}", 2700);  // 5.1 - 2.7 = 2.3999999999999995
+
+            Assert.Equal(new[] { "Section " + Upper(db.Insp2), "Observation " + Upper(db.Obs["2@1.25"]) }, events);
+        }
+
+        [Fact]
+        public void AngleChange_TurnsEachBendByItsOwnClock_AndLeavesTheOtherObservations()
+        {
+            Start(db.Insp1).ChangeAngle(7);
+
+            string[] angles = Array.ConvertAll(new[] { "1@0", "1@5.5", "1@8", "1@12", "1@20" },
+                k => db.Query("SELECT SO_BendAngleDeg FROM SO_T WHERE SO_ID = ?", db.Obs[k]));
+            Assert.Equal(new[] { "0", "23", "38", "22", "0" }, angles);
+        }
+
         [Theory]
         [InlineData(20.0, 9.0, 5.0, 25.0)]  // left half: the angle grows
         [InlineData(20.0, 3.0, 5.0, 15.0)]  // right half: it shrinks
         [InlineData(178.0, 9.0, 5.0, 180.0)]
         [InlineData(3.0, 3.0, 5.0, 0.0)]
-        public void AngleChange_WritesTheNewBendAngleIntoEveryObservationOfTheInspection(double angle, double clockH, double delta, double expected)
+        public void AngleChange_WritesTheNewBendAngle(double angle, double clockH, double delta, double expected)
         {
             // the lateral's last observation becomes its bend
             db.Execute("UPDATE SO_T SET SO_BendAngleDeg = ?, SO_BendClockH = ? WHERE SO_ID = ?", angle, clockH, db.Obs["2@3"]);
@@ -156,7 +186,6 @@ namespace WC3D.Tests
 
             Assert.DoesNotContain(events, e => e.StartsWith("Error"));
             Assert.Equal(expected, double.Parse(db.Query("SELECT SO_BendAngleDeg FROM SO_T WHERE SO_ID = ?", db.Obs["2@3"]), System.Globalization.CultureInfo.InvariantCulture));
-            Assert.Equal("1", db.Query("SELECT COUNT(DISTINCT SO_BendAngleDeg) FROM SO_T WHERE SO_Inspecs_ID = ?", db.Insp2));
             Assert.Equal("30", db.Query("SELECT SO_BendAngleDeg FROM SO_T WHERE SO_ID = ?", db.Obs["1@5.5"]));
         }
 

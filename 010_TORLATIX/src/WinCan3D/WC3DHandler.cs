@@ -1701,7 +1701,8 @@ namespace TORLATIX.WinCan3D
                                     {
                                         sectionLengthM = maxPosM - minPosM;
                                         // The viewer distance is converted back to a stored
-                                        // SO_Position. The lookup then needs an exact equality
+                                        // SO_Position (rounded to two decimals, as positions are
+                                        // stored). The lookup then needs an exact equality
                                         // match, so an arbitrary position usually finds no
                                         // observation and the previous one stays selected.
                                         selPosM = sectionLengthM - _dblDistM;
@@ -1716,7 +1717,7 @@ namespace TORLATIX.WinCan3D
                                     }
                                     m_oleDbCommand.Parameters.Clear();
                                     m_oleDbCommand.Parameters.AddWithValue("?", m_sCurrentSIID);
-                                    m_oleDbCommand.Parameters.AddWithValue("?", selPosM);
+                                    m_oleDbCommand.Parameters.AddWithValue("?", Math.Round(selPosM, 2));
                                     dbReader = m_oleDbCommand.ExecuteReader();
                                     while (dbReader.Read())
                                     {
@@ -1763,9 +1764,7 @@ namespace TORLATIX.WinCan3D
                                 newAngleDeg = Convert.ToDouble(dbReader["SO_BendAngleDeg"]);
 
                                 // Bends on the right half (clock < 6) shrink and the others grow
-                                // by the delta, clamped to 0..180. The UPDATE writes every bend
-                                // row of the inspection, so the last row read decides the stored
-                                // angle.
+                                // by the delta, clamped to 0..180.
                                 if (Convert.ToDouble(dbReader["SO_BendClockH"]) < 6)
                                 {
                                     newAngleDeg = newAngleDeg - Convert.ToDouble(Params);
@@ -1786,11 +1785,11 @@ namespace TORLATIX.WinCan3D
                                 }
 
                                 m_strSQL = "UPDATE SO_T SET SO_BendAngleDeg = ?";
-                                m_strSQL = m_strSQL + " WHERE SO_Inspecs_ID = ?";
+                                m_strSQL = m_strSQL + " WHERE SO_ID = ?";
 
                                 m_oleDbCommand = new OleDbCommand(m_strSQL, m_dbConnection);
                                 m_oleDbCommand.Parameters.AddWithValue("?", newAngleDeg);
-                                m_oleDbCommand.Parameters.AddWithValue("?", "{" + currentSecInspID + "}");
+                                m_oleDbCommand.Parameters.AddWithValue("?", dbReader["SO_ID"]);
                                 m_oleDbCommand.ExecuteNonQuery();
                             }
 
