@@ -66,8 +66,8 @@ namespace LivewireCSharpShell
 				}
 			}
 			// This cast assumes the container is always the concrete class created in the
-			// constructor. StorageFileName is set on every call, but Initialize runs only the
-			// first time.
+			// constructor. StorageFileName is set on every call, but Initialize runs only while
+			// the object is not initialized.
 			AssemblyContainerSClass temp_AssemblyContainer = (AssemblyContainerSClass)m_assemblyContainer;
 			temp_AssemblyContainer.StorageFileName = sConfigurationFilename;
 			if (!m_isInitialized)
@@ -100,9 +100,8 @@ namespace LivewireCSharpShell
 			}
 			try 
 			{
-				// Uninitialize does not clear m_isInitialized, so after it initialize will not
-				// call Initialize again, and stop still treats the object as initialized.
 				m_assemblyContainer.UnInitialize(null);
+				m_isInitialized = false;
 			}
 			catch(Exception e) 
 			{

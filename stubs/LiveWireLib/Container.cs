@@ -54,6 +54,7 @@ namespace LiveWireLib
                 m_profiles.Clear();
                 m_currentProfiles.Clear();
                 m_assembly = "";
+                m_initialized = true;
                 foreach (string line in lines)
                 {
                     int eq = line.IndexOf('=');
@@ -71,7 +72,6 @@ namespace LiveWireLib
                         case "text": Find(v[0]).Texts[v[1]] = v[2]; break;
                     }
                 }
-                m_initialized = true;
             }
         }
 

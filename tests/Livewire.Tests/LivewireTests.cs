@@ -104,6 +104,30 @@ namespace Livewire.Tests
         }
 
         [Fact]
+        public void InitializeAfterUninitializeInitializesTheEngineAgain()
+        {
+            var lw = NewLivewire();
+            lw.uninitialize(null);
+            Assert.True(lw.initialize(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "livewire-test.cfg")));
+            lw.start("A");
+            Assert.Equal(VIT_BRANCH_STATE.branchStateRun, lw.get_branchState("A"));
+        }
+
+        [Fact]
+        public void UninitializeSavesAStateThatInitializeLoadsAgain()
+        {
+            string saved = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "livewire-test-saved.cfg");
+            var lw = NewLivewire();
+            lw.set_parameter("OSD", "X", 12);
+            lw.set_parameter("OSD", "Font", "Arial");
+            lw.uninitialize(saved);
+            var reloaded = new LivewireCSharpShell.Livewire();
+            Assert.True(reloaded.initialize(saved));
+            Assert.Equal(12, reloaded.get_parameterValue("OSD", "X"));
+            Assert.Equal("Arial", reloaded.get_parameterText("OSD", "Font"));
+        }
+
+        [Fact]
         public void EventLogIsCreated()
         {
             var lw = NewLivewire();
