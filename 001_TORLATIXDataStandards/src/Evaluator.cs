@@ -450,9 +450,9 @@ namespace TORLATIX.Data.Standards
                                 dr.GradeS = previousZSTZ.GradeS;
                                 dr.GradeO = previousZSTZ.GradeO;
                                 // SCORE COUNT
-                                dr.ScoreCountH = previousZSTZ.ScoreCountH;
-                                dr.ScoreCountS = previousZSTZ.ScoreCountS;
-                                dr.ScoreCountO = previousZSTZ.ScoreCountO;
+                                dr.ScoreCountH = previousZSTZ.ScoreCountH * orLength;
+                                dr.ScoreCountS = previousZSTZ.ScoreCountS * orLength;
+                                dr.ScoreCountO = previousZSTZ.ScoreCountO * orLength;
                                 // GRADE COUNT
                                 dr.GradeCountH = previousZSTZ.GradeCountH;
                                 dr.GradeCountS = previousZSTZ.GradeCountS;

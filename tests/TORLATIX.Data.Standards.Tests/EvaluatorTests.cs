@@ -70,6 +70,20 @@ namespace TORLATIX.Data.Standards.Tests
         }
 
         [Fact]
+        public void Rate_WeighsAClosedContinuousDefectWithItsLength()
+        {
+            ObjectRecord pipe;
+            Evaluator ev = Bound(out pipe);
+            pipe.Push(Defect(ev, 30, "DESF", 4, "1", 1));
+            DefectRecord end = pipe.Push(Defect(ev, 37.5, "DESF", 4, "1", 2));
+
+            ev.Rate();
+
+            Assert.Equal(4.0, end["COL_ID_SCORE_O"]);
+            Assert.Equal(30.0, end["COL_ID_SYS_SCORECOUNT_O"]);
+        }
+
+        [Fact]
         public void Rate_LeavesACodeWithoutRatingUnrated()
         {
             ObjectRecord pipe;
