@@ -1,5 +1,6 @@
 using System.Collections.Generic;
 using System.Drawing;
+using System.Reflection;
 using System.Windows.Forms;
 using TORLATIX.Data.Standards.UI;
 using Xunit;
@@ -61,6 +62,39 @@ namespace TORLATIX.Data.Standards.Tests
                 Assert.Contains(ObsEntryTypeFlag.Clock, changed);
 
                 Find<ToolStrip>(entry).Items.Find("m_buttonOK", true)[0].PerformClick();
+                Assert.Equal(ObsEntryCmd.OK, clicked);
+            }
+        }
+
+        [Fact]
+        public void AClickOnOkInTheCommandStrip_RaisesButtonClicked()
+        {
+            CatalogBase cb = Fixture.Load("obs_WRC_MSCC_3", false);
+            Catalog cat = cb.CatalogByIndex(0);
+            ObsEntryCmd clicked = ObsEntryCmd.Unknown;
+            using (Form form = new Form { ClientSize = new Size(900, 500) })
+            {
+                ObsEntryControl entry = new ObsEntryControl { Dock = DockStyle.Fill, CurrentLayout = ObsEntryLayout.Modern, CurrentBase = cb };
+                form.Controls.Add(entry);
+                form.Show();
+                entry.ButtonClicked = (s, e) => clicked = entry.CommandState;
+                entry.Bind(cat, cat.StartProfile());
+                entry.ShowReset();
+                Pick(Find<TreeView>(entry), "Service defects", "Deposits settled", "Fine");
+                // OK is enabled by a last change that checks out: the clock first, then the quantity.
+                entry.Clock.Preset(new Point(6, 0));
+                entry.Quant1.Preset(20m);
+                Application.DoEvents();
+
+                // The mouse moves, goes down and up at the middle of OK where the strip laid it out,
+                // as the window system hands a click to the strip.
+                ToolStrip strip = Find<ToolStrip>(entry);
+                Rectangle ok = strip.Items.Find("m_buttonOK", true)[0].Bounds;
+                MouseEventArgs at = new MouseEventArgs(MouseButtons.Left, 1, ok.X + ok.Width / 2, ok.Y + ok.Height / 2, 0);
+                foreach (string on in new[] { "OnMouseMove", "OnMouseDown", "OnMouseUp" })
+                    typeof(ToolStrip).GetMethod(on, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(strip, new object[] { at });
+                Application.DoEvents();
+
                 Assert.Equal(ObsEntryCmd.OK, clicked);
             }
         }

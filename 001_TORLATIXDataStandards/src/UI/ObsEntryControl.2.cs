@@ -484,7 +484,7 @@ namespace TORLATIX.Data.Standards.UI
             m_codeView.ResumeLayout(false);
             m_obsPanel.ResumeLayout(false);
             m_quantContainer.ResumeLayout(false);
-            m_cmdStrip.ResumeLayout(false);
+            m_cmdStrip.ResumeLayout(true);
             m_cmdPanel.ResumeLayout(false);
             ResumeLayout(false);
             PerformLayout();
