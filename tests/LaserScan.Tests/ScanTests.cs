@@ -1,6 +1,8 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Threading;
+using TORLATIX.Core;
 using TORLATIX.LaserScan.ParallelLaser;
 using TORLATIX.WinCanCOMM_V4;
 using Xunit;
@@ -56,6 +58,47 @@ namespace LaserScan.Tests
                 if (i > 0) Assert.True(result[i].angle > result[i - 1].angle);
             }
             Assert.True(result[result.Count - 1].angle < 2 * Math.PI);
+        }
+
+        [Fact]
+        public void RauschCameraScanHandsItsSettingsToTheCameraControlAndCompletes()
+        {
+            // a Rausch KS60D with the stand-in's geometry; its settings switch the macro control off
+            const string rausch = "Rausch KS60D (test)";
+            clsConfiguration cameras = new clsConfiguration(clsConfiguration.enmLocations.Resources, "Cameras");
+            string shipped = File.ReadAllText(cameras.DocumentFullName);
+            foreach (string key in new[] { "ViewAngleH", "LaserDistance", "CenterDistance", "ScanTime", "StopTime" })
+                cameras.Set(rausch, key, cameras.GetString(TestEnvironment.Camera, key, ""));
+            cameras.Set(rausch, "KS60DMode", 1);
+            TestEnvironment.SelectCamera(rausch);
+            string scanCamIni = Path.Combine(TestEnvironment.Root, "SCANCAM.ini");
+            File.WriteAllText(scanCamIni, "[Hardware]\nSN=KS60D-1\n");
+            clsConfiguration config = new clsConfiguration("LaserScan");
+            config.Set("Rausch KS60D", "ComPort", 3);
+            config.Set("Rausch KS60D", "ScanCamFile", scanCamIni);
+            config.Set("Rausch KS60D", "NoMacroControl", 1);
+            // the serial settings the camera control leaves for the macro control (no handle: not running)
+            clsConfiguration winkanal = new clsConfiguration(Path.GetTempPath(), "", "WINKANAL");
+            winkanal.Set("MACRO", "Handle", 0);
+            winkanal.Set("MACRO", "Port", 0);
+            WinCanCOMM wc = new WinCanCOMM();
+            wc.Init();
+            wc.SetDeviceEnabled(WinCanCOMM.Devices.LASER_DEVICE, true);
+            clsLaserScanSelviNix scan = new clsLaserScanSelviNix(wc);
+            ManualResetEvent done = new ManualResetEvent(false);
+            scan.MessageEvt += (m, o) => { if (m == Msg.ScanCompleted) done.Set(); };
+            try
+            {
+                Assert.True(scan.Init());
+                scan.ScanStart();
+                Assert.True(done.WaitOne(15000), "scan did not complete");
+            }
+            finally
+            {
+                scan.Close();
+                File.WriteAllText(cameras.DocumentFullName, shipped);
+            }
+            Assert.Equal(3, winkanal.GetInt("MACRO", "Port", 0));
         }
 
         [Fact]

@@ -543,6 +543,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
 
                 m_CamControl = new clsRauschCamControl();
                 m_CamControl.TimerStartStop += m_CamControl_TimerStartStop;
+                m_CamControl.Init(IntPtr.Zero, iComport, strScanCamFile, iNoMacro, m_IsRauschKS135);
             }
             else
             {
