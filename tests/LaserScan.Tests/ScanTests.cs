@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Threading;
+using Microsoft.Win32;
 using TORLATIX.Core;
 using TORLATIX.LaserScan.ParallelLaser;
 using TORLATIX.WinCanCOMM_V4;
@@ -81,6 +82,8 @@ namespace LaserScan.Tests
             clsConfiguration winkanal = new clsConfiguration(Path.GetTempPath(), "", "WINKANAL");
             winkanal.Set("MACRO", "Handle", 0);
             winkanal.Set("MACRO", "Port", 0);
+            const string rauschKey = @"Software\Wolfgang Rausch GmbH & Co KG";   // the camera control publishes its ini folder there
+            bool keyExisted = Registry.CurrentUser.OpenSubKey(rauschKey) != null;
             WinCanCOMM wc = new WinCanCOMM();
             wc.Init();
             wc.SetDeviceEnabled(WinCanCOMM.Devices.LASER_DEVICE, true);
@@ -97,6 +100,7 @@ namespace LaserScan.Tests
             {
                 scan.Close();
                 File.WriteAllText(cameras.DocumentFullName, shipped);
+                if (!keyExisted) Registry.CurrentUser.DeleteSubKeyTree(rauschKey, false);
             }
             Assert.Equal(3, winkanal.GetInt("MACRO", "Port", 0));
         }
