@@ -550,6 +550,10 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (!viewDirty || syncing || IsDisposed)
                 return;
+            // What is typed into the cell being edited stays in its editor, the caret and selection as they were.
+            TextBox typed = editingCell != null && view.IsCurrentCellInEditMode ? view.EditingControl as TextBox : null;
+            string text = typed?.Text;
+            int start = typed?.SelectionStart ?? 0, length = typed?.SelectionLength ?? 0;
             viewDirty = false;
             syncing = true;
             try
@@ -561,6 +565,12 @@ namespace Infragistics.Win.UltraWinGrid
                 syncing = false;
             }
             ShowCurrent();
+            if (text != null && editingCell != null && view.IsCurrentCellInEditMode && view.EditingControl is TextBox box)
+            {
+                syncing = true;
+                try { box.Text = text; box.Select(start, length); }
+                finally { syncing = false; }
+            }
         }
 
         /// <summary>The rows the view shows, in order: a row, or the band whose child-band caption line stands there.</summary>
@@ -1173,6 +1183,9 @@ namespace Infragistics.Win.UltraWinGrid
 
             protected override void OnMouseDown(MouseEventArgs e)
             {
+                // the pressed view takes the keys, though the closing editor of another grid moved the focus away
+                if (!ContainsFocus)
+                    Focus();
                 owner.TrackMouse(e.Location);
                 base.OnMouseDown(e);
                 owner.OnMouseDown(e);
