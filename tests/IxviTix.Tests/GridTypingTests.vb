@@ -90,10 +90,7 @@ Public Class GridTypingTests
                 Dim f As Form1 = OpenProject("TypeSO")
                 Click(f.Button29)
                 f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(f.UltraGridSec.Rows.Count - 1)
-                Click(f.ButtonAddObs)
-                For Each text As String In {"Service defects", "Deposits settled", "Gravel"}
-                    f.UltraGridCV.PerformCellClick(f.UltraGridCV.Rows.Cast(Of UltraGridRow).First(Function(r) r.Cells("Value").Text = text).Cells("Value"))
-                Next
+                AddObs(f, "Service defects", "Deposits settled", "Gravel")
                 Click(f.Button10)
                 ClickOn(f.UltraGridObs, f.UltraGridObs.Rows.Cast(Of UltraGridRow).First(Function(r) r.Cells("ID").Text = "COL_ID_QUANT1").Cells("Value"))
                 TypeIn(f, "25" & vbCr)

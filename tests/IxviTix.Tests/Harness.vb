@@ -74,6 +74,14 @@ Public Module Harness
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, New Object() {EventArgs.Empty})
     End Sub
 
+    ''' <summary>ButtonAddObs, then a tap on each code list row named (class, code, characterisation).</summary>
+    Public Sub AddObs(ByVal f As Form1, ParamArray path() As String)
+        Click(f.ButtonAddObs)
+        For Each text As String In path
+            f.UltraGridCV.PerformCellClick(f.UltraGridCV.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells("Value").Text = text).Cells("Value"))
+        Next
+    End Sub
+
     ''' <summary>The path of the open project's database.</summary>
     Public Function ProjectDb(ByVal f As Form1) As String
         Return Path.Combine(f.currentproject.Replace("\"c, "/"c), "DB", f.currentprojectDB)

@@ -24,14 +24,6 @@ Public Class ObservationJobsTests
         Return f
     End Function
 
-    ''' <summary>ButtonAddObs, then a tap on each code list row named.</summary>
-    Private Shared Sub AddObs(ByVal f As Form1, ParamArray path() As String)
-        Click(f.ButtonAddObs)
-        For Each text As String In path
-            Choose(f.UltraGridCV, text)
-        Next
-    End Sub
-
     Private Shared Sub Choose(ByVal grid As UltraGrid, ByVal text As String)
         Dim r As UltraGridRow = grid.Rows.Cast(Of UltraGridRow).First(Function(x) x.Cells("Value").Text = text)
         grid.PerformCellClick(r.Cells("Value"))

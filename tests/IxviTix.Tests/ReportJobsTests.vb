@@ -289,14 +289,6 @@ Public Class ReportJobsTests
             End Sub)
     End Sub
 
-    ''' <summary>ButtonAddObs, then the sample catalog's bend code (Miscellaneous, Line deviates left), whose bend angle opens at once.</summary>
-    Private Sub AddBend(ByVal f As Form1)
-        Click(f.ButtonAddObs)
-        For Each text As String In {"Miscellaneous", "Line deviates left"}
-            f.UltraGridCV.PerformCellClick(f.UltraGridCV.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells("Value").Text = text).Cells("Value"))
-        Next
-    End Sub
-
     <Fact>
     Public Sub BendAngleOfACatalogCodeFromThePhotoAssistantOrTheNumberPad()
         Sta(Sub()
@@ -307,14 +299,14 @@ Public Class ReportJobsTests
                 Dim source As FieldInfo = GetType(Form1).GetField("source", BindingFlags.NonPublic Or BindingFlags.Instance)
                 source.SetValue(f, New Nini.Config.IniConfigSource(f.configfile)) ' the ini's [General] NUMPAD=0, as the start reads it
                 Dim opened As New List(Of String)
-                Answering(Sub() AddBend(f), Sub(dlg) Measure45(dlg, opened))
+                Answering(Sub() AddObs(f, "Miscellaneous", "Line deviates left"), Sub(dlg) Measure45(dlg, opened))
                 Assert.Contains("BENDANGLE_DEG", opened.Single())
                 Assert.Equal("45", f.UltraGridObs.Rows(0).Cells("Value").Value.ToString)
                 Click(f.Button5)
 
                 File.WriteAllText(f.configfile, File.ReadAllText(f.configfile).Replace("NUMPAD=0", "NUMPAD=1"))
                 source.SetValue(f, New Nini.Config.IniConfigSource(f.configfile))
-                AddBend(f)
+                AddObs(f, "Miscellaneous", "Line deviates left")
                 Dim pad As frmNumPad = Application.OpenForms.OfType(Of frmNumPad)().Last()
                 pad.TextBox1.Text = "12"
                 Click(pad.ButtonOK)

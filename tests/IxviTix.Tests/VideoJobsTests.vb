@@ -241,10 +241,7 @@ Public Class VideoJobsTests
                 Dim f As Form1 = OpenProject("Saved")
                 f.TouchKeyboard = "1"
                 f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
-                Click(f.ButtonAddObs)
-                For Each code As String In {"Structural defects", "Crack circumferential"}
-                    f.UltraGridCV.PerformCellClick(f.UltraGridCV.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells("Value").Text = code).Cells("Value"))
-                Next
+                AddObs(f, "Structural defects", "Crack circumferential")
                 Click(f.Button9)
                 f.UltraGridObs.PerformCellClick(f.UltraGridObs.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) r.Cells("ID").Text = "COL_ID_CLK2").Cells("Caption"))
                 Click(f.Button12)
