@@ -388,9 +388,9 @@ namespace TORLATIX.Data.Standards
           // Accepting here keeps the added empty list row as unchanged, so a RejectChanges after a
           // failed read does not remove it.
           this.AcceptChanges();
-          // Without a loaded schema the file is not read at all, yet the method still returns
-          // true.
-          if (m_schemaLoaded) this.ReadXml(filePath, XmlReadMode.IgnoreSchema);
+          // Without a loaded schema the file is not read at all and the method returns false.
+          if (!m_schemaLoaded) return false;
+          this.ReadXml(filePath, XmlReadMode.IgnoreSchema);
           // Decryption must follow the read, since it only touches rows whose control column is
           // still null, which are the rows just read from the file.
           if (isEncrypted) EncryptCatalog();
@@ -515,16 +515,16 @@ namespace TORLATIX.Data.Standards
         browser.GetFromServer(m_catServer, true);
         CatalogDirectory[] serverDirs = browser.Find(country, language, objType, baseType, custType);
 
-        // Both lists are indexed at 0 without a length check; when either side has no match the
-        // resulting exception is not a CatalogError and is not caught here. The local file wins
-        // only when CompareVersion returns 1; equal versions load from the server.
-        if (Lib.CompareVersion(dirs[0].Version, serverDirs[0].Version) == 1)
+        // When only one side has a match, that side is loaded; with no match on either side
+        // nothing is loaded. The local file wins over a server match only when CompareVersion
+        // returns 1; equal versions load from the server.
+        if (dirs.Length > 0 && (serverDirs.Length == 0 || Lib.CompareVersion(dirs[0].Version, serverDirs[0].Version) == 1))
         {
           // LoadFromFile runs with decryption on, so a local catalog in this path is always
           // treated as encrypted.
           result = LoadFromFile(catalogName, true);
         }
-        else
+        else if (serverDirs.Length > 0)
         {
           // The browser now holds the server listing, so its connection is the server one.
           MergeFromServer(browser.Connection, serverDirs[0].Key);
