@@ -159,7 +159,6 @@ namespace TORLATIX.Data.Standards
 							else if (xmlWork.Name.Equals("CAT_SysData", StringComparison.OrdinalIgnoreCase) == true)
 							{
 								xmlWork.Read();
-								cat_publisher = xmlWork.Value;
 								xmlWork.Read();
 
 								if (cat_pk != "")
