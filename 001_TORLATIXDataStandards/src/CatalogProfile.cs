@@ -92,10 +92,9 @@ namespace TORLATIX.Data.Standards
                     filter = filter + "(CAT_PK = '" + xref[i]["CPX_Catalog_FK"] + "') OR ";
                 }
                 filter = Lib.Left(filter, (filter.Length - 4));
-                // The catalogs are sorted with CatalogProfile's own sort field names, the PRO_
-                // columns.
+                // The catalogs are sorted with Catalog's own sort field names.
                 return (Catalog[])this.Table.DataSet.Tables["CATALOG"].Select(
-                    filter, SortableFieldName(CatalogSortOrder.Default));
+                    filter, Catalog.SortableFieldName(CatalogSortOrder.Default));
             }
             catch (System.Exception) { return new Catalog[0]; }
         }
@@ -119,7 +118,7 @@ namespace TORLATIX.Data.Standards
                 }
                 filter = Lib.Left(filter, (filter.Length - 4));
                 return (Catalog[])this.Table.DataSet.Tables["CATALOG"].Select(
-                    filter, SortableFieldName(order));
+                    filter, Catalog.SortableFieldName(order));
             }
             catch (System.Exception) { return new Catalog[0]; }
         }
