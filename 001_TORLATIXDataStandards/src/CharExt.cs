@@ -235,9 +235,9 @@ namespace TORLATIX.Data.Standards
 		{
 			try
 			{
-				// The index counts over all rows in the CHAREXT table, not only this row's
-				// children. An index out of range returns null.
-				return (CharExt) this.Child.Rows[index];
+				// The index counts over this row's children in primary sort order. An index out
+				// of range returns null.
+				return CharExts()[index];
 			}
 			catch(Exception exc)
 			{

@@ -644,9 +644,9 @@ namespace TORLATIX.Data.Standards
     {
       try
       {
-        // The index is into the whole CHAREXT table, not into this base code's extensions; an
+        // The index counts over this base code's extensions in primary sort order; an
         // out-of-range index returns null.
-        return (CharExt)(this.Child.Rows[index]);
+        return CharExts()[index];
       }
       catch (Exception)
       {
