@@ -207,11 +207,12 @@ namespace TORLATIX.Data.Standards
         /// <returns></returns>
         public BaseCode BaseCodeByIndex(int index)
         {
-            // The index counts over all rows of the shared BASECODE table, not over this class's
-            // own base codes. An index out of range returns null.
+            // The index counts over this class's own base codes, the same rows that ChildCount
+            // counts. An index out of range returns null.
             try
             {
-                return (BaseCode)this.Child.Rows[index];
+                return (BaseCode)this.Child.Select(
+                    "BC_Class_FK = '" + this.Key + "'")[index];
             }
             catch (System.Exception) { return null; }
         }
@@ -243,10 +244,11 @@ namespace TORLATIX.Data.Standards
             try
             {
                 // Quotes are doubled to keep the filter literal, so a code of O'K becomes 'O''K'.
-                // A null code is treated as an empty string. The match is not limited to this
+                // A null code is treated as an empty string. The match is limited to this
                 // class, and when several rows match, the first one found is returned.
                 return (BaseCode)this.Child.Select(
-                    "BC_Code = '" + (code ?? "").Replace("'", "''") + "'")[0];
+                    "(BC_Class_FK = '" + this.Key + "') AND " +
+                    "(BC_Code = '" + (code ?? "").Replace("'", "''") + "')")[0];
             }
             catch (System.Exception) { return null; }
         }
