@@ -70,7 +70,7 @@ namespace TORLATIX.Data.Standards
             switch (order)
             {
                 case CatalogSortOrder.Default: return "CT_SortOrder";
-                case CatalogSortOrder.ByCode: return "CT_TypeFlag";
+                case CatalogSortOrder.ByCode: return "CT_Code";
                 case CatalogSortOrder.ByItem: return "CT_Description";
                 default: return "";
             }
