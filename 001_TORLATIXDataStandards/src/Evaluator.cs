@@ -845,7 +845,7 @@ namespace TORLATIX.Data.Standards
             double pResult = 0;
             ScoreByClass scClass = null;
 
-            if (scType != ScoreClassType.Default && !string.IsNullOrEmpty(parameters.m_Formula))
+            if (!string.IsNullOrEmpty(parameters.m_Formula))
             {
                 // The two appended bars guarantee at least three entries, so indexes 0 to 2 are
                 // always valid. Example: "L1" becomes "L1||", which gives "L1", "" and "".
