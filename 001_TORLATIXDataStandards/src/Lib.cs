@@ -50,7 +50,7 @@ namespace TORLATIX.Data.Standards
         {
             // string.Concat turns null into "", so null input returns "".
             if (string.Concat(str) != "")
-                return ((string)str).Trim();
+                return string.Concat(str).Trim();
             else
                 return "";
         }
@@ -129,10 +129,13 @@ namespace TORLATIX.Data.Standards
 
                 if (parts1.Length > 3 && parts2.Length > 3)
                 {
-                    var vers1 = 1000 * ToInt(parts1[0]) + 100 * ToInt(parts1[1]) + 10 * ToInt(parts1[2]) + ToInt(parts1[3]);
-                    var vers2 = 1000 * ToInt(parts2[0]) + 100 * ToInt(parts2[1]) + 10 * ToInt(parts2[2]) + ToInt(parts2[3]);
+                    for (int i = 0; i < 4; i++)
+                    {
+                        var vers1 = ToInt(parts1[i]);
+                        var vers2 = ToInt(parts2[i]);
 
-                    if (vers1 > vers2) return 1; else if (vers1 < vers2) return -1;
+                        if (vers1 > vers2) return 1; else if (vers1 < vers2) return -1;
+                    }
                 }
             }
             // Null or empty input, or a version with fewer than four parts, is reported as equal.
