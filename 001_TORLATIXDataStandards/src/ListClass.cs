@@ -56,14 +56,16 @@ namespace TORLATIX.Data.Standards
                 ListItem[] items = (ListItem[]) Child.Select("(LIST_Class_FK = '" + this.Key + "') OR (LIST_PK = '" + Guid.Empty + "')", ListItem.SortableFieldName(CatalogSortOrder.Default));
                 for (int i = 0; i < items.Length; i++) 
                 {
-                    // Each item takes on this class's link keys. AcceptChanges then commits any
-                    // pending edits to the item, so these reads do not leave it marked as
-                    // modified.
+                    // Each item takes on this class's link keys. AcceptChanges is called only for
+                    // items that had no pending changes, so these reads do not leave them marked
+                    // as modified.
+                    bool wasUnchanged = items[i].RowState == DataRowState.Unchanged;
                     items[i].BeginEdit();
                     items[i].BaseCode_FK = BaseCode_FK;
                     items[i].CharExt_FK = CharExt_FK;
                     items[i].EndEdit();
-                    items[i].AcceptChanges();
+                    if (wasUnchanged)
+                        items[i].AcceptChanges();
                 }
                 return items;
             }
@@ -84,11 +86,13 @@ namespace TORLATIX.Data.Standards
                 ListItem[] items = (ListItem[]) Child.Select("(LIST_Class_FK = '" + this.Key + "') OR (LIST_PK = '" + Guid.Empty + "')", ListItem.SortableFieldName(order));
                 for (int i = 0; i < items.Length; i++)
                 {
+                    bool wasUnchanged = items[i].RowState == DataRowState.Unchanged;
                     items[i].BeginEdit();
                     items[i].BaseCode_FK = BaseCode_FK;
                     items[i].CharExt_FK = CharExt_FK;
                     items[i].EndEdit();
-                    items[i].AcceptChanges();
+                    if (wasUnchanged)
+                        items[i].AcceptChanges();
                 }
                 return items;
             }
