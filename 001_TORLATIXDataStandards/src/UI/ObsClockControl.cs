@@ -323,7 +323,7 @@ namespace TORLATIX.Data.Standards.UI
       {
         Clear(e.Graphics);
 
-        if (m_clockSet)
+        if (m_clockSet || m_startPoint >= 0)
         {
           // The checks are > 0, so the full-clock marker 0 is never highlighted as a button.
           if (m_startPoint > 0)
@@ -332,8 +332,7 @@ namespace TORLATIX.Data.Standards.UI
             DrawButton(m_endPoint, e.Graphics, m_boldFont, m_redBrush);
           DrawCircle(e.Graphics);
         }
-        // The arc is restored only on the first paint after ClockSet; later paints show the bare
-        // face.
+        // The current selection is redrawn on every paint while a point is chosen.
         m_clockSet = false;
       }
     }
@@ -540,6 +539,9 @@ namespace TORLATIX.Data.Standards.UI
         else
         {
           // Y <= 0 leaves only a start point selected.
+          m_startPoint = -1;
+          m_endPoint = -1;
+          Clear(CreateGraphics());
           SetPoint(value.X);
           if (value.Y > 0)
             SetPoint(value.Y);
