@@ -434,8 +434,8 @@ namespace TORLATIX.Data.Standards.UI
                     CodeClass tempClass = fromCatalog.CodeClasses(false)[0];
                     // A null node adds the base codes at root level, and a null class makes the
                     // list come from m_catalog.
+                    ModernCodeClassNode_Click(null, null);
                     ModernBaseCodeList(null, null);
-                    ModernBaseCodeNode_Click(null, null);
                 }
                 catch (CatalogError ce)
                 {
@@ -549,9 +549,9 @@ namespace TORLATIX.Data.Standards.UI
                 try
                 {
                     // With no base codes listed, this takes the first one from the unsorted call
-                    // and opens it directly; a null fromCodeClass throws NullReferenceException,
-                    // which is not caught here.
-                    BaseCode tempCode = fromCodeClass.BaseCodes(false)[0];
+                    // and opens it directly; a null fromCodeClass takes it from m_catalog.
+                    BaseCode tempCode = (fromCodeClass == null ?
+                        m_catalog.BaseCodes(false, m_itemSortOrder) : fromCodeClass.BaseCodes(false))[0];
                     ModernBaseCodeNode_Click(tempCode, null);
                 }
                 catch (CatalogError ce)
@@ -633,9 +633,10 @@ namespace TORLATIX.Data.Standards.UI
             {
                 Image iconImage = new System.Drawing.Bitmap(imageClass.Images[18], new Size(16, 16));
                 m_codeView.BeginUpdate();
-                // fromNode must not be null when extensions exist; a BaseCode opened directly
-                // passes a null node and this call would throw.
-                fromNode.Nodes.Clear();
+                // A BaseCode opened directly passes a null node, and its extensions are then
+                // added at root level.
+                if (fromNode != null)
+                    fromNode.Nodes.Clear();
 
                 bool tempIsLast;
                 string tempItem;
@@ -649,7 +650,10 @@ namespace TORLATIX.Data.Standards.UI
                         tempItem = c1[c1s].Item;
 
                     Node theNode = new ObsTreeNode(tempItem, TREEVIEW_E1, c1[c1s].Key, c1[c1s].Code, c1[c1s].ObsText, iconImage, tempIsLast);
-                    fromNode.Nodes.Add(theNode);
+                    if (fromNode != null)
+                        fromNode.Nodes.Add(theNode);
+                    else
+                        m_codeModel.Nodes.Add(theNode);
                 }
                 m_codeView.EndUpdate();
             }
