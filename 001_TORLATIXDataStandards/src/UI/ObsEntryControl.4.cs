@@ -526,7 +526,7 @@ namespace TORLATIX.Data.Standards.UI
 				try
 				{
 					CodeClass cc = fromCatalog.CodeClasses(false)[0];
-					ClassicCodeClassButton_Click(null, null);
+					ClassicCodeClassButton_Click(cc, null);
 				}
 				catch (CatalogError ce)
 				{
