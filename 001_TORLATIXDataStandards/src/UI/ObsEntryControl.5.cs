@@ -218,6 +218,7 @@ namespace TORLATIX.Data.Standards.UI
             m_cmdPanel.ResumeLayout(false);
             m_obsPanel.ResumeLayout(false);
             m_tabControl.ResumeLayout(false);
+            m_mainContainer.ResumeLayout(false);
             this.ResumeLayout(false);
             this.PerformLayout();
         }
@@ -851,7 +852,8 @@ namespace TORLATIX.Data.Standards.UI
                 {
                     // With no base codes listed, the first one from the unfiltered query is
                     // selected directly.
-                    BaseCode b = fromCodeClass.BaseCodes(false)[0];
+                    BaseCode b = (fromCodeClass == null ?
+                        m_catalog.BaseCodes(false, m_itemSortOrder) : fromCodeClass.BaseCodes(false))[0];
                     CompactBaseCodeList_SelectedIndexChanged(b, null);
                 }
                 catch (CatalogError ce)
