@@ -15,8 +15,8 @@ namespace TORLATIX.Data.Standards.UI
         /// <param name="classes">array of code class levels(all)</param>
         private void VerticalCodeClassList(Catalog fromCatalog, CodeClass[] classes)
         {
-            // An empty class array leaves the strip without buttons; the whole catalog's base
-            // codes are then listed through a null sender, which clears m_codeClass.
+            // An empty class array leaves the strip without buttons; the catalog's first code
+            // class is then selected directly by passing it as sender.
             if ((classes.Length) == 0)
             {
                 // No actuable code in catalog, logic co, show codes
@@ -25,10 +25,9 @@ namespace TORLATIX.Data.Standards.UI
                     // Indexing element 0 throws when the catalog has no code classes at all; only
                     // CatalogError is caught here, so other exceptions propagate to the caller.
                     CodeClass autoClass = fromCatalog.CodeClasses(false)[0];
-                    // Passing null as sender makes the handler set m_codeClass to null, so
-                    // VerticalBaseCodeList reads base codes from m_catalog rather than from a
-                    // class.
-                    VerticalCodeClassButton_Click(null, null);
+                    // Passing the class as sender makes the handler set m_codeClass to it, so
+                    // VerticalBaseCodeList reads base codes from that class.
+                    VerticalCodeClassButton_Click(autoClass, null);
                 }
                 catch (CatalogError e)
                 {
