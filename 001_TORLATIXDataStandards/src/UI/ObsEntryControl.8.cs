@@ -86,6 +86,8 @@ namespace TORLATIX.Data.Standards.UI {
       }
     }
 
+    private string m_c1Suffix;
+
     private event ObsEntryControl_ItemChanged m_itemChanged;
 
     /// <summary>
@@ -551,9 +553,12 @@ namespace TORLATIX.Data.Standards.UI {
           if (item == ObsEntryTypeFlag.Char2) {
             if (m_extendObsCode) {
               m_obsValue.DisplayText = m_obsValue.TempValue + m_c1Value.OriginalValue + ((ObsQuantValue)value).OriginalValue;
-              // Appends to the existing Char1 text, so choosing Char2 again adds a second ", ..."
-              // part.
-              m_c1Value.DisplayText += ", " + ((ObsQuantValue)value).DisplayText;
+              // Appends to the existing Char1 text. A ", ..." part added by an earlier Char2 choice
+              // is replaced.
+              string c1 = string.Concat(m_c1Value.DisplayText);
+              if (m_c1Suffix != null && c1.EndsWith(m_c1Suffix)) c1 = c1.Substring(0,c1.Length - m_c1Suffix.Length);
+              m_c1Suffix = ", " + ((ObsQuantValue)value).DisplayText;
+              m_c1Value.DisplayText = c1 + m_c1Suffix;
             }
           }
         }
@@ -634,6 +639,7 @@ namespace TORLATIX.Data.Standards.UI {
     /// <param name="frm">The parent Form.</param>
     /// <remarks>Call this method in the Form_Activated event, if the Form SHORTCUT_BUTTONs hould be supported.</remarks>
     public void KeyboardHandler(Form frm) {
+      frm.KeyDown -= new KeyEventHandler(this.ObsEntryControl_KeyDown);
       frm.KeyDown += new KeyEventHandler(this.ObsEntryControl_KeyDown);
       frm.KeyPreview = true;
     }
@@ -702,6 +708,7 @@ namespace TORLATIX.Data.Standards.UI {
         else if (e.KeyValue == ObsQuantValue.SHORTCUT_REMARKS) m_remValue.Focus();
       }
       else if (e.KeyValue == 13 || e.KeyValue == 27 || e.KeyValue == 46) {
+        if (e.KeyValue == 13 && m_buttonOK != null && !m_buttonOK.Enabled) return;
         Button c = new Button();
         switch(e.KeyValue) {
           case 13: c.Name = "BUTTONOK"; break;
