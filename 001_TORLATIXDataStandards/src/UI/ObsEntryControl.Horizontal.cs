@@ -166,6 +166,7 @@ namespace TORLATIX.Data.Standards.UI
 			// This also ends the SuspendLayout calls made on m_quantPanel by the selection
 			// handlers, which clear the panel before calling this method.
 			m_quantPanel.ResumeLayout(false);
+			m_quantPanel.ResumeLayout(false);
 			Cursor.Current = Cursors.Default;
 		}
 
@@ -414,9 +415,9 @@ namespace TORLATIX.Data.Standards.UI
 			else {
 				try {
 					CodeClass only = fromCatalog.CodeClasses(false)[0];
-					// With no classes to list, a null sender selects the empty code class. The
-					// base code list is then taken from the whole catalog.
-					this.HorizontalCodeClassButton_Click(null, null);
+					// With no classes to list, the only class is passed as sender and selected
+					// without a click. Its base code list is then shown.
+					this.HorizontalCodeClassButton_Click(only, null);
 
 				}
 				catch(CatalogError ce) {
