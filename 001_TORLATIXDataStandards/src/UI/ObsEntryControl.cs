@@ -335,10 +335,10 @@ namespace TORLATIX.Data.Standards.UI
             else
             {
                 m_presetMode = true;
-                // Seven spaces are appended so every Substring below stays in range even for a
+                // Eight spaces are appended so every Substring below stays in range even for a
                 // short or empty preset code. For example, a three-character code "ABC" becomes
-                // ten characters, enough for Substring(6, 2).
-                string paramValue = m_obsValue.PresetValue + "       ";
+                // eleven characters, enough for Substring(6, 2).
+                string paramValue = m_obsValue.PresetValue + "        ";
                 string baseCode = "";
                 string charCode1 = "";
                 string charCode2 = "";
@@ -376,6 +376,7 @@ namespace TORLATIX.Data.Standards.UI
                 // The trimmed base-code string is looked up first as an extension. If it matches
                 // one, the base code is reached through that extension's parent rather than by
                 // name.
+                m_charExt1 = null;
                 m_charExt2 = m_catalog.CharExtByCode(baseCode);
                 if (m_charExt2 != null)
                 {
@@ -390,8 +391,8 @@ namespace TORLATIX.Data.Standards.UI
                         m_charExt1 = m_catalog.CharExtByKey(m_charExt2.CharExt_REF);
                 }
 
-                // If the string matched no extension, m_charExt1 keeps whatever value an earlier
-                // selection left, because it is not cleared in this method.
+                // If the string matched no extension, m_charExt1 stays null, so the base code is
+                // looked up by name.
                 if (m_charExt1 == null)
                     m_baseCode = m_catalog.BaseCodeByCode(baseCode);
                 else
