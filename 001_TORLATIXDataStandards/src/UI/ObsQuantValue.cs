@@ -780,6 +780,12 @@ namespace TORLATIX.Data.Standards.UI
 			m_control.BackColor = System.Drawing.SystemColors.Window;
 		}
 
+		private static int ClockPart(ComboBox box)
+		{
+			ListItem li = box.SelectedItem as ListItem;
+			return li == null ? -1 : Lib.ToInt(li.ItemEx);
+		}
+
 		private void Control_TextChanged(object sender, EventArgs e)
 		{
 			// Reports every keystroke with the None type, which lets listeners tell typing apart
@@ -804,7 +810,7 @@ namespace TORLATIX.Data.Standards.UI
 					if (((CheckBox)m_control).Checked)
 					{
 						m_originalValue = true;
-						m_textValue = m_param1.Prefix;
+						if (m_param1 != null) m_textValue = m_param1.Prefix;
 						m_internalValue = m_originalValue;
 					}
 					else
@@ -870,9 +876,9 @@ namespace TORLATIX.Data.Standards.UI
 						
 						if (m_control.Controls.Count > 1)
 						{
-							valueHour = Lib.ToInt(((ListItem)((ComboBox)m_control.Controls[1]).SelectedValue).ItemEx);
+							valueHour = ClockPart((ComboBox)m_control.Controls[1]);
 							if (m_control.Controls.Count > 2)
-								valueMin = Lib.ToInt(((ListItem)((ComboBox)m_control.Controls[2]).SelectedValue).ItemEx);
+								valueMin = ClockPart((ComboBox)m_control.Controls[2]);
 						}
 
 						m_originalValue = new Point(valueHour, valueMin);
