@@ -137,7 +137,8 @@ namespace DTS
 				ENVC0 = reader.ReadSingle();
 				ENVC1 = reader.ReadSingle();
 				ENVC2 = reader.ReadSingle();
-				boardTemp = reader.ReadSingle();
+				if (headerVersion >= HeaderVersion.VER_ADDING_BOARDTEMP)
+					boardTemp = reader.ReadSingle();
 			}
 
 			if (headerVersion >= HeaderVersion.VER_ADDING_PIXEL_NAME) {
