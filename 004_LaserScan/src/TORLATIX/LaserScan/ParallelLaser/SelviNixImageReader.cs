@@ -110,10 +110,10 @@ namespace TORLATIX.LaserScan.ParallelLaser
             Bitmap bitmap = new Bitmap(width, height, pxf);
             BitmapData bmd = bitmap.LockBits(new Rectangle(0, 0, bitmap.Width, bitmap.Height),
                                ImageLockMode.ReadWrite, bitmap.PixelFormat);
-            // Copies datalength bytes straight into the locked pixels, which assumes the native
+            // Copies datalength bytes, at most what the locked pixels hold, straight into them, which assumes the native
             // buffer matches 32 bits per pixel with the bitmap's stride, e.g. 640x480 gives
             // 1,228,800 bytes.
-            clsWinAPI.CopyMemory(bmd.Scan0, buf, (uint)datalength);
+            clsWinAPI.CopyMemory(bmd.Scan0, buf, (uint)Math.Max(0, Math.Min(datalength, bmd.Stride * bmd.Height)));
             bitmap.UnlockBits(bmd);
             m_lastFrameTime = Environment.TickCount;
             return bitmap;
