@@ -225,7 +225,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
         {
             // Earlier results are dropped, and the scan waits for the spots to leave the view
             // first (Waiting1).
-            LaserScanResult.Clear();
+            lock (LaserScanResult) LaserScanResult.Clear();
             m_ScanState = enmLaserScanState.Waiting1;
 
             if (m_wc != null)
@@ -805,6 +805,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
                             MessageEvt(enmLaserScanMessages.SingleMeasurement, res);
                         }
 
+                        bmTemp.Dispose();
                         return;
                     }
 
@@ -858,7 +859,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
                             m_lastFrameTime = 0;
                             // The first sample is stored with time 0. TimeToAngle measures from
                             // this point, and its l[1] access needs a second sample after it.
-                            LaserScanResult.Add(new LaserScanMeasurementData(Radius, 0, spots.Count,
+                            lock (LaserScanResult) LaserScanResult.Add(new LaserScanMeasurementData(Radius, 0, spots.Count,
                                 clsPipeDeform.mid0X, clsPipeDeform.mid1X, clsPipeDeform.mid0Y, clsPipeDeform.mid1Y, bm2.Width, bm2.Height));
                             SetControls((int)enmLaserScanState.Scanning);
                         }
@@ -869,7 +870,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
                         if (Radius != 0)
                         {
                             m_lastFrameTime = swScan.ElapsedMilliseconds;
-                            LaserScanResult.Add(new LaserScanMeasurementData(Radius, m_lastFrameTime, spots.Count,
+                            lock (LaserScanResult) LaserScanResult.Add(new LaserScanMeasurementData(Radius, m_lastFrameTime, spots.Count,
                                 clsPipeDeform.mid0X, clsPipeDeform.mid1X, clsPipeDeform.mid0Y, clsPipeDeform.mid1Y, bm2.Width, bm2.Height));
                             // m_ScanStopByTime is never assigned in this class, so it stays false
                             // and this time-based stop does not fire.
@@ -877,7 +878,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
                             {
                                 swScan.Stop();
                                 m_ScanState = enmLaserScanState.Idle;
-                                TimeToAngle(LaserScanResult);
+                                lock (LaserScanResult) TimeToAngle(LaserScanResult);
                                 SetControls(4);
                                 if (m_CamControl != null)
                                 {
@@ -899,7 +900,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
                             {
                                 swScan.Stop();
                                 m_ScanState = enmLaserScanState.Idle;
-                                TimeToAngle(LaserScanResult);
+                                lock (LaserScanResult) TimeToAngle(LaserScanResult);
                                 if (m_Logging)
                                 {
                                     clsLogging.WriteForcedMsg(MSG_INFO, CLASS_TYPE, CLASS_NAME, "m_BackgroundTimer_Elapsed", "Scan finished after " + swScan.ElapsedMilliseconds.ToString() + "ms; expected (max): " + (m_CamScanTime * 1.5).ToString());
@@ -939,7 +940,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
                     // are lower.
                     if (m_ScanState >= enmLaserScanState.Scanning)
                     {
-                        ScanAnimation(g, bmTemp.Size, swScan.ElapsedMilliseconds);
+                        lock (LaserScanResult) ScanAnimation(g, bmTemp.Size, swScan.ElapsedMilliseconds);
                     }
                 }
                 // Swapping the image under the lock keeps the previous bitmap from being disposed
@@ -976,6 +977,8 @@ namespace TORLATIX.LaserScan.ParallelLaser
             {
                 // finally always re-enables the timer. Because of this, Close disables the timer
                 // and removes the handler before waiting.
+                bm2?.Dispose();
+                bm?.Dispose();
                 m_AlreadyInBackgroundTimer--;
                 m_BackgroundTimer.Enabled = true;
             }
@@ -987,7 +990,7 @@ namespace TORLATIX.LaserScan.ParallelLaser
         {
             m_ScanState = enmLaserScanState.Idle;
             SetControls(5);
-            LaserScanResult.Clear();
+            lock (LaserScanResult) LaserScanResult.Clear();
             if (m_wc != null)
             {
                 m_wcStopLaserScan();
