@@ -187,12 +187,12 @@ namespace TORLATIX.LaserScan
           proc.WaitForExit(100);
           bool isOK = false;
           double value = m_WinCanCOMM.GetValue(global::WinCan.VideoInterfaces.Values.plMeters, out isOK);
-          lock (m_locker)
+          if (isOK) lock (m_locker)
           {
             // Meters become truncated hundredths, e.g. 12.347 m gives 1234.
             m_Distance = (int)(value * 100.0);
           }
-          this.lblDistance.Text = value.ToString("0.00");
+          if (isOK) this.lblDistance.Text = value.ToString("0.00");
 
           System.Windows.Forms.Application.DoEvents();
         }
