@@ -191,7 +191,7 @@ public class clsCameraCalibratorEmgu
                         CvInvoke.DrawChessboardCorners(gray, squareSize, vec, found);
                         PointF[] pps = vec.ToArray();
 
-                        picOriginal.Image = gray.AsBitmap();
+                        picOriginal.Image = gray.ToBitmap();
                         picOriginal.SizeMode = PictureBoxSizeMode.Zoom;
                         picOriginal.Refresh();
 
@@ -267,10 +267,10 @@ public class clsCameraCalibratorEmgu
             using (var image = new Image<Bgr, byte>(imgs[imgs.Length - 1].FullName)) //Read the files as an 8-bit Bgr image
             using (Image<Bgr, byte> temp = UndistortImg(image))
             {
-                picOriginal.Image = image.AsBitmap();
+                picOriginal.Image = image.ToBitmap();
                 picOriginal.SizeMode = PictureBoxSizeMode.Zoom;
                 picOriginal.Refresh();
-                picUndistorted.Image = temp.AsBitmap();
+                picUndistorted.Image = temp.ToBitmap();
                 picUndistorted.SizeMode = PictureBoxSizeMode.Zoom;
                 picUndistorted.Refresh();
             }

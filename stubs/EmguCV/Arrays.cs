@@ -149,10 +149,10 @@ namespace Emgu.CV
         public void Dispose() { }
     }
 
-    /// <summary>Emgu.CV.Bitmap's extension: the image as a System.Drawing bitmap.</summary>
+    /// <summary>Emgu.CV.Bitmap's extension: a copy of the image as a System.Drawing bitmap.</summary>
     public static class BitmapExtension
     {
-        public static Bitmap AsBitmap<TColor, TDepth>(this Image<TColor, TDepth> image) where TColor : struct, IColor where TDepth : new()
+        public static Bitmap ToBitmap<TColor, TDepth>(this Image<TColor, TDepth> image) where TColor : struct, IColor where TDepth : new()
         {
             return image.ToBitmapInternal();
         }
