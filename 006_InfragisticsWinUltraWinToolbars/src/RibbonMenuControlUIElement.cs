@@ -60,11 +60,12 @@ namespace Infragistics.Win.UltraWinToolbars
                     appearance.BorderColor = ScenicRibbonColorTable.Colors.RibbonGroupDropDownBorderColor;
                     requestedProps &= ~AppearancePropFlags.BorderColor;
                 }
+
+                base.InitAppearance(ref appearance, ref requestedProps);
             }
             else
             {
-                // The base is not called in the scenic branch, so any requested property not
-                // handled above stays unresolved here.
+                // Non-scenic menus resolve all requested properties through the base.
                 base.InitAppearance(ref appearance, ref requestedProps);
             }
         }
