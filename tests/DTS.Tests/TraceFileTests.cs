@@ -8,7 +8,7 @@ public class TraceFileTests
 {
 	// Header as DTSFileHeader.Read reads it for the version given; data follows at the stored
 	// hdrSize (plus the reader's correction for versions 9 and 11), or right after the header.
-	static string Write(SurveyType type, HeaderVersion version, byte[] x, byte[] y, int points)
+	static string Write(SurveyType type, HeaderVersion version, byte[] x, byte[] y, int points, string guid = "")
 	{
 		string path = Path.GetTempFileName();
 		using (var bw = new BinaryWriter(File.Create(path)))
@@ -20,13 +20,15 @@ public class TraceFileTests
 			var n = version >= HeaderVersion.VER_ADDING_PROBENAME ? Encoding.Unicode.GetBytes("Tunnel A") : Encoding.ASCII.GetBytes("Tunnel A");
 			Array.Copy(n, name, n.Length);
 			bw.Write(name);
-			if (version == HeaderVersion.VER_ADDING_CAP)
+			if (version >= HeaderVersion.VER_ADDING_CAP)
 			{
-				// 168 + 8 + 12 + 4 + 28 bytes; the reader adds 4 to the stored size.
-				bw.Write(220 - 4); bw.Write(0u);
+				// 168 + 8 + 12 + 4 + 24 bytes, then the probe GUID from version 10; the reader adds
+				// 4 to the stored size of version 9.
+				bw.Write(version == HeaderVersion.VER_ADDING_CAP ? 216 - 4 : 216 + 74); bw.Write(0u);
 				bw.Write(0); bw.Write(3); bw.Write(1);
 				bw.Write(0);
-				for (int i = 0; i < 7; i++) bw.Write(1f);
+				for (int i = 0; i < 6; i++) bw.Write(1f);
+				if (version >= HeaderVersion.VER_ADDING_PIXEL_NAME) bw.Write(Encoding.Unicode.GetBytes(guid + "\0"));
 			}
 			bw.Write(x); bw.Write(y);
 		}
@@ -48,6 +50,16 @@ public class TraceFileTests
 		Assert.True(f.Header.isDoubleEnded);
 		Assert.Equal(-1f, f.Header.fiberBreak);
 		Assert.Equal(new DateTime(1970, 1, 2, 0, 0, 0, DateTimeKind.Utc), f.Timestamp);
+	}
+
+	[Fact]
+	public void TemperatureFileWithPixelNameHeaderGivesTheProbeGuid()
+	{
+		const string guid = "6f1c2a4e-0b7d-4c55-9a10-3e2f5d8b7c61";
+		string p = Write(SurveyType.RAW_TENSION, HeaderVersion.VER_ADDING_PIXEL_NAME, B(new[] { 0f, 1.5f }), B(new[] { 18f, 19.5f }), 2, guid);
+		var f = DTSManagerFile.ReadContents(p);
+		Assert.Equal(guid, f.Header.probeGuid);
+		Assert.Equal(new[] { 18f, 19.5f }, f.TemperatureValues);
 	}
 
 	[Fact]

@@ -81,6 +81,10 @@ namespace TORLATIX.Data.Standards.Tests
             CatalogDirectory[] found = browser.Find("UK", "EN", "SEC", "WRC", "MSCC3");
             Assert.Single(found);
             Assert.Equal("3.0.0.1", found[0].Version);
+            Assert.Equal("Sample", found[0].Publiher);
+            // The newer of two versions, part by part, as the priority load compares them.
+            Assert.Equal(-1, Lib.CompareVersion(found[0].Version, "3.0.0.12"));
+            Assert.Equal(1, Lib.CompareVersion("3.0.1.0", "3.0.0.12"));
             Assert.Empty(browser.Find("WRC", "MSCC3", "SEC", "UK", "EN"));
         }
     }

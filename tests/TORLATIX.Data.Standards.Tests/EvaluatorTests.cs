@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using Xunit;
 
 namespace TORLATIX.Data.Standards.Tests
@@ -97,6 +98,24 @@ namespace TORLATIX.Data.Standards.Tests
 
             Assert.Equal(new[] { "FL" }, rated);
             Assert.Equal(0.0, wl["COL_ID_SCORE_O"]);
+        }
+
+        [Fact]
+        public void Rate_GradesTheDefectsOfADasCatalog()
+        {
+            CatalogProfile profile;
+            Catalog cat = Fixture.Catalog(out profile);
+            cat["CAT_Style"] = (long)CatalogStyle.RatingDAS;
+            cat.Ratings().Single(r => (string)r["RAT_CodeMask"] == "CC")["RAT_Grade"] = "3";
+            Evaluator ev = new Evaluator();
+            ev.Bind(cat, profile);
+            ObjectRecord pipe = ev.NewObjectRecord(Guid.NewGuid().ToString(), 40, 300, 40, 1, "", "", "", "", "", false, false, 0, 0);
+            ev.Push(pipe);
+            DefectRecord cc = pipe.Push(Defect(ev, 3, "CC", null, "", 1));
+
+            ev.Rate();
+
+            Assert.Equal(3.0, cc.Grade);
         }
 
         [Fact]

@@ -98,5 +98,56 @@ namespace TORLATIX.Data.Standards.Tests
                 Assert.Equal(ObsEntryCmd.OK, clicked);
             }
         }
+
+        [Fact]
+        public void EnterOnTheFormRunsOkOnceAndOnlyWhileOkIsEnabled()
+        {
+            CatalogBase cb = Fixture.Load("obs_WRC_MSCC_3", false);
+            Catalog cat = cb.CatalogByIndex(0);
+            int clicks = 0;
+            using (Form form = new Form { ClientSize = new Size(900, 500) })
+            {
+                ObsEntryControl entry = new ObsEntryControl { Dock = DockStyle.Fill, CurrentLayout = ObsEntryLayout.Modern, CurrentBase = cb };
+                form.Controls.Add(entry);
+                form.Show();
+                entry.ButtonClicked = (s, e) => clicks++;
+                entry.Bind(cat, cat.StartProfile());
+                entry.ShowReset();
+                // The form hands its keys on after each activation.
+                entry.KeyboardHandler(form);
+                entry.KeyboardHandler(form);
+                MethodInfo keyDown = typeof(Form).GetMethod("OnKeyDown", BindingFlags.NonPublic | BindingFlags.Instance);
+
+                Pick(Find<TreeView>(entry), "Service defects", "Deposits settled", "Fine");
+                keyDown.Invoke(form, new object[] { new KeyEventArgs(Keys.Enter) });
+                Assert.Equal(0, clicks);
+
+                entry.Clock.Preset(new Point(6, 0));
+                entry.Quant1.Preset(20m);
+                Application.DoEvents();
+                keyDown.Invoke(form, new object[] { new KeyEventArgs(Keys.Enter) });
+                Assert.Equal(1, clicks);
+            }
+        }
+
+        [Fact]
+        public void AClockSetAfterASingleHour_KeepsItsStartAndEnd()
+        {
+            CatalogBase cb = Fixture.Load("obs_WRC_MSCC_3", false);
+            Catalog cat = cb.CatalogByIndex(0);
+            using (Form form = new Form { ClientSize = new Size(900, 500) })
+            {
+                ObsEntryControl entry = new ObsEntryControl { Dock = DockStyle.Fill, CurrentLayout = ObsEntryLayout.Modern, CurrentBase = cb };
+                form.Controls.Add(entry);
+                form.Show();
+                entry.Bind(cat, cat.StartProfile());
+                entry.ShowReset();
+                Pick(Find<TreeView>(entry), "Service defects", "Deposits settled", "Fine");
+
+                entry.Clock.Preset(new Point(6, 0));
+                entry.Clock.Preset(new Point(3, 9));
+                Assert.Equal(new Point(3, 9), Find<ObsClockControl>(entry).ClockSet);
+            }
+        }
     }
 }
