@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Ids handed to WinCanCOMM's GetValue/SetValue/ExecuteFunction/GraObjExecuteFunction/QueryFeature
-''' for the IBAK joystick panel and the OSD graphic objects (the comments in Form1.38 name this
+''' for the IBAK joystick panel and the OSD graphic objects (the comments in Form1.JoystickPlaybackAndLiveVideoMouse name this
 ''' module), and the extension of a project database.
 ''' </summary>
 Public Module mdlConstants
