@@ -37,7 +37,7 @@ static class Program
         return cat;
     }
 
-    // Job 1: load plain and encrypted, list the catalog; a missing file goes to the error handler.
+    // Load plain and encrypted, list the catalog; a missing file goes to the error handler.
     static void Load()
     {
         CatalogProfile profile;
@@ -78,7 +78,7 @@ static class Program
         }
     }
 
-    // Job 2: rate one pipe with three defects by the catalog's WRC rules.
+    // Rate one pipe with three defects by the catalog's WRC rules.
     static void Rate()
     {
         CatalogProfile profile;
@@ -96,7 +96,7 @@ static class Program
                 d["COL_ID_SCORE_S"], d["COL_ID_GRADE_S"], d["COL_ID_SCORE_O"], d["COL_ID_GRADE_O"]);
     }
 
-    // Job 3: fill the placeholders of observation texts from quantities and clock positions.
+    // Fill the placeholders of observation texts from quantities and clock positions.
     static void Format()
     {
         CatalogProfile profile;
@@ -112,7 +112,7 @@ static class Program
         Console.WriteLine("{0} -> {1}", des.ObsText, f.FormatClock(Array.Find(q, x => x.Column_ID == "COL_ID_CLK1"), 6, null, null));
     }
 
-    // Job 4: the observation entry control in a form; a preset code, a quantity, then OK.
+    // The observation entry control in a form; a preset code, a quantity, then OK.
     static void Entry(int seconds)
     {
         CatalogProfile profile;

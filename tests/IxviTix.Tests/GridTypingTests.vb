@@ -5,7 +5,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports IxviTix
 
 ''' <summary>
-''' Issue 24: what is typed with the keyboard into a grid cell edited in place (the shipped
+''' What is typed with the keyboard into a grid cell edited in place (the shipped
 ''' [General] TouchKeyboard=0) stays in the cell and is saved once the cell is left. Clicks and
 ''' keys are window messages, handled as the message loop hands them on.
 ''' </summary>

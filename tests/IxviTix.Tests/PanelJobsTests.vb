@@ -6,7 +6,7 @@ Imports IxviTix
 Imports TORLATIX.WinCanCOMM_V4
 
 ''' <summary>
-''' Issue 19: the IBAK camera panel (TabControlIBAK), the Japanese free-text buttons (TabControl1,
+''' The IBAK camera panel (TabControlIBAK), the Japanese free-text buttons (TabControl1,
 ''' Resources\Settings.mdb), the inclination file and its graph, the satellites list and the Clean
 ''' tab, through Form1's own handlers on a new project over the WinCanCOMM and grabber stand-ins.
 ''' The Japanese standard is behind the licence check: these tests set Standard themselves.

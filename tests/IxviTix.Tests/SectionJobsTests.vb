@@ -4,7 +4,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports IxviTix
 
 ''' <summary>
-''' Issue 16: sections and inspection data (Video tab: explorer group "S" with UltraGridSec, TabData
+''' Sections and inspection data (Video tab: explorer group "S" with UltraGridSec, TabData
 ''' with the section and inspection detail grids) on a project made and opened by Form1's own code.
 ''' </summary>
 Public Class SectionJobsTests

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports IxviTix
 
 ''' <summary>
-''' Issue 14: the program's start (Form1_Load: settings, licence check, language, main window) and
+''' The program's start (Form1_Load: settings, licence check, language, main window) and
 ''' its end (Exit button), through Form1's own code as the program runs it.
 ''' </summary>
 Public Class StartJobsTests
