@@ -260,9 +260,9 @@ Partial Public Class Form1
                             Try
 
                                 ' The pad title is caption plus unit, for example "Length m".
-                                Dim iru As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
+                                Dim numPad As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
 
-                                If checkform(iru) = 0 Then iru.Show()
+                                If checkform(numPad) = 0 Then numPad.Show()
                             Catch ex As Exception
 
 
@@ -279,9 +279,9 @@ Partial Public Class Form1
                             ' section, are dropped.
                             Dim test As String = source.Configs("General").Get("NUMPAD")
                             If test = "1" Then
-                                Dim iru As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
+                                Dim numPad As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
 
-                                If checkform(iru) = 0 Then iru.Show()
+                                If checkform(numPad) = 0 Then numPad.Show()
 
                             End If
 
@@ -315,9 +315,9 @@ Partial Public Class Form1
 
                             Try
 
-                                Dim iru As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
+                                Dim numPad As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
 
-                                If checkform(iru) = 0 Then iru.Show()
+                                If checkform(numPad) = 0 Then numPad.Show()
 
                             Catch ex As Exception
 
@@ -334,8 +334,8 @@ Partial Public Class Form1
                         Else
 
                             'Open the Keybord
-                            Dim iru As New frmKeyboard(Me, lang, cp.par.Caption, UltraGridObs, Nothing)
-                            iru.Show()
+                            Dim keyboardForm As New frmKeyboard(Me, lang, cp.par.Caption, UltraGridObs, Nothing)
+                            keyboardForm.Show()
 
                         End If
 
@@ -350,9 +350,9 @@ Partial Public Class Form1
 
                             Try
 
-                                Dim iru As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
+                                Dim numPad As New frmNumPad(Me, cp.par.Caption + " " + cp.par.Unit, UltraGridObs, Nothing, 0)
 
-                                If checkform(iru) = 0 Then iru.Show()
+                                If checkform(numPad) = 0 Then numPad.Show()
                             Catch ex As Exception
 
                             End Try
@@ -366,8 +366,8 @@ Partial Public Class Form1
                             UltraGridObs.PerformAction(24)
                         Else
 
-                            Dim iru As New frmKeyboard(Me, lang, cp.par.Caption, UltraGridObs, Nothing)
-                            iru.Show()
+                            Dim keyboardForm As New frmKeyboard(Me, lang, cp.par.Caption, UltraGridObs, Nothing)
+                            keyboardForm.Show()
 
                         End If
                     ElseIf cp.par.TypeFlags = 512 Or cp.par.TypeFlags = 256 Then

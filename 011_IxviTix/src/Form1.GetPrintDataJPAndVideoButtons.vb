@@ -71,8 +71,8 @@ Partial Public Class Form1
             ' Built-in Japanese font and CMap from iTextSharp's CJK support. NOT_EMBEDDED means
             ' the PDF viewer must supply the font.
             Dim bf As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.CreateFont("HeiseiKakuGo-W5", "UniJIS-UCS2-H", iTextSharp.text.pdf.BaseFont.NOT_EMBEDDED)
-            Dim deri As iTextSharp.text.Font = New iTextSharp.text.Font(bf, 8)
-            Dim text As iTextSharp.text.Paragraph = New iTextSharp.text.Paragraph(osdid, deri)
+            Dim cjkFont As iTextSharp.text.Font = New iTextSharp.text.Font(bf, 8)
+            Dim text As iTextSharp.text.Paragraph = New iTextSharp.text.Paragraph(osdid, cjkFont)
 
 
             pdfdoc.NewPage()

@@ -313,7 +313,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub row_changed(ByVal sender As Object, ByVal e As DataRowChangeEventArgs)
-        Dim cgue As Integer
+        Dim rowsUpdated As Integer
 
         Try
 
@@ -324,7 +324,7 @@ Partial Public Class Form1
 
                     ' Sections are written before inspections. Each write has its own handler, so
                     ' a failed section update does not stop the inspection update.
-                    cgue = myOleDbDataAdapter25.Update(mydataset25, "SectionsOnly")
+                    rowsUpdated = myOleDbDataAdapter25.Update(mydataset25, "SectionsOnly")
                     ' Marks the saved rows Unchanged so the same edits are not sent again on the
                     ' next change event.
                     mydataset25.AcceptChanges()
@@ -336,7 +336,7 @@ Partial Public Class Form1
 
             If mydataset26.Tables("InspectionsOnly").Rows(0).RowState.Equals(DataRowState.Modified) Then
                 Try
-                    cgue = myOleDbDataAdapter26.Update(mydataset26, "InspectionsOnly")
+                    rowsUpdated = myOleDbDataAdapter26.Update(mydataset26, "InspectionsOnly")
                     mydataset26.AcceptChanges()
                 Catch ex As Exception
                     log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")

@@ -7,7 +7,7 @@ Partial Public Class clsStrings
     ''' but no rows, so the layout code below still finds its columns.
     ''' </summary>
     Public Function ISY96_FillCombo(ByVal field As String) As Infragistics.Win.UltraWinGrid.UltraCombo
-        Dim u2e As New Infragistics.Win.UltraWinGrid.UltraCombo
+        Dim combo As New Infragistics.Win.UltraWinGrid.UltraCombo
         Dim v As New clsValuelist
         Dim dt As New DataTable
         ' Both columns are strings, so numeric codes such as "0" or "80" are bound and compared as
@@ -231,20 +231,20 @@ Partial Public Class clsStrings
         dt.AcceptChanges()
         ' With no data member the table itself is the bound list, which is why its columns appear
         ' under band 0 below.
-        u2e.SetDataBinding(dt, Nothing)
-        u2e.ValueMember = "ID"
-        u2e.DisplayMember = "Value"
+        combo.SetDataBinding(dt, Nothing)
+        combo.ValueMember = "ID"
+        combo.DisplayMember = "Value"
         ' The ID stays bound as the value member but is hidden, so the list shows only the
         ' readable text.
-        u2e.DisplayLayout.Bands(0).Columns("ID").Hidden = True
-        u2e.DisplayLayout.Bands(0).Columns("Value").Width = 400
+        combo.DisplayLayout.Bands(0).Columns("ID").Hidden = True
+        combo.DisplayLayout.Bands(0).Columns("Value").Width = 400
         ' An empty caption, a 400 px width and bold 25 pt text keep each entry large enough to tap
         ' on a touch screen.
-        u2e.DisplayLayout.Bands(0).Columns("Value").Header.Caption = ""
-        u2e.DisplayLayout.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
-        u2e.DisplayLayout.Appearance.FontData.SizeInPoints = 25
+        combo.DisplayLayout.Bands(0).Columns("Value").Header.Caption = ""
+        combo.DisplayLayout.Appearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
+        combo.DisplayLayout.Appearance.FontData.SizeInPoints = 25
 
-        Return u2e
+        Return combo
     End Function
 #End Region
 
