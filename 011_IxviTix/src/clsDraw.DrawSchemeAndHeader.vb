@@ -44,7 +44,7 @@ Partial Public Class clsDraw
             gfx.DrawLine(penHair, New XPoint(entire - entire * 0.05, 35), New XPoint(entire - entire * 0.05, boden + 20))
             Try
                 Dim logoimage As XImage = XImage.FromFile(logo)
-                gfx.DrawImage(logoimage, 45, 45, 40 / (CType(logoimage.PixelHeight, Double) / CType(logoimage.PixelWidth, Double)), 40)
+                gfx.DrawImage(logoimage, 45, 45, 40 / (logoimage.PixelHeight / logoimage.PixelWidth), 40)
             Catch ex As Exception
             End Try
 

@@ -19,7 +19,7 @@ namespace Aga.Controls.Tree.NodeControls
         {
             if (node == null || node.Tag == null || string.IsNullOrEmpty(DataPropertyName))
                 return null;
-            PropertyInfo pi = ((object)node.Tag).GetType().GetProperty(DataPropertyName,
+            PropertyInfo pi = node.Tag.GetType().GetProperty(DataPropertyName,
                 BindingFlags.Public | BindingFlags.Instance);
             return pi == null ? null : pi.GetValue(node.Tag, null);
         }

@@ -185,7 +185,7 @@ Public Class SectionJobsTests
     Private Shared Sub PickFromList(ByVal grid As UltraGrid, ByVal value As String)
         Dim list As ComboBox = grid.View.Controls.OfType(Of ComboBox)().Single(Function(c) c.Visible)
         For i As Integer = 0 To list.Items.Count - 1
-            If CType(list.Items(i), Object).Value.ToString() = value Then list.SelectedIndex = i
+            If list.Items(i).Value.ToString() = value Then list.SelectedIndex = i
         Next
         grid.PerformAction(UltraGridAction.ExitEditMode)
     End Sub
