@@ -111,8 +111,7 @@ namespace DTS
 					// Result is c_m * period / 2e9, the one-way distance per sample; with index
 					// 1.48 and 10 ns, about 1.01 m.
 					var temp1 = 2000000000.0 / (c_sub_m * sample_period);
-					var temp2 = 1.0 / temp1;
-					return temp2;
+					return 1.0 / temp1;
 				}
 			}
 

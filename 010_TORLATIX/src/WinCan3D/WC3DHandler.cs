@@ -1867,8 +1867,7 @@ namespace TORLATIX.WinCan3D
         /// </summary>
         public object SelectSectionAsSatellite()
         {
-            object ret = null;
-            return ret;
+            return null;
         }
 
         private string DecStr(double value)
