@@ -51,9 +51,9 @@ Partial Public Class Form1
 
                 If cp.current Then
 
-                    ' TypeFlags 512 or 256 only clears the table and keeps the suffix in
+                    ' Clock2 or Clock1 only clears the table and keeps the suffix in
                     ' cpString. No entry form is opened for them.
-                    If cp.par.TypeFlags = 512 Or cp.par.TypeFlags = 256 Then
+                    If cp.par.TypeFlags = ObsEntryTypeFlag.Clock2 Or cp.par.TypeFlags = ObsEntryTypeFlag.Clock1 Then
                         ShowClock(1)
                         dt.Clear()
                         cpString = cp.par.Suffix
@@ -249,13 +249,13 @@ Partial Public Class Form1
                         'mitteilen
                         fol = New frmObsList(Me, dt, lc.Caption, UltraGridObs, 1)
                         fol.Show()
-                    ElseIf cp.par.TypeFlags = 32768 Then
+                    ElseIf cp.par.TypeFlags = ObsEntryTypeFlag.Quant2 Then
 
-                        ' With TouchKeyboard "0" the grid's own Value cell gets action 24 and
+                        ' With TouchKeyboard "0" the grid's own Value cell enters edit mode and
                         ' no on-screen pad opens. UltraGridObs.ActiveRow must not be Nothing.
                         If TouchKeyboard = "0" Then
                             UltraGridObs.ActiveCell = UltraGridObs.ActiveRow.Cells("Value")
-                            UltraGridObs.PerformAction(24)
+                            UltraGridObs.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode)
                         Else
                             Try
 
@@ -302,15 +302,15 @@ Partial Public Class Form1
                         Catch ex As Exception
 
                         End Try
-                    ElseIf cp.par.TypeFlags = 16384 _
-                    Or cp.par.TypeFlags = 32768 _
-                    Or cp.par.TypeFlags = 65536 _
-                    Or cp.par.TypeFlags = 8192 Then
+                    ElseIf cp.par.TypeFlags = ObsEntryTypeFlag.Quant1 _
+                    Or cp.par.TypeFlags = ObsEntryTypeFlag.Quant2 _
+                    Or cp.par.TypeFlags = ObsEntryTypeFlag.Quant3 _
+                    Or cp.par.TypeFlags = ObsEntryTypeFlag.Other1 Then
 
 
                         If TouchKeyboard = "0" Then
                             UltraGridObs.ActiveCell = UltraGridObs.ActiveRow.Cells("Value")
-                            UltraGridObs.PerformAction(24)
+                            UltraGridObs.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode)
                         Else
 
                             Try
@@ -324,13 +324,13 @@ Partial Public Class Form1
                             End Try
 
                         End If
-                    ElseIf cp.par.TypeFlags = 131072 Or cp.par.TypeFlags = 1 Then
+                    ElseIf cp.par.TypeFlags = ObsEntryTypeFlag.Remarks Or cp.par.TypeFlags = ObsEntryTypeFlag.Memo Then
 
 
 
                         If TouchKeyboard = "0" Then
                             UltraGridObs.ActiveCell = UltraGridObs.ActiveRow.Cells("Value")
-                            UltraGridObs.PerformAction(24)
+                            UltraGridObs.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode)
                         Else
 
                             'Open the Keybord
@@ -340,12 +340,12 @@ Partial Public Class Form1
                         End If
 
 
-                    ElseIf cp.par.TypeFlags = 16384 Then
+                    ElseIf cp.par.TypeFlags = ObsEntryTypeFlag.Quant1 Then
 
 
                         If TouchKeyboard = "0" Then
                             UltraGridObs.ActiveCell = UltraGridObs.ActiveRow.Cells("Value")
-                            UltraGridObs.PerformAction(24)
+                            UltraGridObs.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode)
                         Else
 
                             Try
@@ -358,19 +358,19 @@ Partial Public Class Form1
                             End Try
 
                         End If
-                    ElseIf cp.par.TypeFlags = 131072 Then
+                    ElseIf cp.par.TypeFlags = ObsEntryTypeFlag.Remarks Then
 
 
                         If TouchKeyboard = "0" Then
                             UltraGridObs.ActiveCell = UltraGridObs.ActiveRow.Cells("Value")
-                            UltraGridObs.PerformAction(24)
+                            UltraGridObs.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.EnterEditMode)
                         Else
 
                             Dim keyboardForm As New frmKeyboard(Me, lang, cp.par.Caption, UltraGridObs, Nothing)
                             keyboardForm.Show()
 
                         End If
-                    ElseIf cp.par.TypeFlags = 512 Or cp.par.TypeFlags = 256 Then
+                    ElseIf cp.par.TypeFlags = ObsEntryTypeFlag.Clock2 Or cp.par.TypeFlags = ObsEntryTypeFlag.Clock1 Then
 
 
                         ShowClock(1)
