@@ -23,7 +23,8 @@ Public Class Form1
 
                 ' The file's text is the project folder name relative to the executable. Without
                 ' the file, the project is expected beside the executable.
-                EntireFile = strFile.ReadToEnd()
+                EntireFile = strFile.ReadToEnd().TrimEnd(ControlChars.Cr, ControlChars.Lf)
+                strFile.Close()
             End If
             bdir = New DirectoryInfo(Path.GetDirectoryName(Application.ExecutablePath) & "\" & EntireFile)
             If Directory.Exists(Path.GetDirectoryName(Application.ExecutablePath) & "\" & EntireFile & "\DB\") Then
@@ -79,11 +80,14 @@ Public Class Form1
             Dim da As New OleDbDataAdapter(cmd)
 
             conn.Open()
-            da.Fill(dt)
-            ' Columns exist only after binding, so every column lookup below depends on this
-            ' order.
-            DataGridView1.DataSource = dt
-            conn.Close()
+            Try
+                da.Fill(dt)
+                ' Columns exist only after binding, so every column lookup below depends on this
+                ' order.
+                DataGridView1.DataSource = dt
+            Finally
+                conn.Close()
+            End Try
 
             DataGridView1.Columns("S_Counter").HeaderText = "#"
             DataGridView1.Columns("S_Counter").Width = "40"
