@@ -397,7 +397,7 @@ Namespace DTSEnterprise.DTSManager
                         Dim probeGuidBuffer As Byte() = reader.ReadBytes(CInt(DTSFileHeader.MAX_PROBE_GUID_LENGTH))
                         ' Only 72 of the 74 bytes are decoded, giving 36 UTF-16 characters. The
                         ' last two bytes are ignored.
-                        Me.probeGuid = System.Text.Encoding.Unicode.GetString(probeGuidBuffer, 0, 72)
+                        Me.probeGuid = System.Text.Encoding.Unicode.GetString(probeGuidBuffer, 0, 72).TrimEnd(ControlChars.NullChar)
                     End If
                 Else
                     If Me.headerVersion >= HeaderVersion.VER_DBL_ENDED Then
@@ -454,14 +454,12 @@ Namespace DTSEnterprise.DTSManager
                 writer.Write(len)
 
                 ' -- This information comes from VER_DBL_ENDED
-                Me.fiberBreak = True
-                Me.doubleEnded = True
 
                 ' -- This information comes from VER_3_4
 
                 writer.Write(Me.hwConfig)
                 writer.Write(CType(If(Me.fiberBreak, 1, 0), Int32))
-                writer.Write(Me.laserPower)
+                writer.Write(CType(Me.laserPower, Int32))
                 writer.Write(CType(If(Me.doubleEnded, 1, 0), Int32))
                 writer.Write(Me.acquisitionParameters)
                 writer.Write(Me.RCStart)
@@ -474,7 +472,7 @@ Namespace DTSEnterprise.DTSManager
 
                 ' The GUID is cut or zero-padded to exactly 74 bytes. Read decodes only the first
                 ' 72.
-                Dim probeguidBuffer As Byte() = System.Text.Encoding.Unicode.GetBytes(Me.probeGuid)
+                Dim probeguidBuffer As Byte() = System.Text.Encoding.Unicode.GetBytes(If(Me.probeGuid, String.Empty))
                 writer.Write(probeguidBuffer, 0, CInt(Math.Min(probeguidBuffer.Length, CLng(DTSFileHeader.MAX_PROBE_GUID_LENGTH))))
                 Dim j As Integer = 0
                 For j = 0 To DTSFileHeader.MAX_PROBE_GUID_LENGTH - probeguidBuffer.Length - 1
