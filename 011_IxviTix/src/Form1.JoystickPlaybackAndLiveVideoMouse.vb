@@ -451,10 +451,10 @@ Partial Public Class Form1
             End If
 
 
-            ' Name pattern: section__observation__HHmmss__ID, e.g. "S1__Crack__143005__42". Two
-            ' grabs for the same observation within one second get the same name. If a query
+            ' Name pattern: section__observation__HHmmssfff__ID, e.g. "S1__Crack__143005123__42". Two
+            ' grabs for the same observation within one second get distinct names. If a query
             ' failed, its part is empty.
-            Dim filename As String = selection2 & "__" & selection & "__" & DateTime.Now.ToString("HHmmss") & "__" & soid
+            Dim filename As String = selection2 & "__" & selection & "__" & DateTime.Now.ToString("HHmmssfff") & "__" & soid
             filename = CleanFilename(filename, "")
             Dim imageName As String = currentprojectfotos & "\" & soid & "\" & filename
             Grabber.GrabPicture(imageName, TORLATIX.Tech.Multimedia.enmPictureTypes.enmJPG)

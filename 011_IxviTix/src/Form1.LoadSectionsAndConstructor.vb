@@ -358,9 +358,9 @@ Partial Public Class Form1
 
             End Try
 
-            ' Example: start node "A1", end node "B2", taken at 14:05:09 gives "A1_B2_140509.jpg".
-            ' Two captures in the same second produce the same name.
-            ImageName = ManHoleNotClosed & "_" & ManHoleEndNotClosed & "_" & DateTime.Now.ToString("HHmmss") & ".jpg"
+            ' Example: start node "A1", end node "B2", taken at 14:05:09.123 gives
+            ' "A1_B2_140509123.jpg". Two captures in the same second get distinct names.
+            ImageName = ManHoleNotClosed & "_" & ManHoleEndNotClosed & "_" & DateTime.Now.ToString("HHmmssfff") & ".jpg"
             ImageName = CleanFilename(ImageName, "")
             srcFile = currentprojectfotos & "\" & ImageName
         Catch ex As Exception

@@ -67,11 +67,11 @@ Partial Public Class Form1
             Catch ex As Exception
             End Try
 
-            ' For start node "A1" and end node "B2" at 14:05:09 this gives "A1_B2_140509". If the
-            ' node lookup failed, the "_" placeholders stay and the result is "____140509". Names
-            ' only differ by the second, so two grabs within one second of each other get the same
-            ' name.
-            filename = seccode + "_" + musecode + "_" + DateTime.Now.ToString("HHmmss")
+            ' For start node "A1" and end node "B2" at 14:05:09.123 this gives "A1_B2_140509123". If the
+            ' node lookup failed, the "_" placeholders stay and the result is "____140509123". Names
+            ' differ by the millisecond, so two grabs within one second of each other get distinct
+            ' names.
+            filename = seccode + "_" + musecode + "_" + DateTime.Now.ToString("HHmmssfff")
             filename = CleanFilename(filename, "")
 
             bfoto = currentprojectfotos + "\" + filename
@@ -103,9 +103,13 @@ Partial Public Class Form1
 
             Try
                 If lightmode = 1 Then
-                    ' Image.FromFile keeps the file open for as long as the image is shown in the
-                    ' preview box.
-                    PictureBoxLMF.Image = System.Drawing.Image.FromFile(bfoto)
+                    ' The preview shows a copy, so the file is released and the previous preview
+                    ' image is disposed.
+                    Dim oldImage As System.Drawing.Image = PictureBoxLMF.Image
+                    Using loaded As System.Drawing.Image = System.Drawing.Image.FromFile(bfoto)
+                        PictureBoxLMF.Image = New System.Drawing.Bitmap(loaded)
+                    End Using
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                     PictureBoxLMF.Visible = True
                 End If
 
@@ -136,18 +140,18 @@ Partial Public Class Form1
             If currentproject = Nothing Then Exit Function
             Dim dinfo As DirectoryInfo
 
-            Dim freeSpace As Double = 2.0
+            Dim freeSpace As Double = 0.0
 
             dinfo = New DirectoryInfo(currentproject)
             Try
                 freeSpace = Math.Round(My.Computer.FileSystem.GetDriveInfo(dinfo.Root.ToString).AvailableFreeSpace / 1000000000, 2)
             Catch ex As Exception
-
+                log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
             End Try
-            ' A failed drive query and a true zero both report 2.0. So does anything under
-            ' 5,000,000 bytes, because it rounds to 0.
+            ' A failed drive query is logged and reports 0, as does a true zero. So does anything
+            ' under 5,000,000 bytes, because it rounds to 0.
             If freeSpace = 0 Then
-                Return 2.0
+                Return 0.0
             End If
             Return freeSpace
 
@@ -292,7 +296,7 @@ Partial Public Class Form1
 
                 Me.UltraGridCV.DisplayLayout.Bands(0).Columns("SO_OpCode").Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Button
                 Me.UltraGridCV.DisplayLayout.Bands(0).Columns("SO_OpCode").Width = 200
-                Me.UltraGridCV.DisplayLayout.Bands(0).Columns("Value").ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.Always
+                Me.UltraGridCV.DisplayLayout.Bands(0).Columns("SO_OpCode").ButtonDisplayStyle = Infragistics.Win.UltraWinGrid.ButtonDisplayStyle.Always
                 Me.UltraGridCV.DisplayLayout.Override.DefaultRowHeight = 45
             End If
             ' This is applied after either layout, so the Dandas standard always ends with a

@@ -154,13 +154,18 @@ Public Class VideoJobsTests
         Sta(Sub()
                 Dim f As Form1 = OpenProject("Photo")
                 Dim soid As String = f.cS.SectionInspectionObservationID
+                ' Two grabs of each kind in quick succession keep both photos.
                 Click(f.ButtonLMF)
+                Click(f.ButtonLMF)
+                Click(f.Button28)
                 Click(f.Button28)
                 Dim pics As String = Local(f.currentprojectfotos)
                 Dim grabbed = Directory.GetFiles(pics).Select(Function(p) Path.GetFileName(p)).ToArray()
-                Assert.Matches("^MH1_MH2_\d{6}\.jpg$", grabbed.Single())
+                Assert.Equal(2, grabbed.Length)
+                Assert.All(grabbed, Sub(g) Assert.Matches("^MH1_MH2_\d{9}\.jpg$", g))
                 Dim perObs = Directory.GetFiles(Path.Combine(pics, soid)).Select(Function(p) Path.GetFileName(p)).ToArray()
-                Assert.Matches("^SEC1__Crack__\d{6}__" & Regex.Escape(soid) & "\.jpg$", perObs.Single())
+                Assert.Equal(2, perObs.Length)
+                Assert.All(perObs, Sub(g) Assert.Matches("^SEC1__Crack__\d{9}__" & Regex.Escape(soid) & "\.jpg$", g))
                 Using img As Drawing.Image = Drawing.Image.FromFile(Path.Combine(pics, grabbed(0)))
                     Assert.Equal(Drawing.Imaging.ImageFormat.Jpeg.Guid, img.RawFormat.Guid)
                 End Using
