@@ -265,7 +265,7 @@ Partial Public Class Form1
 			cell = TryCast(UIE.GetContext(GetType(Infragistics.Win.UltraWinGrid.UltraGridCell)), Infragistics.Win.UltraWinGrid.UltraGridCell)
 
 			If CType(sender, UltraGrid).Name = "UltraGridObs" Then
-				If cell.Row.Cells("ID").Value = "Foto_Flag" Then
+				If Not IsNothing(cell) AndAlso cell.Row.Cells("ID").Value = "Foto_Flag" Then
 					Try
 						If Not IsDBNull(UltraGridObs.Rows(cell.Row.Index).Cells("Value").Value) Then
 							frmQuestion = New frmQuestion(Me, 8, cell.Row.Index)
@@ -348,13 +348,13 @@ Partial Public Class Form1
 		Try
 			If Standard = "NEN" Or Standard = "FIN" Then
 				' Any value other than "1", including null, shows the left arrow.
-				If UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+				If Not IsDBNull(UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value) AndAlso UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
 					UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images("Blue Arrow Right.png")
 				Else
 					UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images("Blue Arrow Left.png")
 				End If
 			ElseIf Standard = "SERB" Then
-				If UltraGrid5.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+				If Not IsDBNull(UltraGrid5.Rows(0).Cells("S_SectionFlow").Value) AndAlso UltraGrid5.Rows(0).Cells("S_SectionFlow").Value = "1" Then
 					UltraGrid5.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images("Blue Arrow Right.png")
 				Else
 					UltraGrid5.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images("Blue Arrow Left.png")

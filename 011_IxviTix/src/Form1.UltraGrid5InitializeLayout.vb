@@ -447,7 +447,7 @@ Partial Public Class Form1
                     ' this handler. A value equal to "1" gets the right arrow. Any other string
                     ' value, including an empty one, gets the left arrow. The two image names must
                     ' match the keys stored in ImageList1.
-                    If UltraGrid5.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                    If Not IsDBNull(UltraGrid5.Rows(0).Cells("S_SectionFlow").Value) AndAlso UltraGrid5.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                         UltraGrid5.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images.Item("Blue Arrow Right.png")
                     Else
                         UltraGrid5.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images.Item("Blue Arrow Left.png")
@@ -491,7 +491,7 @@ Partial Public Class Form1
                 UltraGrid5.DisplayLayout.Bands(0).Columns("S_SectionFlow").Header.Caption = ""
                 UltraGrid5.DisplayLayout.Bands(0).Columns("S_SectionFlow").Width = VK_DOWN
                 Try
-                    If UltraGrid5.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                    If Not IsDBNull(UltraGrid5.Rows(0).Cells("S_SectionFlow").Value) AndAlso UltraGrid5.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                         UltraGrid5.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images.Item("Blue Arrow Right.png")
                     Else
                         UltraGrid5.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images.Item("Blue Arrow Left.png")

@@ -167,7 +167,7 @@ Partial Public Class Form1
                 Try
                     ' Any value other than "1" selects the left arrow, so a blank or unexpected
                     ' flow code reads as the left direction on screen.
-                    If UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                    If Not IsDBNull(UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value) AndAlso UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                         UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images("Blue Arrow Right.png")
                     Else
                         UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images("Blue Arrow Left.png")
@@ -260,7 +260,7 @@ Partial Public Class Form1
                     ' this line compiles only with Option Strict Off. Only the exact value "1"
                     ' shows the right arrow. Every other value, including an empty cell, shows the
                     ' left arrow, unless the comparison itself fails.
-                    If UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                    If Not IsDBNull(UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value) AndAlso UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                         ' The arrow is drawn as the cell's background image, not as cell content.
                         ' The image is looked up in ImageList1 by its key, so renaming that image
                         ' in the list changes what is shown here.

@@ -213,7 +213,7 @@ Public Class clsDE
                     If Form1.Standard = "FIN" Or Form1.Standard = "NEN" Or Form1.Standard = "SERB" Then
 
                         Try
-                            If Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                            If Not IsDBNull(Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value) AndAlso Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                                 sign2 = drSec.Item("S_StartNode")
                                 startNode2 = drSec.Item("S_EndNode")
                                 countDir2 = " ~> "
@@ -320,7 +320,7 @@ Public Class clsDE
                 If Form1.Standard = "FIN" Or Form1.Standard = "NEN" Or Form1.Standard = "SERB" Then
 
                     Try
-                        If Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                        If Not IsDBNull(Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value) AndAlso Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                             str3 = drSec.Item("S_StartNode")
                             startNode3 = drSec.Item("S_EndNode")
                             countDir3 = " ~> "
@@ -448,7 +448,7 @@ Public Class clsDE
             ElseIf Form1.Standard = "FIN" Or Form1.Standard = "SERB" Then
 
                 Try
-                    If Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                    If Not IsDBNull(Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value) AndAlso Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                         startNode = drSec.Item("S_StartNode")
                         endNode = drSec.Item("S_EndNode")
                         countDir = " ~> "
@@ -759,7 +759,7 @@ Public Class clsDE
                 Dim dand As New clsGeneralFunctions
 
                 Try
-                    If Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                    If Not IsDBNull(Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value) AndAlso Form1.UltraGridSectionDetails.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                         startNode = drSec.Item("S_StartNode")
                         endNode = drSec.Item("S_EndNode")
                         countDir = " ~> "
