@@ -46,7 +46,7 @@ Partial Public Class Form1
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Header.Caption = langSettings.S_StartStreet.Caption
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Width = 120
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_Catchment").Header.Caption = langSettings.S_Catchment.Caption
-                UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Width = 100
+                UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_Catchment").Width = 100
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_Division").Hidden = True
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_Spare1").Hidden = True
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_SectionUse").Hidden = True
@@ -825,7 +825,7 @@ Partial Public Class Form1
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Header.Caption = langSettings.S_StartStreet.Caption
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Width = 120
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_SectionType").Header.Caption = langSettings.S_SectionType.Caption
-                UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Width = 150
+                UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_SectionType").Width = 150
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_PipeDia").Hidden = True
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_PipeWidth").Hidden = True
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_PipeShape").Hidden = True
@@ -847,7 +847,7 @@ Partial Public Class Form1
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Header.Caption = langSettings.S_StartStreet.Caption
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Width = 120
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_SectionType").Header.Caption = langSettings.S_SectionType.Caption
-                UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_StartStreet").Width = 150
+                UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_SectionType").Width = 150
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_PipeDia").Hidden = True
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_PipeWidth").Hidden = True
                 UltraGridSectionDetails.DisplayLayout.Bands(0).Columns("S_PipeShape").Hidden = True
