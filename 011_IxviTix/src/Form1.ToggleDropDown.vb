@@ -213,7 +213,7 @@ Partial Public Class Form1
                         ' the sender grid. Any value other than "1" becomes "1" with the right
                         ' arrow; "1" becomes "0" with the left arrow.
                         Try
-                            If oGrid.Rows(0).Cells("S_SectionFlow").Value = "1" Then
+                            If Not IsDBNull(oGrid.Rows(0).Cells("S_SectionFlow").Value) AndAlso oGrid.Rows(0).Cells("S_SectionFlow").Value = "1" Then
                                 oGrid.Rows(0).Cells("S_SectionFlow").Value = "0"
                                 oGrid.Rows(0).Cells("S_SectionFlow").Appearance.ImageBackground = ImageList1.Images("Blue Arrow Left.png")
                             Else
