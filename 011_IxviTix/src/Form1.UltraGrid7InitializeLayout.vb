@@ -495,7 +495,7 @@ Partial Public Class Form1
                 UltraGrid7.DisplayLayout.Bands(0).Columns("SI_Cleaned").Header.Caption = langSettings.SI_Cleaned.Caption
                 UltraGrid7.DisplayLayout.Bands(0).Columns("SI_Cleaned").ValueList = d_struct.ENITA_FillCombo("SI_Cleaned")
                 UltraGrid7.DisplayLayout.Bands(0).Columns("SI_InspectedLength").Header.Caption = langSettings.SI_InspectedLength.Caption
-                UltraGrid7.DisplayLayout.Bands(0).Columns("SI_InspectedLength").ValueList = d_struct.POR_FillCombo("SI_InspectedLength")
+                UltraGrid7.DisplayLayout.Bands(0).Columns("SI_InspectedLength").ValueList = d_struct.ENITA_FillCombo("SI_InspectedLength")
                 UltraGrid7.DisplayLayout.Bands(0).Columns("SI_Memo").Hidden = True
             ElseIf Standard = "NEN" Then
                 ' NEN takes its Cleaned list from BENEFillCombo. It shows Camera and Preset with
