@@ -26,7 +26,7 @@ Partial Public Class Form1
 
                         If UltraGridObs.Rows(i).Cells("ID").Value = CurrentParameters(j).par.Column_ID Then
 
-                            If IsDBNull(UltraGridObs.Rows(i).Cells("Value").Value) = True Or IsNothing(IsDBNull(UltraGridObs.Rows(i).Cells("Value").Value)) Then
+                            If IsDBNull(UltraGridObs.Rows(i).Cells("Value").Value) = True Or IsNothing(UltraGridObs.Rows(i).Cells("Value").Value) Then
                                 UltraGridObs.Rows(i).Cells("Value").Appearance.Image = ImageList1.Images("Excl.png")
                                 UltraGridObs.Rows(i).Cells("Value").Appearance.ImageHAlign = Infragistics.Win.HAlign.Right
                                 _c = False
@@ -41,18 +41,18 @@ Partial Public Class Form1
                                 End If
                             ElseIf CurrentParameters(j).par.DataType = "DEC" Then
                                 Dim _d As Decimal
+                                Dim _ok As Boolean = True
                                 Try
-                                    ' If the assignment throws, _d stays 0 and 0 is range-checked
-                                    ' instead.
+                                    ' If the assignment throws, the cell is marked as not valid.
                                     _d = UltraGridObs.Rows(i).Cells("Value").Value
                                     Debug.WriteLine(_d)
                                 Catch ex As Exception
-
+                                    _ok = False
                                 End Try
 
                                 ' Both bounds are inclusive: with range 0 to 100, 100 passes and
                                 ' 100.5 fails.
-                                If Convert.ToDouble(_d) < CurrentParameters(j).par.RangeForm Or Convert.ToDouble(_d) > CurrentParameters(j).par.RangeTo Then
+                                If Not _ok Or Convert.ToDouble(_d) < CurrentParameters(j).par.RangeForm Or Convert.ToDouble(_d) > CurrentParameters(j).par.RangeTo Then
                                     UltraGridObs.Rows(i).Cells("Value").Appearance.Image = ImageList1.Images("Excl.png")
                                     UltraGridObs.Rows(i).Cells("Value").Appearance.ImageHAlign = Infragistics.Win.HAlign.Right
                                     _c = False
@@ -64,16 +64,18 @@ Partial Public Class Form1
                                 End If
                             ElseIf CurrentParameters(j).par.DataType = "INT" Then
                                 Dim _d As Integer
+                                Dim _whole As Boolean = True
                                 Try
                                     ' Assigning a fractional value to an Integer rounds it, so
-                                    ' "3.6" becomes 4 and fails a range of 1 to 3.
+                                    ' "3.6" is compared with 4 and is marked as not whole.
                                     _d = UltraGridObs.Rows(i).Cells("Value").Value
+                                    _whole = (CDec(UltraGridObs.Rows(i).Cells("Value").Value) = _d)
                                     Debug.WriteLine(_d)
                                 Catch ex As Exception
-
+                                    _whole = False
                                 End Try
 
-                                If _d < CurrentParameters(j).par.RangeForm Or _d > CurrentParameters(j).par.RangeTo Then
+                                If Not _whole Or _d < CurrentParameters(j).par.RangeForm Or _d > CurrentParameters(j).par.RangeTo Then
                                     UltraGridObs.Rows(i).Cells("Value").Appearance.Image = ImageList1.Images("Excl.png")
                                     UltraGridObs.Rows(i).Cells("Value").Appearance.ImageHAlign = Infragistics.Win.HAlign.Right
                                     _c = False
@@ -95,8 +97,8 @@ Partial Public Class Form1
                                 ' For optional parameters, an empty ID or an empty Value is
                                 ' skipped without changing the icon or _c.
                                 If UltraGridObs.Rows(i).Cells("ID").Value = "" Then
-                                ElseIf IsDBNull(UltraGridObs.Rows(i).Cells("Value").Value) = True Or IsNothing(IsDBNull(UltraGridObs.Rows(i).Cells("Value").Value)) Then
-                                ElseIf IsNumeric(UltraGridObs.Rows(i).Cells("ID").Value) Then
+                                ElseIf IsDBNull(UltraGridObs.Rows(i).Cells("Value").Value) = True Or IsNothing(UltraGridObs.Rows(i).Cells("Value").Value) OrElse UltraGridObs.Rows(i).Cells("Value").Value.ToString = "" Then
+                                ElseIf CurrentParameters(j).par.DataType = "DEC" Or CurrentParameters(j).par.DataType = "INT" Then
                                     ' A value that passes every check here gets no new icon, so
                                     ' the previous icon stays.
                                     If (CurrentParameters(j).par.DataType = "DEC" Or CurrentParameters(j).par.DataType = "INT") And IsNumeric(UltraGridObs.Rows(i).Cells("Value").Value) = False Then
