@@ -219,6 +219,8 @@ Partial Public Class Form1
                     ' Return skips the section pages, the progress reset and the grid check below.
                     Return
                 Catch ex
+                    log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+                    Return
                 End Try
 
             End If
@@ -252,12 +254,16 @@ Partial Public Class Form1
 
                         currenPage = pdfDoc.AddPage()
 
-                        ' Only DECH has its own graphic here; every other standard, AC included,
-                        ' uses draw.
-                        If Standard = "DECH" Then
-                            draw.drawDECH(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
+                        ' AC and DECH have their own graphics here; every other standard uses
+                        ' draw.
+                        If Standard = "AC" Then
+                            drawAC.draw(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
                         Else
-                            draw.draw(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
+                            If Standard = "DECH" Then
+                                draw.drawDECH(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
+                            Else
+                                draw.draw(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
+                            End If
                         End If
 
                         rows = rows + 1
@@ -460,10 +466,10 @@ Partial Public Class Form1
                 End If
 
                 ' Every earlier file in the PDF folder is deleted before the new report is saved.
-                ' A subdirectory there makes File.Delete throw, and then no report is saved.
+                ' Subdirectories there are left in place.
                 If System.IO.Directory.Exists(Me.currentproject + "\PDF\") Then
 
-                    Dim files() As String = System.IO.Directory.GetFileSystemEntries(Me.currentproject + "\PDF\")
+                    Dim files() As String = System.IO.Directory.GetFiles(Me.currentproject + "\PDF\")
 
                     For Each key In files ' loop over collection
                         System.IO.File.Delete(System.IO.Path.Combine(Me.currentproject + "\PDF\", System.IO.Path.GetFileName(key)))
@@ -517,7 +523,9 @@ Partial Public Class Form1
 
                     currenPage = pdfDoc.AddPage()
 
-                    If Standard = "DECH" Then
+                    If Standard = "AC" Then
+                        drawAC.draw(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
+                    ElseIf Standard = "DECH" Then
                         draw.drawDECH(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
                     Else
                         draw.draw(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
@@ -625,7 +633,9 @@ Partial Public Class Form1
                     selectedSenses = dSensesMain.Select(sectionFilter, sort_sectionPointConnection)
 
                     currenPage = pdfDoc.AddPage()
-                    If Standard = "DECH" Then
+                    If Standard = "AC" Then
+                        drawAC.draw(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
+                    ElseIf Standard = "DECH" Then
                         draw.drawDECH(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
                     Else
                         draw.draw(selectedSenses, selectedSenses, currenPage, pageindex, Me.status, logo)
