@@ -444,7 +444,11 @@ Partial Public Class Form1
             sqlCnn.Close()
 
         Catch ex As Exception
-
+            MessageBox.Show("Error saving the project data.")
+        Finally
+            If sqlCnn IsNot Nothing Then
+                sqlCnn.Close()
+            End If
         End Try
     End Sub
 
