@@ -77,21 +77,23 @@ Partial Public Class Form1
     Sub changeClient()
         Try
             Dim dt As New DataTable
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & currentproject & "\DB\" & currentprojectDB & ";")
+            Using cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & currentproject & "\DB\" & currentprojectDB & ";")
             cn.Open()
             ' The ten "?" placeholders are filled by position, not by name, so grid rows 1 to 10
             ' must stay in the same order as the columns in this SET list. Row 0 holds the client
             ' ID, with single quotes doubled, inside the braces of the GUID text.
             Dim aSql As String = "Update C_T set " & "C_Name = ?, " & "C_InCharge = ?, " & "C_Street = ?, " & "C_POBox = ?, " & " C_Location = ?, " & "C_Phone = ?, " & "C_Fax = ?, " & "C_Email = ?, " & "C_Homepage = ?, " & "C_Remark = ? where C_ID = '{" & Replace(Convert.ToString(UltraGridClient.Rows(0).Cells("Text").Value), "'", "''") & "}';"
             Dim cm As OleDbCommand = New OleDbCommand(aSql, cn)
-            ' Rows 1 through 10 must exist. If one is missing the exception is swallowed and the
+            ' Rows 1 through 10 must exist. If one is missing the exception is logged and the
             ' record is not updated at all.
             For i As Integer = 1 To 10
                 cm.Parameters.AddWithValue("?", Convert.ToString(UltraGridClient.Rows(i).Cells("Text").Value))
             Next
             Dim reader As Integer = cm.ExecuteNonQuery
             cn.Close()
+            End Using
         Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe(), "Error Information.")
         End Try
     End Sub
 
