@@ -191,7 +191,7 @@ Partial Public Class Form1
 
 
             If e.Button = MouseButtons.Right Then
-                Dim hitUie As UIElement = UltraGrid1.DisplayLayout.UIElement.ElementFromPoint(e.Location)
+                Dim hitUie As UIElement = UltraGridSec.DisplayLayout.UIElement.ElementFromPoint(e.Location)
                 If hitUie Is Nothing OrElse hitUie.Parent Is Nothing Then
                     Return
                 End If
@@ -200,7 +200,7 @@ Partial Public Class Form1
                 ' Only a hit on a cell makes its row active and opens the menu. Clicks on
                 ' other grid parts do nothing.
                 If TypeOf sel Is UltraGridCell Then
-                    UltraGrid1.ActiveRow = DirectCast(sel, UltraGridCell).Row
+                    UltraGridSec.ActiveRow = DirectCast(sel, UltraGridCell).Row
 
 
                     Dim cMenu As New ContextMenuStrip()
@@ -349,6 +349,7 @@ Partial Public Class Form1
     ''' position.
     ''' </summary>
     Public Sub UpdateObsVideo()
+        Dim updateError As Exception = Nothing
         Try
             ' The row index and parent section index are saved before loadsections rebuilds
             ' the grid. Restoring them assumes the rows come back in the same order.
@@ -369,6 +370,7 @@ Partial Public Class Form1
                 Debug.WriteLine(rowcount)
             Catch ex As Exception
                 log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+                updateError = ex
                 MyConnection.Close()
             End Try
             MyConnection.Close()
@@ -400,6 +402,9 @@ Partial Public Class Form1
         Catch ex As Exception
 
         End Try
+        If updateError IsNot Nothing Then
+            Throw updateError
+        End If
     End Sub
 
 
