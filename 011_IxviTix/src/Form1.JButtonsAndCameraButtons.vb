@@ -22,8 +22,8 @@ Partial Public Class Form1
             ' passed here and again to startLiveVideo.
             If Grabber.Init(picLiveVideo.Handle) = 0 Then
 
-                ' init is only set on this success path; a failed restart leaves it at its
-                ' previous value.
+                ' init is set True only on this success path; an Init that returns non-zero
+                ' leaves it at its previous value.
                 init = True
                 Grabber.EnableVideoIndexFile = True
                 ' The device is started before live video so the preview has a running source.
@@ -44,7 +44,11 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
-
+            init = False
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "init")
+            StatusStrip1.Items.Item("ToolStripStatusLabel1").Text = status.statusTextErrorInitializingGrabber
+            StatusStrip1.Items.Item("ToolStripStatusLabel1").BackColor = Color.Red
+            StatusStrip1.Refresh()
         End Try
 
     End Sub
@@ -188,15 +192,15 @@ Partial Public Class Form1
     ''' Returns a DataSet with one table named "Buttons", the name showbuttons looks up.
     ''' </summary>
     Function readbuttons() As DataSet
+        ' The database is Resources\Settings.mdb under the start-up folder. The Jet 4.0
+        ' provider is available only to 32-bit processes.
+        Dim cn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Resources\Settings.mdb")
         Try
 
             Dim da As New OleDb.OleDbDataAdapter
             Dim ds As New DataSet
 
 
-            ' The database is Resources\Settings.mdb under the start-up folder. The Jet 4.0
-            ' provider is available only to 32-bit processes.
-            Dim cn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Resources\Settings.mdb")
             cn.Open()
             ' SQL statement 
             Dim getItemsData As String = "Select * from JButtons;"
@@ -207,12 +211,13 @@ Partial Public Class Form1
             ' Fill the dataSet
 
             Da1.Fill(ds, "Buttons")
-            ' The connection is closed only on the success path.
+            ' The connection is closed here on success and in the catch on failure.
             cn.Close()
 
             Return ds
         Catch ex As Exception
-
+            cn.Close()
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
     End Function
 
