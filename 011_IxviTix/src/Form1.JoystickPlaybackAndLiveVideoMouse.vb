@@ -106,7 +106,7 @@ Partial Public Class Form1
                     ' The old colour is tested before the labels are recoloured, so the switch
                     ' message appears only when the active battery changes, and only for a German
                     ' UI.
-                    If LabelB2.BackColor = Color.Green And lang.Contains("de") Then LabelObsText.Text = "Die Stromversorgung wurde um " & DateTime.Now.ToLocalTime().ToShortTimeString() & " Uhr auf die zweite Batterie umgeschaltet."
+                    If LabelB2.BackColor = Color.Green And lang.Contains("de") Then LabelObsText.Text = "Die Stromversorgung wurde um " & DateTime.Now.ToLocalTime().ToShortTimeString() & " Uhr auf die erste Batterie umgeschaltet."
                     LabelB1.BackColor = Color.Green
                     LabelB2.BackColor = Color.Transparent
                 ElseIf hex = "1100" Or hex = "1101" Then
@@ -281,9 +281,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button63_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button63.Click
+        Dim conn As OleDbConnection = Nothing
         Try
             Dim dia As Double
-            Dim conn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & currentproject & "\DB\" & currentprojectDB & ";")
+            conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & currentproject & "\DB\" & currentprojectDB & ";")
             Dim my As String = "Select P_ID from P_T where P_AutoNumber =1;"
             Dim OleDbCommand1 As New OleDbCommand(my, conn)
             conn.Open()
@@ -308,6 +309,8 @@ Partial Public Class Form1
 
         Catch ex As Exception
             WriteToErrorLog(ex.Message, WhoCalledMe(), "Error Information.")
+        Finally
+            If conn IsNot Nothing Then conn.Close()
         End Try
     End Sub
 
@@ -412,6 +415,8 @@ Partial Public Class Form1
 
             Catch ex As Exception
                 WriteToErrorLog(ex.Message, WhoCalledMe(), "Error Information.")
+            Finally
+                conn.Close()
             End Try
 
 
@@ -435,6 +440,8 @@ Partial Public Class Form1
 
             Catch ex As Exception
                 WriteToErrorLog(ex.Message, WhoCalledMe(), "Error Information.")
+            Finally
+                conn.Close()
             End Try
 
 
