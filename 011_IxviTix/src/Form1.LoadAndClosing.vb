@@ -378,8 +378,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Returns the path of the ini file to use. On first run the template ini from the startup
-    ''' folder is copied into the per-user Config folder. The copy happens only when that folder is
-    ''' created, so an existing folder is used as it is. If creating or copying fails, the ini in
+    ''' folder is copied into the per-user Config folder. The copy happens only when the ini is
+    ''' missing there, so an existing ini is used as it is. If creating or copying fails, the ini in
     ''' the startup folder is used instead.
     ''' </summary>
     Function checkconfig() As String
@@ -388,7 +388,7 @@ Partial Public Class Form1
         appdatapath = getfilefromwinapiishere.getTORLATIXDocumentFolder(COMPANY_NAME)
         Dim retval As String = appdatapath & "\" & Application.ProductName & "\Config"
         Try
-            If Directory.Exists(retval) = False Then
+            If File.Exists(retval & "\SelviNix.ini") = False Then
                 ' Try to create the directory.
                 Directory.CreateDirectory(retval)
                 File.Copy(Application.StartupPath & "\SelviNix.ini", retval & "\SelviNix.ini")
