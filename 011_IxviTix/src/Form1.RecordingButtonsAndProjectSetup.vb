@@ -284,7 +284,7 @@ Partial Public Class Form1
             loadnewproject = True
             Dim path As String = projectpath + "\" + TextBox1.Text
 
-            createProject = FilePathHasInvalidChars(path)
+            createProject = FilePathHasInvalidChars(path) OrElse TextBox1.Text.IndexOfAny(System.IO.Path.GetInvalidFileNameChars) >= 0
             If createProject = True Then
                 TextBox1.BackColor = Color.Red
                 Exit Function
@@ -395,6 +395,7 @@ Partial Public Class Form1
 
 
             conn.Open()
+            Try
             ' If a query finds no row, ExecuteScalar gives Nothing and ToString throws. The error
             ' is logged, and the remaining cS IDs keep their earlier values.
             cS.projectID = daObservations.ExecuteScalar.ToString
@@ -413,7 +414,9 @@ Partial Public Class Form1
             daObservations = New OleDb.OleDbCommand(SQLString, conn)
             cS.SectionInspectionObservationID = daObservations.ExecuteScalar.ToString
 
-            conn.Close()
+            Finally
+                conn.Close()
+            End Try
         Catch ex As Exception
             log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
@@ -476,7 +479,7 @@ Partial Public Class Form1
 
                         'Prüfen ob mehr als ein Eintrag gefunden wurde...
                         For Each dro In myDataSet.Tables(0).Rows
-                            If dr("SO_ContinousDefect").ToString = dr("SO_ContinousDefect").ToString.Substring(0, 1) & num Then
+                            If dro("SO_ContinousDefect").ToString = dr("SO_ContinousDefect").ToString.Substring(0, 1) & num Then
                                 Continue For
                             Else
                                 Dim SettingsRow As DataRow
@@ -484,7 +487,7 @@ Partial Public Class Form1
 
                                 ' IDs count up from 1 in insertion order: 1, 2, 3.
                                 SettingsRow("ID") = SettingsTable.Rows.Count + 1
-                                SettingsRow("Text") = dr("SO_OpCode")
+                                SettingsRow("Text") = dro("SO_OpCode")
                                 SettingsTable.Rows.Add(SettingsRow)
                                 SettingsTable.AcceptChanges()
 
