@@ -50,14 +50,13 @@ Partial Public Class Form1
 #Region "Projektgrid"
 
     Public Sub getData(ByVal db As String)
+        Dim myConnection As OleDbConnection = New OleDbConnection()
         Try
             ' Fill adds rows to existing tables, so both sets are emptied first. Without this,
             ' each call would duplicate the sections and inspections in every bound grid.
             mydataset25.Clear()
             mydataset26.Clear()
             Dim builder25, builder26 As OleDbCommandBuilder
-
-            Dim myConnection As OleDbConnection = New OleDbConnection()
 
             myConnection.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + db
 
@@ -226,10 +225,13 @@ Partial Public Class Form1
             UltraGrid9.DataSource = mydataset26.Tables("InspectionsOnly")
             UltraGrid2.DataSource = mydataset26.Tables("InspectionsOnly")
 
+            RemoveHandler mydataset25.Tables("SectionsOnly").RowChanged, AddressOf Me.row_changed
+            RemoveHandler mydataset26.Tables("InspectionsOnly").RowChanged, AddressOf Me.row_changed
             AddHandler mydataset25.Tables("SectionsOnly").RowChanged, AddressOf Me.row_changed
             AddHandler mydataset26.Tables("InspectionsOnly").RowChanged, AddressOf Me.row_changed
 
         Catch ex As Exception
+            myConnection.Close()
             log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
     End Sub
@@ -578,7 +580,7 @@ Partial Public Class Form1
 
             ' P_T is read as a single-row table, and only Rows(0) is used. An empty table throws
             ' at 622. Any failure in this method leaves UltraGridPS and databaseversion as they
-            ' were, and nothing is logged.
+            ' were, and failures outside the version check are logged.
             strSQL2 = "Select P_Name, P_Date, P_Number, P_ProjectRef1, P_Memo, P_ProgramVersion from P_T;"
 
             myCommand2 = New OleDbCommand(strSQL2, myConnection2)
@@ -586,8 +588,11 @@ Partial Public Class Form1
 
             myP.SelectCommand = myCommand2
 
-            myP.Fill(myDataTableP)
-            myConnection2.Close()
+            Try
+                myP.Fill(myDataTableP)
+            Finally
+                myConnection2.Close()
+            End Try
 
 
             Dim mytable As DataTable = New DataTable("TableClient1")
@@ -674,6 +679,7 @@ Partial Public Class Form1
             End Try
 
         Catch ex As Exception
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
 
     End Sub
