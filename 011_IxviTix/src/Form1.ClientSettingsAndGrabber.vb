@@ -43,7 +43,7 @@ Partial Public Class Form1
             If ID <> 0 Then
                 ' An address book entry is first copied into the project database, and the card is
                 ' then filled from the address book row. If no row matches, Rows(0) fails in both
-                ' places. The copy writes nothing and reports nothing, and the grid error is only
+                ' places. The copy writes nothing and the grid is not filled; both errors are only
                 ' logged.
                 Dim cn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & System.Windows.Forms.Application.StartupPath & "\Resources\address.mdb;")
                 cn.Open()
@@ -250,7 +250,9 @@ Partial Public Class Form1
 
             cn.Close()
         Catch ex As Exception
-
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+        Finally
+            If cn IsNot Nothing Then cn.Close()
         End Try
 
     End Sub
