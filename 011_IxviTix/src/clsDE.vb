@@ -1028,7 +1028,7 @@ Public Class clsDE
             Dim dataAdapt As New System.Data.OleDb.OleDbDataAdapter
             Dim dataSet As New DataSet
             Dim connString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\Resources\Settings.mdb"
-            Dim dbConnection As New OleDbConnection(connString)
+            Using dbConnection As New OleDbConnection(connString)
             dbConnection.Open()
             Dim queryString As String = "Select * from JOSD;"
             Dim dbCommand As New OleDbCommand(queryString, dbConnection)
@@ -1036,6 +1036,7 @@ Public Class clsDE
 
             dbDataAdapter.Fill(dataSet, "OSD")
             dbConnection.Close()
+            End Using
 
             osdJapan = dataSet
         Catch e As Exception
