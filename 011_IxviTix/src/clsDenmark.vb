@@ -118,7 +118,7 @@ Public Class clsDenmark
 
     row = dt2.NewRow
     row.Item("Value") = "87.5°"
-    row.Item("Key") = "134f8a63-367a-48cb-b506-42da34f1881"
+    row.Item("Key") = "134f8a63-367a-48cb-b506-42da34f1882"
     row.Item("Value_Key") = "87.5°"
     dt2.Rows.Add(row)
     dt2.AcceptChanges()
