@@ -340,7 +340,7 @@ Partial Public Class clsDraw
                     ' written back into name, so a second pass does not append again. A Nothing
                     ' distance throws on Length, is caught, and is left as is.
                     If name(counter * 2, 2).Length < 3 Then
-                        name(counter * 2, 2) += CultureInfo.CurrentCulture.NumberFormat.PercentDecimalSeparator + "00"
+                        name(counter * 2, 2) += CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator + "00"
                     End If
                 Catch
                 End Try
@@ -396,7 +396,7 @@ Partial Public Class clsDraw
                     TagsText = linesplitter.SplitStringToLines(PhotoTextend1, 90, True)
                     Try
                         If name(counter * 2 + 1, 2).Length < 3 Then
-                            name(counter * 2 + 1, 2) += CultureInfo.CurrentCulture.NumberFormat.PercentDecimalSeparator + "00"
+                            name(counter * 2 + 1, 2) += CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator + "00"
                         End If
                     Catch
                     End Try

@@ -202,6 +202,7 @@ Partial Public Class clsDraw
             ratio = CType(imgHeight, Double) / CType(imgWidth, Double)
 
             gfx.DrawImage(Bild, o, x, 40 / ratio, 40)  'Drawing img as rectangle'
+            Bild.Dispose()
 
             ' Any failure here stops the remaining header rows without logging.
             Try
@@ -301,6 +302,7 @@ Partial Public Class clsDraw
                 Dim size As New Size(300, 215)
                 Dim rectangle As New Rectangle(DrawPoint6, size)
                 gfx.DrawImage(Bild, rectangle)
+                Bild.Dispose()
                 DrawPoint7 = New Point(currentlenght, textstart + size.Height + 35)
                 DrawPoint8 = New Point(currentlenght, textstart + size.Height + 50)
                 DrawPoint9 = New Point(410, textstart + 35)
@@ -317,7 +319,7 @@ Partial Public Class clsDraw
                     ' padded text stays in the caller's name array. A Nothing entry throws here
                     ' and is ignored.
                     If name(counter * 2, 2).Length < 3 Then
-                        name(counter * 2, 2) = name(counter * 2, 2) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PercentDecimalSeparator & "00"
+                        name(counter * 2, 2) = name(counter * 2, 2) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "00"
                     End If
 
                 Catch ex As Exception
@@ -355,6 +357,7 @@ Partial Public Class clsDraw
                     Dim size1 As New Size(300, 215)
                     Dim rectangle1 As New Rectangle(DrawPoint6, size1)
                     gfx.DrawImage(Bild, rectangle1)
+                    Bild.Dispose()
                     DrawPoint7 = New Point(currentlenght, textstart + size.Height + size1.Height + 90)
                     DrawPoint8 = New Point(currentlenght, textstart + size.Height + size1.Height + 105)
                     DrawPoint9 = New Point(410, textstart + size.Height + 90)
@@ -364,7 +367,7 @@ Partial Public Class clsDraw
                     info0 = lineb.SplitStringToLines(lines, 90, True)
                     Try
                         If name(counter * 2 + 1, 2).Length < 3 Then
-                            name(counter * 2 + 1, 2) = name(counter * 2 + 1, 2) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PercentDecimalSeparator & "00"
+                            name(counter * 2 + 1, 2) = name(counter * 2 + 1, 2) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "00"
                         End If
 
                     Catch ex As Exception
@@ -428,6 +431,8 @@ Partial Public Class clsDraw
 
         Catch ex As Exception
             log.WriteToErrorLog(ex.Message, log.WhoCalledMe(), "Error Information.")
+        Finally
+            gfx.Dispose()
         End Try
     End Function
 End Class
