@@ -26,15 +26,15 @@ Partial Public Class clsDraw
     ''' </summary>
     Public Sub getcontractordata()
         Try
-            ContractorName = source.Configs("Settings").Get("ContractorName")
-            ContractorStreet = source.Configs("Settings").Get("ContractorStreet")
-            ContractorPC = source.Configs("Settings").Get("ContractorPC")
-            ContractorCity = source.Configs("Settings").Get("ContractorCity")
-            ContractorTel = source.Configs("Settings").Get("ContractorTel")
-            ContractorMail = source.Configs("Settings").Get("ContractorMail")
-            ContractorURL = source.Configs("Settings").Get("ContractorURL")
+            ContractorName = source.Configs("Settings").Get("ContractorName", ContractorName)
+            ContractorStreet = source.Configs("Settings").Get("ContractorStreet", ContractorStreet)
+            ContractorPC = source.Configs("Settings").Get("ContractorPC", ContractorPC)
+            ContractorCity = source.Configs("Settings").Get("ContractorCity", ContractorCity)
+            ContractorTel = source.Configs("Settings").Get("ContractorTel", ContractorTel)
+            ContractorMail = source.Configs("Settings").Get("ContractorMail", ContractorMail)
+            ContractorURL = source.Configs("Settings").Get("ContractorURL", ContractorURL)
         Catch ex As Exception
-
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe(), "Error Information.")
         End Try
         
     End Sub
