@@ -187,16 +187,20 @@ Partial Public Class clsDraw
                 Dim Up As Double = 45
                 Dim Right As Double = 45
                 Dim imag As XImage
-                ' A logo that fails to load ends this Try before the direction arrow, so both are
-                ' missing, and nothing is logged.
-                imag = XImage.FromFile(logo)
-                Dim height As Integer = imag.PixelWidth
-                Dim width As Integer = imag.PixelHeight
-                ' height holds PixelWidth and width holds PixelHeight, so ratio is pixel height
-                ' over width. Drawing 40 / ratio wide by 40 high keeps the logo's aspect. Example:
-                ' 200 x 100 px gives 80 x 40 pt.
-                Dim ratio As Double = width / height
-                gfxPage2.DrawImage(imag, Up, Right, 40 / ratio, 40)
+                ' A logo that fails to load is logged and skipped, and the direction arrow is
+                ' still drawn.
+                Try
+                    imag = XImage.FromFile(logo)
+                    Dim height As Integer = imag.PixelWidth
+                    Dim width As Integer = imag.PixelHeight
+                    ' height holds PixelWidth and width holds PixelHeight, so ratio is pixel height
+                    ' over width. Drawing 40 / ratio wide by 40 high keeps the logo's aspect. Example:
+                    ' 200 x 100 px gives 80 x 40 pt.
+                    Dim ratio As Double = width / height
+                    gfxPage2.DrawImage(imag, Up, Right, 40 / ratio, 40)
+                Catch ex As Exception
+                    log.WriteToErrorLog(ex.Message, log.WhoCalledMe(), "Error Information.")
+                End Try
 
                 ' startx only picks the arrow image: 0 draws the down arrow, 1 the up arrow.
                 If startx = 0 Then
@@ -367,7 +371,7 @@ Partial Public Class clsDraw
             ' maxLength starts at 0.1 and is never zero. Positions 0, 12.5 and 34.2 give 34.2.
             For Each myrowObs In ObservationData
                 ' get maximal length of sections to draw
-                If maxLength >= CDec(myrowObs(pos)) Then
+                If IsDBNull(myrowObs(pos)) OrElse maxLength >= CDec(myrowObs(pos)) Then
                 Else
                     maxLength = CDec(myrowObs(pos))
                 End If
