@@ -150,24 +150,27 @@ Partial Public Class clsDraw
             gfx.DrawLine(penlinepicturesHeader, p1, p4)
             gfx.DrawLine(penlinepicturesHeader, p11, p44)
 
-            ' A missing logo file throws here, so the outer Catch skips everything after the
-            ' frame.
-            Dim image As XImage = XImage.FromFile(logo)
+            ' A missing logo file is logged and left out; the rest of the page is still drawn.
+            Try
+                Dim image As XImage = XImage.FromFile(logo)
 
-            Dim posYlogo As Double
-            Dim posXlogo As Double
-            posXlogo = 45
-            posYlogo = 45
+                Dim posYlogo As Double
+                Dim posXlogo As Double
+                posXlogo = 45
+                posYlogo = 45
 
 
-            Dim OrginalPixelWidth As Integer = image.PixelWidth
-            Dim OriginalPixelHigh As Integer = image.PixelHeight
+                Dim OrginalPixelWidth As Integer = image.PixelWidth
+                Dim OriginalPixelHigh As Integer = image.PixelHeight
 
-            ' The logo is always drawn 40 pt high with its width scaled to match; a 200 x 100 px
-            ' logo gives ration 0.5 and a width of 80 pt.
-            Dim ration As Double = OriginalPixelHigh / OrginalPixelWidth
+                ' The logo is always drawn 40 pt high with its width scaled to match; a 200 x 100 px
+                ' logo gives ration 0.5 and a width of 80 pt.
+                Dim ration As Double = OriginalPixelHigh / OrginalPixelWidth
 
-            gfx.DrawImage(image, posXlogo, posYlogo, 40 / ration, 40)
+                gfx.DrawImage(image, posXlogo, posYlogo, 40 / ration, 40)
+            Catch ex As Exception
+                log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
+            End Try
 
 
             ' If any header string fails, the rest of the header text is skipped without a log

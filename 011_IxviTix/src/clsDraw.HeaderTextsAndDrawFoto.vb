@@ -189,20 +189,23 @@ Partial Public Class clsDraw
 
 
             Dim Bild As XImage
-            ' A missing or unreadable logo throws here and lands in the outer Catch. The header,
-            ' photos, page number and contractor address are then all skipped, and only the frame
-            ' lines are already on the page.
-            Bild = XImage.FromFile(logo)
-            Dim o As Double = 45
-            Dim x As Double = 45
-            imgWidth = Bild.PixelWidth ' orginal width'
-            imgHeight = Bild.PixelHeight
-            ' This is height over width, so the logo is drawn 40 points high at its own aspect
-            ' ratio. A 200x100 pixel logo gets 80 points of width.
-            ratio = CType(imgHeight, Double) / CType(imgWidth, Double)
+            ' A missing or unreadable logo is logged and left out; the rest of the page is still
+            ' drawn.
+            Try
+                Bild = XImage.FromFile(logo)
+                Dim o As Double = 45
+                Dim x As Double = 45
+                imgWidth = Bild.PixelWidth ' orginal width'
+                imgHeight = Bild.PixelHeight
+                ' This is height over width, so the logo is drawn 40 points high at its own aspect
+                ' ratio. A 200x100 pixel logo gets 80 points of width.
+                ratio = CType(imgHeight, Double) / CType(imgWidth, Double)
 
-            gfx.DrawImage(Bild, o, x, 40 / ratio, 40)  'Drawing img as rectangle'
-            Bild.Dispose()
+                gfx.DrawImage(Bild, o, x, 40 / ratio, 40)  'Drawing img as rectangle'
+                Bild.Dispose()
+            Catch ex As Exception
+                log.WriteToErrorLog(ex.Message, log.WhoCalledMe(), "Error Information.")
+            End Try
 
             ' Any failure here stops the remaining header rows without logging.
             Try

@@ -104,6 +104,7 @@ Public Class clsDrawAC
                 Dim ph As Integer = logoimage.PixelHeight
                 Dim dRatio As Double = (CType(ph, Double) / CType(pw, Double))
                 gfx.DrawImage(logoimage, xx, yy, 40 / dRatio, 40)
+                logoimage.Dispose()
             Catch ex As Exception
 
             End Try
@@ -127,6 +128,7 @@ Public Class clsDrawAC
                     Dim xrect As New XRect(imagePoint, size_1)
                     Dim ximage As XImage = XImage.FromFile(tmppath)
                     gfx.DrawImage(ximage, xrect)
+                    ximage.Dispose()
 
                 Catch ex As Exception
                     log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
@@ -161,7 +163,7 @@ Public Class clsDrawAC
                                     yext += 1
                                     gfx.DrawString(lines(2), fontBig, txtBrush, (entire - (entire * 0.8)), CDbl(headerstart + yext * 20))
                                     yext += 1
-                                Case 4
+                                Case Is >= 4
                                     gfx.DrawString(lines(0), fontBig, txtBrush, (entire - (entire * 0.8)), CDbl(headerstart + yext * 20))
                                     yext += 1
                                     gfx.DrawString(lines(1), fontBig, txtBrush, (entire - (entire * 0.8)), CDbl(headerstart + yext * 20))
@@ -313,9 +315,8 @@ Public Class clsDrawAC
             Dim ende1 As New Point(left, boden - 40)
 
             ' On an A4 page, count is 758 - 40 - 253 - 130 = 335 pt. With 10 observations each
-            ' label row gets 34 pt. An empty ObservationData divides by zero here, and the
-            ' conversion to Integer throws. The outer Catch logs this before any line is drawn.
-            Langabstand = count / length
+            ' label row gets 34 pt. An empty ObservationData leaves Langabstand at 0.
+            If length > 0 Then Langabstand = count / length
 
             Dim PFrom As New Point(entire * 0.05, 35)
 
@@ -375,6 +376,7 @@ Public Class clsDrawAC
                 Dim ph As Integer = logoimage.PixelHeight
                 Dim dRatio As Double = (CType(ph, Double) / CType(pw, Double))
                 gfx.DrawImage(logoimage, xx, yy, 40 / dRatio, 40)
+                logoimage.Dispose()
             Catch ex As Exception
 
             End Try
@@ -436,7 +438,7 @@ Public Class clsDrawAC
                 Dim linescalc() As String = lineb.SplitStringToLines(MatVerbrauch, 90, True)
                 If linescalc.Length = 1 Then
                     gfx.DrawString(MatVerbrauch, fontB, txtBrush, left, CDbl(headerstart + 45))
-                ElseIf linescalc.Length = 2 Then
+                ElseIf linescalc.Length >= 2 Then
                     gfx.DrawString(linescalc(0), fontB, txtBrush, left, CDbl(headerstart + 45))
                     gfx.DrawString(linescalc(1), fontB, txtBrush, left, CDbl(headerstart + 60))
                 End If
@@ -477,7 +479,7 @@ Public Class clsDrawAC
             Dim maxMeter As Decimal = 0.1
 
             For Each Observation In ObservationData
-                If maxMeter >= CDec(Observation(strSC)) Then
+                If IsDBNull(Observation(strSC)) OrElse maxMeter >= CDec(Observation(strSC)) Then
                 Else
                     maxMeter = Observation(strSC)
                 End If
@@ -661,17 +663,21 @@ Public Class clsDrawAC
             gfx.DrawLine(penHair, Pto2, Pto52)
 
             Dim logoimage As XImage
-            ' Unlike Scheme and draw, the logo here is not wrapped in its own Try. A logo that
-            ' fails to load ends the page at the outer Catch, after only the frame lines have been
-            ' drawn.
-            logoimage = XImage.FromFile(logo)
-            Dim xx As Double = 45
-            Dim yy As Double = 45
-            'to ensure the correct relation
-            Dim pw As Integer = logoimage.PixelWidth
-            Dim ph As Integer = logoimage.PixelHeight
-            Dim dRatio As Double = (CType(ph, Double) / CType(pw, Double))
-            gfx.DrawImage(logoimage, xx, yy, 40 / dRatio, 40)
+            ' As in Scheme and draw, the logo is wrapped in its own Try. A logo that fails to
+            ' load is left out and the rest of the page is still drawn.
+            Try
+                logoimage = XImage.FromFile(logo)
+                Dim xx As Double = 45
+                Dim yy As Double = 45
+                'to ensure the correct relation
+                Dim pw As Integer = logoimage.PixelWidth
+                Dim ph As Integer = logoimage.PixelHeight
+                Dim dRatio As Double = (CType(ph, Double) / CType(pw, Double))
+                gfx.DrawImage(logoimage, xx, yy, 40 / dRatio, 40)
+                logoimage.Dispose()
+            Catch ex As Exception
+
+            End Try
 
             Try
                 gfx.DrawString("Lüftungsreinigungsfotos", pageHeadingfont, txtBrush, (entire - (entire * 0.64)), CDbl(headerstart - 95))
@@ -707,6 +713,7 @@ Public Class clsDrawAC
                 Dim bounding1 As New Rectangle(start, ImageSize)
 
                 gfx.DrawImage(image1, bounding1)
+                image1.Dispose()
 
                 Dim skind1 As New Point(breite, headerstart + ImageSize.Height + 35)
                 Dim skind2 As New Point(breite, headerstart + ImageSize.Height + 50)
@@ -722,7 +729,7 @@ Public Class clsDrawAC
                     ' writes into the caller's array, so a second call for the same row finds it
                     ' already three long and leaves it alone.
                     If name(counter * 2, 2).Length < 3 Then
-                        name(counter * 2, 2) = name(counter * 2, 2) & (System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PercentDecimalSeparator) & "00"
+                        name(counter * 2, 2) = name(counter * 2, 2) & (System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator) & "00"
                     End If
                 Catch ex As Exception
 
@@ -742,6 +749,7 @@ Public Class clsDrawAC
                     Dim ImageSize2 As New Size(300, 215)
                     Dim bounding2 As New Rectangle(start2, ImageSize2)
                     gfx.DrawImage(image2, bounding2)
+                    image2.Dispose()
 
                     Dim skind21 As New Point(breite, headerstart + ImageSize.Height + ImageSize2.Height + 90)
                     Dim skind22 As New Point(breite, headerstart + ImageSize.Height + ImageSize2.Height + 105)
@@ -752,7 +760,7 @@ Public Class clsDrawAC
                     Dim distance2 As String
                     Try
                         If name(counter * 2 + 1, 2).Length < 3 Then
-                            name(counter * 2 + 1, 2) = name(counter * 2 + 1, 2) & (System.Globalization.CultureInfo.CurrentCulture.NumberFormat.PercentDecimalSeparator) & "00"
+                            name(counter * 2 + 1, 2) = name(counter * 2 + 1, 2) & (System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator) & "00"
                         End If
                     Catch ex As Exception
 
@@ -883,13 +891,13 @@ Public Class clsDrawAC
         Try
             Operateur = Form1.langSettings.SI_Operator.Caption & ":   " & sectiondata(0)("SI_Operator")
         Catch ex As Exception
-            MatVerbrauch = "-"
+            Operateur = "-"
         End Try
 
         Try
             Liegenschaft = "Liegenschaft:   " & sectiondata(0)("S_StartStreet") & ", " & sectiondata(0)("S_Location")
         Catch ex As Exception
-            MatVerbrauch = "-"
+            Liegenschaft = "-"
         End Try
     End Sub
 
@@ -899,14 +907,14 @@ Public Class clsDrawAC
     ''' </summary>
     Public Sub getcontractordata()
         Try
-            ContractorName = source.Configs("Settings").Get("ContractorName")
-            ContractorStreet = source.Configs("Settings").Get("ContractorStreet")
-            ContractorPC = source.Configs("Settings").Get("ContractorPC")
-            ContractorCity = source.Configs("Settings").Get("ContractorCity")
+            ContractorName = source.Configs("Settings").Get("ContractorName", ContractorName)
+            ContractorStreet = source.Configs("Settings").Get("ContractorStreet", ContractorStreet)
+            ContractorPC = source.Configs("Settings").Get("ContractorPC", ContractorPC)
+            ContractorCity = source.Configs("Settings").Get("ContractorCity", ContractorCity)
 
-            ContractorTel = source.Configs("Settings").Get("ContractorTel")
-            ContractorMail = source.Configs("Settings").Get("ContractorMail")
-            ContractorURL = source.Configs("Settings").Get("ContractorURL")
+            ContractorTel = source.Configs("Settings").Get("ContractorTel", ContractorTel)
+            ContractorMail = source.Configs("Settings").Get("ContractorMail", ContractorMail)
+            ContractorURL = source.Configs("Settings").Get("ContractorURL", ContractorURL)
 
         Catch ex As Exception
 
