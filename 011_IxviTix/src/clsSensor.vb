@@ -4,6 +4,7 @@
 ''' </summary>
 Public Class clsSensor
 
+    Private log As New clsLogging
     Public filepath As String
     Public file As String
     Public Sub attachToInclination(ByVal DistInc As String)
@@ -24,13 +25,15 @@ Public Class clsSensor
             swFromFile.Close()
             fs_regen.Close()
 
-            Dim fs As System.IO.FileStream = New System.IO.FileStream(filepath & file, IO.FileMode.Append, IO.FileAccess.Write)
-            Dim sr As New System.IO.StreamWriter(fs)
-            sr.Write(DistInc & vbCrLf)
-            sr.Close()
-            fs.Close()
+            Using fs As System.IO.FileStream = New System.IO.FileStream(filepath & file, IO.FileMode.Append, IO.FileAccess.Write)
+                Using sr As New System.IO.StreamWriter(fs)
+                    sr.Write(DistInc & vbCrLf)
+                    sr.Close()
+                End Using
+                fs.Close()
+            End Using
         Catch ex As Exception
-
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
     End Sub
 
@@ -46,8 +49,8 @@ Public Class clsSensor
             Dim swFromFile As New System.IO.StreamWriter(fs_regen)
             swFromFile.Close()
             fs_regen.Close()
-            Dim fs As System.IO.FileStream = New System.IO.FileStream(filepath & file, IO.FileMode.Append, IO.FileAccess.Write)
-            Dim sr As New System.IO.StreamWriter(fs)
+            Using fs As System.IO.FileStream = New System.IO.FileStream(filepath & file, IO.FileMode.Append, IO.FileAccess.Write)
+            Using sr As New System.IO.StreamWriter(fs)
             ' The date format follows the current culture.
             sr.Write("Date:" & Date.Today.ToShortDateString & vbCrLf)
             sr.Write("Visa:" & vbCrLf)
@@ -71,8 +74,10 @@ Public Class clsSensor
             sr.Write("Values..." & vbCrLf)
             sr.Close()
             fs.Close()
+            End Using
+            End Using
         Catch ex As Exception
-
+            log.WriteToErrorLog(ex.Message, log.WhoCalledMe, "Error Information.")
         End Try
     End Sub
 
