@@ -293,8 +293,8 @@ Partial Public Class clsStrings
                     xTable.Rows.Add("DS", "Druckabfluss, Schmutzwassersystem")
                     xTable.Rows.Add("DM", "Druckabfluss, Mischwassersystem")
                     xTable.Rows.Add("GR", "Regenwassersystem (im offenen Profil)")
-                    xTable.Rows.Add("GM", "Schmutzwassersystem (im offenen Profil)")
-                    xTable.Rows.Add("GW", "Mischwassersystem (im offenen Profil)")
+                    xTable.Rows.Add("GS", "Schmutzwassersystem (im offenen Profil)")
+                    xTable.Rows.Add("GM", "Mischwassersystem (im offenen Profil)")
                     xTable.Rows.Add("GW", "Fliessgewässer (im offenen Profil)")
                 Case "S_Type"
                     xTable.Rows.Add("0", "Haltung")
