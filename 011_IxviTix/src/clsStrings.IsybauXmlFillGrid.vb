@@ -357,8 +357,8 @@ Partial Public Class clsStrings
                     dt.Rows.Add("DS", "Druckabfluss, Schmutzwassersystem")
                     dt.Rows.Add("DM", "Druckabfluss, Mischwassersystem")
                     dt.Rows.Add("GR", "Regenwassersystem (im offenen Profil)")
-                    dt.Rows.Add("GM", "Schmutzwassersystem (im offenen Profil)")
-                    dt.Rows.Add("GW", "Mischwassersystem (im offenen Profil)")
+                    dt.Rows.Add("GS", "Schmutzwassersystem (im offenen Profil)")
+                    dt.Rows.Add("GM", "Mischwassersystem (im offenen Profil)")
                     dt.Rows.Add("GW", "Fliessgewässer (im offenen Profil)")
                 Case "S_Type"
                     'Haltung oder Anschlussleitung
