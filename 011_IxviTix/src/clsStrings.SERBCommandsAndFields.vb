@@ -167,7 +167,7 @@ Partial Public Class clsStrings
         Me.arrClsField(11) = Me.SI_InspectionDir
         With Me.SI_InspectionDir
             .Key = "SI_InspectionDir"
-            .Caption = "Inspektionsrichtung"
+            .Caption = "Smer pregleda"
             .Length = 1
             .Type = "List"
 
