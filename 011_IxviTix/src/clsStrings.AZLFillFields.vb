@@ -146,7 +146,7 @@ Partial Public Class clsStrings
         Me.S_LiningMethod.Key = "S_LiningMethod"
         Me.S_LiningMethod.Caption = "Auskleidung"
         Me.S_LiningMethod.Length = 20
-        Me.S_LiningMethod.Type = "Int"
+        Me.S_LiningMethod.Type = "List"
 
         Me.arrClsField(17) = Me.S_SectionType
         Me.S_SectionType.Key = "S_SectionType"
