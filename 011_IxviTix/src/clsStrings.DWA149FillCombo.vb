@@ -83,7 +83,7 @@ Partial Public Class clsStrings
                     data.Rows.Add("PH", "Polyesterharz")
                     data.Rows.Add("PVCU", "Polyvinylchlorid hart")
                     data.Rows.Add("SFB", "Stahlfaserbeton")
-                    data.Rows.Add("PVCU", "Steinzeug")
+                    data.Rows.Add("STZ", "Steinzeug")
                     data.Rows.Add("ST", "Stahl")
                     data.Rows.Add("Z", "anderer Werkstoff")
                 Case "S_Lining"

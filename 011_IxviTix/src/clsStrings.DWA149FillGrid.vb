@@ -82,7 +82,7 @@ Partial Public Class clsStrings
                     DWA149_FillGrid.Rows.Add("PH", "Polyesterharz")
                     DWA149_FillGrid.Rows.Add("PVCU", "Polyvinylchlorid hart")
                     DWA149_FillGrid.Rows.Add("SFB", "Stahlfaserbeton")
-                    DWA149_FillGrid.Rows.Add("PVCU", "Steinzeug")
+                    DWA149_FillGrid.Rows.Add("STZ", "Steinzeug")
                     DWA149_FillGrid.Rows.Add("ST", "Stahl")
                     DWA149_FillGrid.Rows.Add("Z", "anderer Werkstoff")
                 Case "S_Lining"
