@@ -163,7 +163,7 @@ Partial Public Class clsStrings
         S_LiningMethod.Key = "S_LiningMethod"
         S_LiningMethod.Caption = "Rodzaj okładziny"
         S_LiningMethod.Length = 20
-        S_LiningMethod.Type = "Int"
+        S_LiningMethod.Type = "String"
 
         arrClsField(17) = S_SectionType
         S_SectionType.Key = "S_SectionType"
