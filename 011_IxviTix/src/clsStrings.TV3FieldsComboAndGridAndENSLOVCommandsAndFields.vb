@@ -133,7 +133,7 @@ Partial Public Class clsStrings
         Me.SI_Cleaned.Key = "SI_Cleaned"
         Me.SI_Cleaned.Caption = "Spolning"
         Me.SI_Cleaned.Length = 6
-        Me.SI_Cleaned.Type = "Double"
+        Me.SI_Cleaned.Type = "List"
 
         Me.arrClsField(16) = Me.SI_Memo
         Me.SI_Memo.Key = "SI_Memo"
