@@ -56,7 +56,6 @@ Partial Public Class clsStrings
                     table.Rows.Add("AZ", "beton z dodatki azbesta")
                     table.Rows.Add("B", "beton")
                     table.Rows.Add("BS", "betonski segmenti")
-                    table.Rows.Add("B", "beton")
                     table.Rows.Add("CNS", "jeklo")
                     table.Rows.Add("EIS", "neznano železo in jeklo")
                     table.Rows.Add("FZ", "vlaknati beton")
@@ -162,7 +161,6 @@ Partial Public Class clsStrings
                     table.Rows.Add("AZ", "beton z dodatki azbesta")
                     table.Rows.Add("B", "beton")
                     table.Rows.Add("BS", "betonski segmenti")
-                    table.Rows.Add("B", "beton")
                     table.Rows.Add("CNS", "jeklo")
                     table.Rows.Add("EIS", "neznano železo in jeklo")
                     table.Rows.Add("FZ", "vlaknati beton")
@@ -193,6 +191,7 @@ Partial Public Class clsStrings
                     table.Rows.Add("MIX", "različni materiali")
                     table.Rows.Add("BOD", "neutrjena podlaga")
                     table.Rows.Add("RAS", "trava")
+                    table.Rows.Add("PFL", "tlakovci")
 
                 Case "SI_InspectionDir"
                     table.Rows.Add("D", "V smeri toka")
