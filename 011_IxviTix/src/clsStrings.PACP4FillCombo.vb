@@ -84,7 +84,6 @@ Partial Public Class clsStrings
                 dt.Rows.Add("PP", "Polypropylene")
                 dt.Rows.Add("PVC", "Polyvinyl Chloride")
                 dt.Rows.Add("RCP", "Reinforced Concrete Pipe")
-                dt.Rows.Add("PSC", "Plastic/Steel Composite")
                 dt.Rows.Add("RPM", "Reinforced Plastic Pipe (Truss Pipe)")
                 dt.Rows.Add("SP", "Steel Pipe")
                 dt.Rows.Add("TTE", "Transite Pipe")
