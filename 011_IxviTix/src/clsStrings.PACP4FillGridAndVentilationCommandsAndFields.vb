@@ -92,7 +92,6 @@ Partial Public Class clsStrings
                 myDataTable.Rows.Add(New Object() {"PP", "Polypropylene"})
                 myDataTable.Rows.Add(New Object() {"PVC", "Polyvinyl Chloride"})
                 myDataTable.Rows.Add(New Object() {"RCP", "Reinforced Concrete Pipe"})
-                myDataTable.Rows.Add(New Object() {"PSC", "Plastic/Steel Composite"})
                 myDataTable.Rows.Add(New Object() {"RPM", "Reinforced Plastic Pipe (Truss Pipe)"})
                 myDataTable.Rows.Add(New Object() {"SP", "Steel Pipe"})
                 myDataTable.Rows.Add(New Object() {"TTE", "Transite Pipe"})
