@@ -116,7 +116,7 @@ Partial Public Class clsStrings
         S_Spare5.Key = "S_EndInvertAlt"
         S_Spare5.Caption = "下流人孔サイズ"
         S_Spare5.Length = 5
-        S_Spare4.Type = "Double"
+        S_Spare5.Type = "Double"
 
         arrClsField(14) = S_Spare5
         S_EndInvertAlt.Key = "S_Spare5"
