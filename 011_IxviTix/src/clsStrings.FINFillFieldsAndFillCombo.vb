@@ -94,7 +94,7 @@ Partial Public Class clsStrings
         arrClsField(7) = S_PipeShape
         S_PipeShape.Key = "S_PipeShape"
         S_PipeShape.Caption = "Muoto"
-        S_PipeShape.Length = 1
+        S_PipeShape.Length = 17
         S_PipeShape.Type = "List"
 
         arrClsField(8) = S_EndNode
@@ -106,7 +106,7 @@ Partial Public Class clsStrings
         arrClsField(9) = S_PipeMaterial
         S_PipeMaterial.Key = "S_PipeMaterial"
         S_PipeMaterial.Caption = "Materiaali"
-        S_PipeMaterial.Length = 3
+        S_PipeMaterial.Length = 11
         S_PipeMaterial.Type = "List"
 
         arrClsField(10) = S_SectionType
