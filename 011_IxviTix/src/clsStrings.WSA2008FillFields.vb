@@ -78,7 +78,7 @@ Partial Public Class clsStrings
         S_SectionUse.Key = "S_SectionUse"
         S_SectionUse.Caption = "Use of Conduit"
         S_SectionUse.Length = 20
-        S_SectionUse.Type = "Int"
+        S_SectionUse.Type = "List"
         arrClsField(10) = S_LocationCode
         S_LocationCode.Key = "S_LocationCode"
         S_LocationCode.Caption = "Location"
