@@ -73,7 +73,6 @@ Partial Public Class clsStrings
                 dt.Rows.Add("Kuvvetlendirilmis plastik", "Kuvvetlendirilmis plastik")
                 dt.Rows.Add("Plastik/çelik komposite", "Plastik/çelik komposite")
                 dt.Rows.Add("Polivinil Klorür", "Polivinil Klorür")
-                dt.Rows.Add("Polietilen", "Polietilen")
                 dt.Rows.Add("Betonarme plastik matris", "Betonarme plastik matris")
                 dt.Rows.Add("Çelik", "Çelik")
                 dt.Rows.Add("Kagir Düzenli", "Kagir Düzenli")
