@@ -94,10 +94,10 @@ Public Class clsTranslator
             col3.DataType = Type.GetType("System.String")
 
             'set data structure
-            translationtable.Columns.Add(col1)
+            If Not translationtable.Columns.Contains("ID") Then translationtable.Columns.Add(col1)
 
 
-            translationtable.Columns.Add(col3)
+            If Not translationtable.Columns.Contains("translation") Then translationtable.Columns.Add(col3)
 
             ' Maps the stored code to a column name of Sheet1. Several codes share a column:
             ' "nl" and "be" both read "Netherlands", and "us", "ro" and any unlisted code read
@@ -107,12 +107,12 @@ Public Class clsTranslator
                 Case Is = "en" : currentLanguage = "English"
                 Case Is = "es" : currentLanguage = "Spanish"
                 Case Is = "fr" : currentLanguage = "French"
-                Case Is = "se" : currentLanguage = "Swedish"
+                Case Is = "se", "sv" : currentLanguage = "Swedish"
                 Case Is = "it" : currentLanguage = "Italian"
                 Case Is = "nl", "be" : currentLanguage = "Netherlands"
                 Case Is = "no" : currentLanguage = "Norway"
-                Case Is = "jp" : currentLanguage = "Japan"
-                Case Is = "dk" : currentLanguage = "Danish"
+                Case Is = "jp", "ja" : currentLanguage = "Japan"
+                Case Is = "dk", "da" : currentLanguage = "Danish"
                 Case Is = "us" : currentLanguage = "English"
                 Case Is = "fi" : currentLanguage = "Finland"
                 Case Is = "pt", "ptbr" : currentLanguage = "PortugueseBR"
@@ -150,10 +150,15 @@ Public Class clsTranslator
             adapter = New OleDbDataAdapter(cmd)
 
             connection.Open()
-            ' Loads the whole sheet once. Each caption below is a DataTable.Select on this
-            ' in-memory copy, not another database query.
-            adapter.Fill(translationSet, "Sheet1")
-            connection.Close()
+            Try
+                ' Loads the whole sheet once. Each caption below is a DataTable.Select on this
+                ' in-memory copy, not another database query.
+                adapter.Fill(translationSet, "Sheet1")
+            Finally
+                connection.Close()
+                cmd.Dispose()
+                connection.Dispose()
+            End Try
 
             Dim captions As Data.DataRow()
 

@@ -743,7 +743,7 @@ Public Class frmKeyboard
                 ButtonR48.Text = "Æ"
                 ButtonR49.Text = "Ø"
                 ButtonR410.Text = "Å"
-            ElseIf lang = "dk" Then
+            ElseIf lang = "dk" Or lang = "da" Then
                 ButtonR48.Text = "Æ"
                 ButtonR49.Text = "Ø"
                 ButtonR410.Text = "Å"
@@ -753,7 +753,7 @@ Public Class frmKeyboard
                 ButtonR410.Text = "="
                 ButtonR26.Text = "Y"
                 ButtonR41.Text = "Z"
-            ElseIf lang = "se" Then
+            ElseIf lang = "se" Or lang = "sv" Then
                 ButtonR48.Text = "Å"
             ElseIf lang = "pl" Then
                 ButtonR48.Text = "ą"
