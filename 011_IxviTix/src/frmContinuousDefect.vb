@@ -5,11 +5,12 @@ Public Class frmContinuousDefect
     End Sub
     Private Sub Continuous_Defect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            ' Any failure here leaves the grid empty and shows no message.
+            ' Any failure here leaves the grid empty and shows a message.
             Dim dt_allCDs As DataTable = Form1.queryCD(Form1.currentprojectDB, False)
+            If dt_allCDs Is Nothing Then MessageBox.Show("Continuous defects could not be loaded.")
             Me.UltraGrid1.DataSource = dt_allCDs
         Catch ex As Exception
-
+            MessageBox.Show("Continuous defects could not be loaded: " & ex.Message)
         End Try
     End Sub
 
@@ -47,7 +48,7 @@ Public Class frmContinuousDefect
                 Me.Close()
                 Form1.executeClose(ID, Nr)
             Catch ex As Exception
-
+                MessageBox.Show("The defect could not be closed: " & ex.Message)
             End Try
 
         End If
