@@ -180,7 +180,7 @@ Public Class frmJSettings
                         ' is "J17", gives "84".
                         b = b.Replace("ButtonJ", "")
                         Dim da As New OleDb.OleDbDataAdapter
-                        Dim con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
+                        Using con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
                         con.Open()
                         ' OleDb ignores parameter names and binds by position. The Description
                         ' value must be added before the Name value.
@@ -191,6 +191,7 @@ Public Class frmJSettings
 
                         Dim anz As Integer = cmd.ExecuteNonQuery
                         con.Close()
+                        End Using
                         c.Text = Me.TextBox1.Text
                     End If
                 Next
@@ -209,7 +210,7 @@ Public Class frmJSettings
                     If c.Text = "" And c.GetType Is GetType(NumericUpDown) Then
                         c.Text = CStr(0)
                     End If
-                    Dim con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
+                    Using con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
                     con.Open()
                     Dim sql As String = "Update JOSD set Wert = ? where Name = ?;"
                     Dim cmd As New OleDb.OleDbCommand(sql, con)
@@ -218,10 +219,11 @@ Public Class frmJSettings
 
                     Dim anz As Integer = cmd.ExecuteNonQuery
                     con.Close()
+                    End Using
                 Next
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
         End If
 
@@ -236,7 +238,7 @@ Public Class frmJSettings
         Try
             Dim da As New OleDb.OleDbDataAdapter
             Dim ds As New DataSet
-            Dim con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
+            Using con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
             con.Open()
             Dim sql As String = "Select * from JButtons;"
             Dim Cmd As New OleDb.OleDbCommand(sql, con)
@@ -244,6 +246,7 @@ Public Class frmJSettings
             adp.Fill(ds, "Buttons")
             con.Close()
             Return ds
+            End Using
         Catch ex As Exception
         End Try
     End Function
@@ -255,7 +258,7 @@ Public Class frmJSettings
         Try
             Dim da As New OleDb.OleDbDataAdapter
             Dim ds As New DataSet
-            Dim con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
+            Using con As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Windows.Forms.Application.StartupPath & "\Resources\Settings.mdb")
             con.Open()
             Dim sql As String = "Select * from JOSD;"
             Dim Cmd As New OleDb.OleDbCommand(sql, con)
@@ -263,6 +266,7 @@ Public Class frmJSettings
             adp.Fill(ds, "OSD")
             con.Close()
             Return ds
+            End Using
         Catch ex As Exception
 
         End Try
@@ -271,6 +275,7 @@ Public Class frmJSettings
     Private Sub frmJSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim ds As DataSet = readbuttons()
+        If ds IsNot Nothing Then
         For Each c As Control In Me.TableLayoutPanel1.Controls
             If c.GetType Is GetType(Button) Then
                 Dim controlName As String = c.Name
@@ -287,6 +292,7 @@ Public Class frmJSettings
 
             End If
         Next
+        End If
 
         Try
             ' OSD rows are matched on the full control name, the same key that Button1_Click
