@@ -627,14 +627,14 @@ Public Class frmKeyboard
         Try
             If flag = 1 Then
 
-                ' Empty text does not close the form. Form1.TextBox1 gets the current time
+                ' Empty text does not close the form. tb gets the current time
                 ' converted to a string with the current culture, and the keyboard stays open.
                 If Me.UltraCombo1.Text.Length > 0 Then
 
-                    Form1.TextBox1.Text = Me.UltraCombo1.Text
+                    tb.Text = Me.UltraCombo1.Text
                     Me.Close()
                 Else
-                    Form1.TextBox1.Text = DateTime.Now
+                    tb.Text = DateTime.Now
                 End If
             Else
 
@@ -642,9 +642,9 @@ Public Class frmKeyboard
 
                     Try
 
-                        ' The existence test runs on the raw text, before the trimming and
-                        ' cleaning below change it.
-                        If IO.Directory.Exists(Form1.projectpath & "\" & Me.UltraCombo1.Text) = True Then
+                        ' The existence test runs on the name as it will be after the trimming
+                        ' and cleaning below.
+                        If IO.Directory.Exists(Form1.projectpath & "\" & Form1.cleanPathandFileName(Me.UltraCombo1.Text.Trim(IO.Path.GetInvalidFileNameChars).Trim(IO.Path.GetInvalidPathChars))) = True Then
                             ' The message replaces the typed name so it shows in the combo and in
                             ' TextBoxR01. Exit Sub keeps the form open for another attempt.
                             UltraCombo1.Text = "Directory already exists."
