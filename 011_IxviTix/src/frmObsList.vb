@@ -79,7 +79,7 @@ Public Class frmObsList
                     End If
                     Form1.validate()
                     Me.Close()
-
+                    Exit Sub
                 End If
             Next
 
@@ -128,10 +128,10 @@ Public Class frmObsList
                         ' <currentproject>\DB\<currentprojectName>.mdb.
                         Dim currentprojectname As String = Form1.currentprojectName & ".mdb"
                         Dim oleDBAdapter As New System.Data.OleDb.OleDbDataAdapter
-                        Dim oleDBConn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & currentproject & "\DB\" & currentprojectname & ";")
+                        Using oleDBConn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & currentproject & "\DB\" & currentprojectname & ";")
                         oleDBConn.Open()
                         Dim sqlStr As String = "Update S_T set S_PipeMaterial= ?, S_PipeShape= ?, S_PipeDia= '" & Dimension & "' where S_ID = ?;"
-                        Dim oleDBCmd As New OleDb.OleDbCommand(sqlStr, oleDBConn)
+                        Using oleDBCmd As New OleDb.OleDbCommand(sqlStr, oleDBConn)
                         ' OLE DB matches the ? placeholders by position, not by name, so these
                         ' parameters must be added in the order they appear in sqlStr.
                         oleDBCmd.Parameters.AddWithValue("@Material", Material)
@@ -142,6 +142,8 @@ Public Class frmObsList
                         oleDBAdapter.UpdateCommand = oleDBCmd
                         x = oleDBAdapter.UpdateCommand.ExecuteNonQuery()
                         oleDBConn.Close()
+                        End Using
+                        End Using
                     Catch ex As Exception
 
                     End Try
