@@ -60,7 +60,7 @@ Public Class frmSelectClient
                 Return
             End If
 
-            Dim con As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Application.StartupPath + "\Resources\address.mdb;")
+            Using con As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Application.StartupPath + "\Resources\address.mdb;")
             con.Open()
             ' CInt turns the ID text into a number before it is placed in the query, so
             ' non-numeric text throws before anything is deleted.
@@ -68,7 +68,7 @@ Public Class frmSelectClient
             Dim cmdd As OleDbCommand
             cmdd = New OleDbCommand(query, con)
             Dim t As Integer = cmdd.ExecuteNonQuery
-            con.Close()
+            End Using
 
             ds.Clear()
             loadGrid()
@@ -88,13 +88,13 @@ Public Class frmSelectClient
             Dim query As String = "select ID, Name, Location from Client;"
             Dim adp As OleDbDataAdapter
             Dim cmdd As OleDbCommand
-            Dim con As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Application.StartupPath + "\Resources\address.mdb;")
+            Using con As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Application.StartupPath + "\Resources\address.mdb;")
             con.Open()
             cmdd = New OleDbCommand(query, con)
             adp = New OleDbDataAdapter(cmdd)
 
             adp.Fill(ds)
-            con.Close()
+            End Using
             UltraGridClientSelect.DataSource = ds
             UltraGridClientSelect.Text = Form1.status.Client
         Catch ex As Exception
