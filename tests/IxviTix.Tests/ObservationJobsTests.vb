@@ -150,6 +150,9 @@ Public Class ObservationJobsTests
                 Pad("600")
                 Assert.False(f.Button5.Visible)
                 Tap(f, "COL_ID_QUANT1")
+                Pad("20.5")
+                Assert.False(f.Button5.Visible)
+                Tap(f, "COL_ID_QUANT1")
                 Pad("20")
                 Assert.True(f.Button5.Visible)
                 f.UltraTextEditor2.Value = "2.25"

@@ -121,6 +121,10 @@ Public Class PanelJobsTests
                 Assert.Equal(Drawing.Color.Transparent, f.LabelB1.BackColor)
                 Assert.Equal(0, f.ProgressBarB1.Value)      ' 8.6 is off the bar
                 Assert.Contains("zweite Batterie", f.LabelObsText.Text)
+
+                f.m_WinCanCOMM.SetValue(WinCanCOMM.Values.JoystickBatteryStatus, 3)
+                Raise(f.TimerIBAKJS, "OnTick")
+                Assert.Contains("erste Batterie", f.LabelObsText.Text)
             End Sub)
     End Sub
 

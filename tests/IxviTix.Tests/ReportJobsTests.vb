@@ -123,6 +123,8 @@ Public Class ReportJobsTests
                                                       CType(fd(1).GetValue(f.OpenFileDialog2), Button).PerformClick()
                                                   End Sub)
                 f.RadioButton1.PerformClick()
+                ' a folder in the report folder stays and does not stop the report
+                Directory.CreateDirectory(Path.Combine(f.currentproject.Replace("\"c, "/"c), "PDF", "old"))
                 Dim shown As List(Of String) = Answering(Sub() Click(f.Button23))
                 Dim reports As String() = Directory.GetFiles(Path.Combine(f.currentproject.Replace("\"c, "/"c), "PDF"), "WinCan_SelviNix_Report*.pdf")
                 Assert.Single(reports)

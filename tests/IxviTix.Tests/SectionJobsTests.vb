@@ -276,6 +276,10 @@ Public Class SectionJobsTests
                 Assert.Equal("0", Query(f, "SELECT S_SectionFlow FROM S_T").Rows(0)(0).ToString())
                 f.UltraGridSectionDetails.PerformCellClick(flow)
                 Assert.Equal("1", Query(f, "SELECT S_SectionFlow FROM S_T").Rows(0)(0).ToString())
+                ' a flow that is still null toggles to 1
+                flow.Value = DBNull.Value
+                f.UltraGridSectionDetails.PerformCellClick(flow)
+                Assert.Equal("1", flow.Value)
 
             End Sub)
     End Sub

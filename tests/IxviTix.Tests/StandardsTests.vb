@@ -16,6 +16,18 @@ Public Class StandardsTests
     End Sub
 
     <Fact>
+    Public Sub SectionPickListsGiveEachEntryItsOwnCode()
+        Sta(Sub()
+                MainForm().DWA_NEU = "1"
+                Dim strs As New clsStrings
+                Assert.Equal("STZ", strs.DWA149_FillGrid("S_PipeMaterial").Select("Value = 'Steinzeug'")(0)("Key"))
+                Dim types As DataTable = strs.ISYBAU_XMLFillGrid("S_SectionType")
+                Assert.Equal("GM", types.Select("Value = 'Mischwassersystem (im offenen Profil)'")(0)("Key"))
+                Assert.Equal(types.Rows.Count, types.Select().Select(Function(r) r("Key")).Distinct().Count())
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DandasCodesBecomeOsdText()
         Dim f As New clsGeneralFunctions
         Assert.Equal("Beton", f.dandasMaterial("W2"))

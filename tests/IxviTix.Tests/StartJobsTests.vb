@@ -157,6 +157,16 @@ Public Class StartJobsTests
     End Sub
 
     <Fact>
+    Public Sub ConfigFolderWithoutItsIniGetsTheIniAgain()
+        Sta(Sub()
+                Dim f As Form1 = MainForm()
+                File.Delete(f.checkconfig())
+                Assert.True(File.Exists(f.checkconfig()))
+                f.Dispose()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RenewalRefusedByTheLicenceServerKeepsTheRequestFile()
         Sta(Sub()
                 ResourcesLicence(Nothing)
