@@ -321,6 +321,20 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
+    Public Sub ReportsWithoutALogoStillDrawTheirPhotos()
+        Sta(Sub()
+                Dim f As Form1 = TwoSections("Report5")
+                f.logo = Path.Combine(NewFolder(), "missing.jpg")
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                For Each std As String In {"", "AC", "DECH"}
+                    f.Standard = std
+                    Answering(Sub() Click(f.Button23))
+                    Assert.True(Images(Report(f))(4) >= 2, std)
+                Next
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DechStandardDrawsItsOwnGraphAndPhotoPages()
         Sta(Sub()
                 Dim f As Form1 = TwoSections("Report4")
