@@ -1052,9 +1052,8 @@ namespace TORLATIX.Data.Standards
             return source;
         }
         /// <summary>
-        /// Copies a code as soon as any matching CLX row has a different BaseCode_FK. When there
-        /// are two or more matching rows, a code can therefore pass even though one of those rows
-        /// links it.
+        /// Keeps only the source codes that no CLX row matching the criteria links. When no
+        /// criteria exist, the source array itself is returned unchanged.
         /// </summary>
         public BaseCode[] Including(BaseCode[] source)
         {
@@ -1070,14 +1069,8 @@ namespace TORLATIX.Data.Standards
 
                     for (int getidx = 0; getidx < source.Length; getidx++)
                     {
-                        foreach (CLX clx in clxes)
-                        {
-                            if (clx.BaseCode_FK != source[getidx].Key)
-                            {
-                                Array.Copy(source, getidx, target, cnt++, 1);
-                                break;
-                            }
-                        }
+                        if (!Array.Exists(clxes, clx => clx.BaseCode_FK == source[getidx].Key))
+                            Array.Copy(source, getidx, target, cnt++, 1);
                     }
                     Array.Resize(ref target, cnt);
                     return target;
@@ -1135,8 +1128,7 @@ namespace TORLATIX.Data.Standards
             return source;
         }
         /// <summary>
-        /// Does the same as the BaseCode Including, using CharExt_FK, and the same any-row rule
-        /// applies.
+        /// Does the same as the BaseCode Including, but compares the rows on CharExt_FK.
         /// </summary>
         public CharExt[] Including(CharExt[] source)
         {
@@ -1152,14 +1144,8 @@ namespace TORLATIX.Data.Standards
 
                     for (int getidx = 0; getidx < source.Length; getidx++)
                     {
-                        foreach (CLX clx in clxes)
-                        {
-                            if (clx.CharExt_FK != source[getidx].Key)
-                            {
-                                Array.Copy(source, getidx, target, cnt++, 1);
-                                break;
-                            }
-                        }
+                        if (!Array.Exists(clxes, clx => clx.CharExt_FK == source[getidx].Key))
+                            Array.Copy(source, getidx, target, cnt++, 1);
                     }
                     Array.Resize(ref target, cnt);
                     return target;
