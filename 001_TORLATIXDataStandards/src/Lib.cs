@@ -145,14 +145,12 @@ namespace TORLATIX.Data.Standards
         public static String Combine(String path, String file, String extension)
         {
             String res = String.IsNullOrEmpty(path) ? file : Path.Combine(path, file);
-            // If the extension is missing, a dot is added and then doubled or tripled dots
-            // anywhere in the path are collapsed. For example, "a." plus "txt" gives "a..txt",
-            // which becomes "a.txt".
+            // If the extension is missing, it is added after a single dot, whether or not the
+            // file ends with a dot or the extension starts with one. For example, "a." plus
+            // ".txt" gives "a.txt". Dots elsewhere in the path are kept.
             if (!res.EndsWith(extension, StringComparison.OrdinalIgnoreCase))
             {
-                res += "." + extension;
-                res = res.Replace("...", ".");
-                res = res.Replace("..", ".");
+                res = res.TrimEnd('.') + "." + extension.TrimStart('.');
             }
             return res;
         }

@@ -73,6 +73,20 @@ namespace TORLATIX.Data.Standards.Tests
         }
 
         [Fact]
+        public void LoadFromFile_FindsTheCatalogInADirectoryGivenWithAParentSegment()
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "stdcat" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(Path.Combine(dir, "sub"));
+            File.Copy(Path.Combine(Fixture.CatalogDir, "obs_WRC_MSCC_3.xml"), Path.Combine(dir, "obs_WRC_MSCC_3.xml"));
+            File.Copy(Path.Combine(Fixture.CatalogDir, "VX_Catalog.xsd"), Path.Combine(dir, "VX_Catalog.xsd"));
+            CatalogBase cb = new CatalogBase();
+            cb.CatalogDirectory = Path.Combine(dir, "sub", "..");
+
+            Assert.True(cb.LoadFromFile("obs_WRC_MSCC_3", false));
+            Assert.Equal(1, cb.CatalogCount);
+        }
+
+        [Fact]
         public void CatalogBrowser_FindsTheDirectoryEntryByCountryLanguageObjectBaseAndCustomType()
         {
             CatalogBrowser<CatalogDirectory> browser = new CatalogBrowser<CatalogDirectory>();
