@@ -6,13 +6,13 @@ namespace DTS
 	/// <summary>
 	/// Used to encapsulate data to be passed to another window
 	/// </summary>
-	[StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi, Pack = 1)]
+	[StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
 	public struct COPYDATASTRUCT
 	{
 		/// <summary>
 		/// Additional data identifier (like an extension)
 		/// </summary>
-		public int dwData;
+		public IntPtr dwData;
 		/// <summary>
 		/// # of bytes starting with lpData
 		/// </summary>

@@ -94,7 +94,7 @@ namespace DTS
 		{
 			// send message to open up file
 			COPYDATASTRUCT copyData = new COPYDATASTRUCT();
-			copyData.dwData = 0;
+			copyData.dwData = IntPtr.Zero;
 			// The receiver gets exactly the marshalled size of DTS_CMD_MSG, so this must match the
 			// layout the manager expects.
 			copyData.cbData = Marshal.SizeOf(typeof(DTS_CMD_MSG));

@@ -60,4 +60,12 @@ public class ClientTests
 			listener.Stop();
 		}
 	}
+
+	[Fact]
+	public void CopyDataStructHasTheWindowsLayoutForWmCopyData()
+	{
+		// dwData and lpData are pointer-sized and cbData a DWORD, at natural alignment.
+		Assert.Equal(3 * IntPtr.Size, System.Runtime.InteropServices.Marshal.SizeOf(typeof(COPYDATASTRUCT)));
+		Assert.Equal(2 * IntPtr.Size, (int)System.Runtime.InteropServices.Marshal.OffsetOf(typeof(COPYDATASTRUCT), "lpData"));
+	}
 }
