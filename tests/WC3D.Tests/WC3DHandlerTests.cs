@@ -84,6 +84,19 @@ namespace WC3D.Tests
         }
 
         [Fact]
+        public void Start3D_GivesABendWithoutAClockHourTheMiddleOfItsClockPositions()
+        {
+            db.Execute("UPDATE SO_T SET SO_BendClockH = NULL, SO_ClockPosition1 = ?, SO_ClockPosition2 = ? WHERE SO_ID = ?", "2", "6", db.Obs["1@5.5"]);
+            wc3d.Connection = db.ConnectionString;
+            wc3d.SecInspID = ProjectDb.Bare(db.Insp1);
+            string file = wc3d.Start3D();
+
+            Assert.DoesNotContain(events, e => e.StartsWith("Error"));
+            Assert.Equal("14.5|4.0", T(Pipe(file).SelectNodes("bends/bend")[1], "distM") + "|" + T(Pipe(file).SelectNodes("bends/bend")[1], "clockH"));
+            Assert.Equal("4", db.Query("SELECT SO_BendClockH FROM SO_T WHERE SO_ID = ?", db.Obs["1@5.5"]));
+        }
+
+        [Fact]
         public void Start3D_OnTheLateral_WritesTheMainTree_WithTheLateralAsChildWithoutBends()
         {
             clsInterface viewer = Start(db.Insp2);

@@ -688,10 +688,9 @@ namespace TORLATIX.WinCan3D
                             double ct1 = 0.0;
                             double ct2 = 0.0;
                             double newCt = Double.NaN;
-                            // The query selects only rows where SO_BendClockH IS NULL, so this
-                            // cast of DBNull throws. The catch below then cancels the edit for the
-                            // row.
-                            newCt = (double)r["SO_BendClockH"];
+                            // The query selects only rows where SO_BendClockH IS NULL, so there
+                            // is normally no value to take over.
+                            if (!Convert.IsDBNull(r["SO_BendClockH"])) newCt = (double)r["SO_BendClockH"];
 
                             if (!String.IsNullOrEmpty(r["SO_ClockPosition1"].ToString().Trim() + r["SO_ClockPosition2"].ToString().Trim()))
                             {
@@ -718,9 +717,6 @@ namespace TORLATIX.WinCan3D
                             }
 
                             r.EndEdit();
-                            // AcceptChanges marks each row unchanged. Because of that, a1.Update
-                            // below finds no modified rows to write back.
-                            r.AcceptChanges();
                         }
                         catch (Exception ew)
                         {
@@ -728,7 +724,7 @@ namespace TORLATIX.WinCan3D
                             On3dError(new WC3DEventArgs(ew));
                         }
                     }
-                    t1.AcceptChanges();
+                    new OleDbCommandBuilder(a1);
                     a1.Update(t1);
                 }
                 catch (Exception ex)
