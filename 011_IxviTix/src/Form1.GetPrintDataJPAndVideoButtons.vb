@@ -181,7 +181,7 @@ Partial Public Class Form1
             Me.ProgressBar1.Update()
             Me.ProgressBar1.Refresh()
             If Standard = "JP" Then
-                GetPrintData(0, "")
+                GetPrintData_JP(0, "")
             Else
                 GetPrintData(0, "")
             End If

@@ -435,7 +435,7 @@ Partial Public Class Form1
             CurrentParameters(i).current = False
             If CurrentParameters(i).par.Column_ID = UltraGridObs.Rows(flag).Cells("ID").Value Then
                 CurrentParameters(i).current = True
-            ElseIf UltraGridObs.Rows(flag).Cells("ID").Value = "Bøjning" Then
+            ElseIf UltraGridObs.Rows(flag).Cells("ID").Value = "Bøjning" And i = CurrentParameters.Length - 1 Then
                 fillParameterGrid(1) 'Kursdaten
                 Exit For
 

@@ -304,7 +304,7 @@ Partial Public Class Form1
                     SO_Spare4 = ugr.Cells("Value").Value
                 ElseIf ugr.Cells("ID").Value = "COL_ID_CORR_Type" Then
                     SO_EndCondition = ugr.Cells("Value").Value
-                ElseIf ugr.Cells("ID").Value = "COL_ID_WATERLEVEL" Or Standard = "FIN" Or (Standard = "TV3" And ugr.Cells("TF").Value = ObsEntryTypeFlag.Other1) Then
+                ElseIf ugr.Cells("ID").Value = "COL_ID_WATERLEVEL" Or (Standard = "FIN" And ugr.Cells("TF").Value = ObsEntryTypeFlag.Quant1) Or (Standard = "TV3" And ugr.Cells("TF").Value = ObsEntryTypeFlag.Other1) Then
                     SO_CorrosionLevel = ugr.Cells("Value").Value
                 ElseIf ugr.Cells("ID").Value = "COL_ID_DIACHANGE" Then
                     Mat = ugr.Cells("Value").Value

@@ -124,6 +124,7 @@ Partial Public Class Form1
                 ' columns of both tables.
                 myOleDbDataAdapter.SelectCommand = langSettings.myOleDbSelectCommand2
                 myOleDbDataAdapter.Fill(mydataset, "Observations")
+                myOleDbConnection.Close()
 
                 ' loadsections runs again after every delete, so the relation from the previous
                 ' load is dropped first. Adding a second relation with the same name into the

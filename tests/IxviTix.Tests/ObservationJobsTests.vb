@@ -306,6 +306,12 @@ Public Class ObservationJobsTests
                 f.UltraTextEditor2.Value = "3"
                 Click(f.Button5)
                 Assert.Equal("Water level 25 %", Observations(f).Single()("SO_Text"))
+                f.Standard = "FIN"                          ' the level is the quantity; the photo row and the rest stay out of it
+                AddObs(f, "Miscellaneous", "Water level")
+                Pad("40")
+                f.UltraTextEditor2.Value = "4"
+                Click(f.Button5)
+                Assert.Equal({"WL", "40"}, {Observations(f).Last()("SO_OpCode").ToString(), Observations(f).Last()("SO_WaterLevel").ToString()})
             End Sub)
     End Sub
 

@@ -246,6 +246,9 @@ Public Class PanelJobsTests
                 Dim text As String = File.ReadAllText(pdf, System.Text.Encoding.ASCII)
                 Assert.StartsWith("%PDF", text)
                 Assert.Contains("HeiseiKakuGo-W5", text)
+                File.Delete(pdf)
+                Click(f.Button23)                           ' the Printing tab's print button writes the same report
+                Assert.True(File.Exists(pdf))
             End Sub)
     End Sub
 

@@ -178,6 +178,9 @@ Public Class SectionJobsTests
                 Assert.Equal(2, f.UltraGridSec.Rows.Count)
                 Assert.Equal(s(0)("S_ID").ToString(), f.UltraGridSec.ActiveRow.Cells("S_ID").Text)
                 Assert.Equal(s(0)("S_ID").ToString(), f.cS.sectionID)
+                ' a reload, as after each delete, leaves no connection open on the project database
+                f.loadsections()
+                Assert.Equal(ConnectionState.Closed, CType(f.langSettings.myOleDbSelectCommand, IDbCommand).Connection.State)
             End Sub)
     End Sub
 

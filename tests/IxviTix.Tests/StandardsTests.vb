@@ -24,6 +24,8 @@ Public Class StandardsTests
                 Dim types As DataTable = strs.ISYBAU_XMLFillGrid("S_SectionType")
                 Assert.Equal("GM", types.Select("Value = 'Mischwassersystem (im offenen Profil)'")(0)("Key"))
                 Assert.Equal(types.Rows.Count, types.Select().Select(Function(r) r("Key")).Distinct().Count())
+                Dim materials As DataTable = strs.PESFillGrid("S_PipeMaterial")
+                Assert.Equal(materials.Rows.Count, materials.Select().Select(Function(r) r("Key")).Distinct().Count())
             End Sub)
     End Sub
 
