@@ -100,15 +100,17 @@ namespace TORLATIX.Data.Standards
                     // Indexing [0] throws when no CATPRO row matches the foreign key. The catch
                     // below turns that into an empty result for the whole catalog.
                     CatalogProfile profile = (CatalogProfile)this.Table.DataSet.Tables["CATPRO"].Select("PRO_PK = '" + all[i]["CPX_Profile_FK"].ToString() + "'")[0];
-                    // The copied fields are written inside an edit and then accepted, so the link
-                    // row does not show as modified to anyone who later reads the data set's
-                    // changes.
+                    // The copied fields are written inside an edit and then accepted when the link
+                    // row had no pending changes, so reading does not show it as modified, and a
+                    // pending insert or edit stays to be saved.
+                    bool wasUnchanged = all[i].RowState == DataRowState.Unchanged;
                     all[i].BeginEdit();
                     all[i].Format = profile["PRO_Format"].ToString();
                     all[i].ExportType = profile["PRO_ExportType"].ToString();
                     all[i].SortOrder = Lib.ToInt(profile["PRO_SortOrder"]);
                     all[i].EndEdit();
-                    all[i].AcceptChanges();
+                    if (wasUnchanged)
+                        all[i].AcceptChanges();
                 }
 
                 // Uses the IComparable implementation of CatalogProfile, so the order depends on
@@ -135,12 +137,14 @@ namespace TORLATIX.Data.Standards
                 for (int i = 0; i < all.Length; i++)
                 {
                     CatalogProfile profile = (CatalogProfile)this.Table.DataSet.Tables["CATPRO"].Select("PRO_PK = '" + all[i]["CPX_Profile_FK"].ToString() + "'")[0];
+                    bool wasUnchanged = all[i].RowState == DataRowState.Unchanged;
                     all[i].BeginEdit();
                     all[i].Format = profile["PRO_Format"].ToString();
                     all[i].ExportType = profile["PRO_ExportType"].ToString();
                     all[i].SortOrder = Lib.ToInt(profile["PRO_SortOrder"]);
                     all[i].EndEdit();
-                    all[i].AcceptChanges();
+                    if (wasUnchanged)
+                        all[i].AcceptChanges();
                 }
 
                 switch (order)
@@ -180,12 +184,14 @@ namespace TORLATIX.Data.Standards
                 if (all.Length > 0)
                 {
                     CatalogProfile profile = (CatalogProfile)this.Table.DataSet.Tables["CATPRO"].Select("PRO_PK = '" + all[0]["CPX_Profile_FK"].ToString() + "'")[0];
+                    bool wasUnchanged = all[0].RowState == DataRowState.Unchanged;
                     all[0].BeginEdit();
                     all[0].Format = profile["PRO_Format"].ToString();
                     all[0].ExportType = profile["PRO_ExportType"].ToString();
                     all[0].SortOrder = Lib.ToInt(profile["PRO_SortOrder"]);
                     all[0].EndEdit();
-                    all[0].AcceptChanges();
+                    if (wasUnchanged)
+                        all[0].AcceptChanges();
 					return all[0];
                 }
                 else
@@ -208,12 +214,14 @@ namespace TORLATIX.Data.Standards
                 if (all.Length > 0)
                 {
                     CatalogProfile profile = (CatalogProfile)this.Table.DataSet.Tables["CATPRO"].Select("PRO_PK = '" + all[0]["CPX_Profile_FK"].ToString() + "'")[0];
+                    bool wasUnchanged = all[0].RowState == DataRowState.Unchanged;
                     all[0].BeginEdit();
                     all[0].Format = profile["PRO_Format"].ToString();
                     all[0].ExportType = profile["PRO_ExportType"].ToString();
                     all[0].SortOrder = Lib.ToInt(profile["PRO_SortOrder"]);
                     all[0].EndEdit();
-                    all[0].AcceptChanges();
+                    if (wasUnchanged)
+                        all[0].AcceptChanges();
                     return all[0];
                 }
                 else

@@ -817,6 +817,7 @@ namespace TORLATIX.Data.Standards
         CatalogProfile pRow;
         for (int i = 0; i < profiles.Length; i++)
         {
+          bool wasUnchanged = profiles[i].RowState == DataRowState.Unchanged;
           profiles[i].BeginEdit();
           // Indexing [0] assumes every CPX row has its CATPRO row; a missing one throws and the
           // whole call returns an empty array.
@@ -831,9 +832,10 @@ namespace TORLATIX.Data.Standards
           }
           else profiles[i].SysData = 0; //Special value 0 marks a duplicate.
           profiles[i].EndEdit();
-          // Accepting each row keeps the copied profile fields from showing as pending changes in
-          // the dataset.
-          profiles[i].AcceptChanges();
+          // Accepting each row that had no pending changes keeps the copied profile fields from
+          // showing as pending changes in the dataset.
+          if (wasUnchanged)
+            profiles[i].AcceptChanges();
         }
 
         profiles = (CatalogProfile[])Tables["CPX"].Select("CPX_SysData = -1");
@@ -860,6 +862,7 @@ namespace TORLATIX.Data.Standards
         CatalogProfile pRow;
         for (int i = 0; i < profiles.Length; i++)
         {
+          bool wasUnchanged = profiles[i].RowState == DataRowState.Unchanged;
           profiles[i].BeginEdit();
           pRow = (CatalogProfile)Tables["CATPRO"].Select("PRO_PK = '" + profiles[i]["CPX_Profile_FK"] + "'")[0];
           if (pRow.Control == 0)
@@ -872,7 +875,8 @@ namespace TORLATIX.Data.Standards
           }
           else profiles[i].SysData = 0; //Special value 0 marks a duplicate.
           profiles[i].EndEdit();
-          profiles[i].AcceptChanges();
+          if (wasUnchanged)
+            profiles[i].AcceptChanges();
         }
 
         profiles = (CatalogProfile[])Tables["CPX"].Select("CPX_SysData = -1");

@@ -66,6 +66,7 @@ namespace TORLATIX.Data.Standards
                     DataRow[] rows = this.Table.DataSet.Tables["PARAM"].Select("PARAM_PK = '" + paramx[i]["PX_Param_FK"] + "'");
                     if (rows.Length > 0)
                     {
+                        bool wasUnchanged = paramx[i].RowState == DataRowState.Unchanged;
                         paramx[i].BeginEdit();
                         // A PARAM value that is not a valid Guid throws, and the whole call then
                         // returns an empty array, not just that one entry.
@@ -81,9 +82,10 @@ namespace TORLATIX.Data.Standards
                         paramx[i].TypeFlags = Lib.ToLong(rows[0]["PARAM_TypeFlags"]);
                         paramx[i].SortOrder = Lib.ToInt(rows[0]["PARAM_SortOrder"]);
                         paramx[i].EndEdit();
-                        // AcceptChanges commits the copied values, so filling them in does not
-                        // leave the link rows marked as modified.
-                        paramx[i].AcceptChanges();
+                        // AcceptChanges commits the copied values of a link row that had no
+                        // pending changes, so filling them in does not leave it marked as modified.
+                        if (wasUnchanged)
+                            paramx[i].AcceptChanges();
                     }
                 }
                 return paramx;
@@ -109,6 +111,7 @@ namespace TORLATIX.Data.Standards
                     DataRow[] rows = this.Table.DataSet.Tables["PARAM"].Select("PARAM_PK = '" + paramx[i]["PX_Param_FK"] + "'");
                     if (rows.Length > 0)
                     {
+                        bool wasUnchanged = paramx[i].RowState == DataRowState.Unchanged;
                         paramx[i].BeginEdit();
                         paramx[i].Param_FK = new Guid(rows[0]["PARAM_PK"].ToString());
                         paramx[i].Catalog_FK = new Guid(rows[0]["PARAM_Catalog_FK"].ToString());
@@ -122,7 +125,8 @@ namespace TORLATIX.Data.Standards
                         paramx[i].TypeFlags = Lib.ToLong(rows[0]["PARAM_TypeFlags"]);
                         paramx[i].SortOrder = Lib.ToInt(rows[0]["PARAM_SortOrder"]);
                         paramx[i].EndEdit();
-                        paramx[i].AcceptChanges();
+                        if (wasUnchanged)
+                            paramx[i].AcceptChanges();
                     }
                 }
                 // ByCode compares Placeholder and ByItem compares Caption, both with

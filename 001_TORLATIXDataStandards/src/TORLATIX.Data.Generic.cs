@@ -37,7 +37,9 @@ namespace TORLATIX.Data.Standards
             // the catch.
             param = (Param)this.Table.DataSet.Tables["PARAMX"].Select("PX_Param_FK = '" + rows[0]["PARAM_PK"] + "'")[0];
             // Values from the PARAM row are copied onto the typed PARAMX row inside one edit and
-            // then accepted, so the copied fields do not leave the row marked as modified.
+            // then accepted when the row had no pending changes, so the copied fields do not leave
+            // it marked as modified.
+            bool wasUnchanged = param.RowState == DataRowState.Unchanged;
             param.BeginEdit();
             param.Param_FK = new Guid(rows[0]["PARAM_PK"].ToString());
             param.Catalog_FK = new Guid(rows[0]["PARAM_Catalog_FK"].ToString());
@@ -51,8 +53,10 @@ namespace TORLATIX.Data.Standards
             param.TypeFlags = Lib.ToLong(rows[0]["PARAM_TypeFlags"]);
             param.EndEdit();
             // AcceptChanges clears the row's pending state, so these copied values are never
-            // written back as changes when the DataSet is saved.
-            param.AcceptChanges();
+            // written back as changes when the DataSet is saved; a row with its own pending
+            // changes keeps them.
+            if (wasUnchanged)
+              param.AcceptChanges();
           }
         }
         return param;
@@ -704,6 +708,7 @@ namespace TORLATIX.Data.Standards
           DataRow[] prow = this.Table.DataSet.Tables["PARAM"].Select("PARAM_PK = '" + parm[i]["PX_Param_FK"] + "'");
           if (prow.Length > 0)
           {
+            bool wasUnchanged = parm[i].RowState == DataRowState.Unchanged;
             parm[i].BeginEdit();
             parm[i].Param_FK = new Guid(prow[0]["PARAM_PK"].ToString());
             parm[i].Catalog_FK = new Guid(prow[0]["PARAM_Catalog_FK"].ToString());
@@ -719,9 +724,10 @@ namespace TORLATIX.Data.Standards
             // Params(order) may use.
             parm[i].SortOrder = Lib.ToInt(prow[0]["PARAM_SortOrder"]);
             parm[i].EndEdit();
-            // Accepting changes keeps the copied values from showing up as pending edits in the
-            // PARAMX table.
-            parm[i].AcceptChanges();
+            // Accepting changes of a row with none pending keeps the copied values from showing up
+            // as pending edits in the PARAMX table.
+            if (wasUnchanged)
+              parm[i].AcceptChanges();
           }
         }
         return parm;
@@ -742,6 +748,7 @@ namespace TORLATIX.Data.Standards
           DataRow[] prow = this.Table.DataSet.Tables["PARAM"].Select("PARAM_PK = '" + parm[i]["PX_Param_FK"] + "'");
           if (prow.Length > 0)
           {
+            bool wasUnchanged = parm[i].RowState == DataRowState.Unchanged;
             parm[i].BeginEdit();
             parm[i].Param_FK = new Guid(prow[0]["PARAM_PK"].ToString());
             parm[i].Catalog_FK = new Guid(prow[0]["PARAM_Catalog_FK"].ToString());
@@ -755,7 +762,8 @@ namespace TORLATIX.Data.Standards
             parm[i].TypeFlags = Lib.ToLong(prow[0]["PARAM_TypeFlags"]);
             parm[i].SortOrder = Lib.ToInt(prow[0]["PARAM_SortOrder"]);
             parm[i].EndEdit();
-            parm[i].AcceptChanges();
+            if (wasUnchanged)
+              parm[i].AcceptChanges();
           }
         }
         switch (order)

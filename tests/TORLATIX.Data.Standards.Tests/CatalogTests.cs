@@ -87,6 +87,29 @@ namespace TORLATIX.Data.Standards.Tests
         }
 
         [Fact]
+        public void ListingProfilesAndParams_KeepsTheUnsavedEditsOfTheirLinkRows()
+        {
+            CatalogBase cb = Fixture.Load("obs_WRC_MSCC_3", false);
+            Catalog cat = cb.CatalogByIndex(0);
+            CatalogProfile profile = cat.StartProfile();
+            profile["CPX_IsWinCan"] = true;
+            cat.Profiles();
+            cat.Profiles(CatalogSortOrder.ByCode);
+            cat.StartProfile();
+            cat.WinCanProfile();
+            cb.Profiles();
+            Assert.Equal(System.Data.DataRowState.Modified, profile.RowState);
+
+            Param p = cat.BaseCodeByCode("CC").Params()[0];
+            p["PX_Mandatory"] = true;
+            cat.BaseCodeByCode("CC").Params();
+            Assert.Equal(System.Data.DataRowState.Modified, p.RowState);
+            CharExt ce = cat.BaseCodes().SelectMany(b => b.CharExts()).First(c => c.Params().Length > 0);
+            ce.Params()[0]["PX_Mandatory"] = true;
+            Assert.Equal(System.Data.DataRowState.Modified, ce.Params()[0].RowState);
+        }
+
+        [Fact]
         public void CatalogBrowser_FindsTheDirectoryEntryByCountryLanguageObjectBaseAndCustomType()
         {
             CatalogBrowser<CatalogDirectory> browser = new CatalogBrowser<CatalogDirectory>();
