@@ -89,7 +89,13 @@ namespace WC3D.Tests
             db.Execute("UPDATE SO_T SET SO_BendClockH = NULL, SO_ClockPosition1 = ?, SO_ClockPosition2 = ? WHERE SO_ID = ?", "2", "6", db.Obs["1@5.5"]);
             wc3d.Connection = db.ConnectionString;
             wc3d.SecInspID = ProjectDb.Bare(db.Insp1);
-            string file = wc3d.Start3D();
+            // German number formats under an English user interface: the XML keeps the dot.
+            System.Globalization.CultureInfo culture = System.Threading.Thread.CurrentThread.CurrentCulture, ui = System.Threading.Thread.CurrentThread.CurrentUICulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            System.Threading.Thread.CurrentThread.CurrentUICulture = new System.Globalization.CultureInfo("en-US");
+            string file;
+            try { file = wc3d.Start3D(); }
+            finally { System.Threading.Thread.CurrentThread.CurrentCulture = culture; System.Threading.Thread.CurrentThread.CurrentUICulture = ui; }
 
             Assert.DoesNotContain(events, e => e.StartsWith("Error"));
             Assert.Equal("14.5|4.0", T(Pipe(file).SelectNodes("bends/bend")[1], "distM") + "|" + T(Pipe(file).SelectNodes("bends/bend")[1], "clockH"));

@@ -1872,8 +1872,8 @@ namespace TORLATIX.WinCan3D
         }
 
         /// <summary>
-        /// Formats with at least one decimal and up to nine, and swaps the UI culture's separator
-        /// for DecSep. With the default this gives "2.5" even on a German UI.
+        /// Formats with at least one decimal and up to nine, and swaps the current culture's
+        /// separator for DecSep. With the default this gives "2.5" even under German settings.
         /// </summary>
         private string DecStr(double dec, string DecSep)
         {
@@ -1881,7 +1881,7 @@ namespace TORLATIX.WinCan3D
 
             try
             {
-                string ds = System.Globalization.CultureInfo.CurrentUICulture.NumberFormat.NumberDecimalSeparator;
+                string ds = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator;
                 // Values of 1e9 and above, or very small ones, keep all integer digits. Only the
                 // fraction is limited to 9 places.
                 strRet = dec.ToString("########0.0########");
