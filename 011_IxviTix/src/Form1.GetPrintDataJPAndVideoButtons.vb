@@ -426,11 +426,12 @@ Partial Public Class Form1
             Dim query As String = ""
             Dim maxcounter As Integer
 
-            ' The new section gets the highest counter plus one. An empty S_T returns DBNull, CInt
-            ' throws, and the outer Catch logs it with no section created.
+            ' The new section gets the highest counter plus one. An empty S_T returns DBNull, and
+            ' the first section then gets counter 1.
             query = "Select max(S_Counter) from S_T;"
             cmd = New OleDb.OleDbCommand(query, connection1)
-            maxcounter = CInt(cmd.ExecuteScalar)
+            Dim maxValue As Object = cmd.ExecuteScalar
+            If Not IsDBNull(maxValue) Then maxcounter = CInt(maxValue)
             Dim billQuery As String
             'insert new report line
             billQuery = "Insert into S_T (S_Counter, S_Internal_Type, S_SectionFlow, S_Project_ID) values ('" & CStr(maxcounter + 1) & "', '1', '1', '" & cS.projectID & "');"

@@ -159,8 +159,8 @@ Partial Public Class Form1
     End Sub
     Sub deleteSec()
         ' When the grid holds a single section, nothing is deleted, so the last section always
-        ' remains.
-        If UltraGridSec.Rows.Count() = 1 Then
+        ' remains. Nothing is deleted either while no row is active.
+        If UltraGridSec.Rows.Count() = 1 OrElse UltraGridSec.ActiveRow Is Nothing Then
         Else
 
             ' The index is taken before the reload because loadsections rebinds the grid and the
@@ -203,6 +203,7 @@ Partial Public Class Form1
     End Sub
     Sub deleteObs()
         Dim hR As Infragistics.Win.UltraWinGrid.UltraGridRow = UltraGridSec.ActiveRow()
+        If hR Is Nothing Then Exit Sub
         Dim temp As Integer = UltraGridSec.ActiveRow.Index()
 
         ' Deletion only proceeds when the active row is an observation (a child row). In that case

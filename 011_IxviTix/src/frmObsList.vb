@@ -6,6 +6,7 @@ Public Class frmObsList
 
     Public statusflag As Integer
     Private formmain As Form1
+    Dim log As New clsLogging
     Private Sub frmObsList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
@@ -145,7 +146,7 @@ Public Class frmObsList
                         End Using
                         End Using
                     Catch ex As Exception
-
+                        log.WriteToErrorLog(ex.Message, log.WhoCalledMe(), "Error Information.")
                     End Try
 
 

@@ -69,6 +69,10 @@ Public Class SectionJobsTests
                 Assert.Equal(3, f.UltraGridSec.Rows.Count)
                 Assert.Equal(2, f.UltraGridSec.ActiveRow.Index)
                 Assert.Equal("TabData", f.UltraTabControl3.SelectedTab.Key)
+                ' a project database without sections gets its first one
+                Query(f, "DELETE FROM S_T")
+                Click(f.Button29)
+                Assert.Equal(1, CInt(Rows(f, "SELECT S_Counter FROM S_T").Single()("S_Counter")))
             End Sub)
     End Sub
 
@@ -181,6 +185,17 @@ Public Class SectionJobsTests
                 ' a reload, as after each delete, leaves no connection open on the project database
                 f.loadsections()
                 Assert.Equal(ConnectionState.Closed, CType(f.langSettings.myOleDbSelectCommand, IDbCommand).Connection.State)
+                ' deleting the first section leaves no row active; a delete confirmed then deletes nothing
+                Click(f.Button29)
+                f.UltraGridSec.ActiveRow = f.UltraGridSec.Rows(0)
+                Click(f.Button32)
+                Click(OpenForm(Of frmQuestion)().ButtonYes)
+                Assert.Null(f.UltraGridSec.ActiveRow)
+                Click(f.Button32)
+                Click(OpenForm(Of frmQuestion)().ButtonYes)
+                Click(f.Button33)
+                Click(OpenForm(Of frmQuestion)().ButtonYes)
+                Assert.Equal(2, f.UltraGridSec.Rows.Count)
             End Sub)
     End Sub
 

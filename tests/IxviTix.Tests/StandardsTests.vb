@@ -21,6 +21,14 @@ Public Class StandardsTests
                 MainForm().DWA_NEU = "1"
                 Dim strs As New clsStrings
                 Assert.Equal("STZ", strs.DWA149_FillGrid("S_PipeMaterial").Select("Value = 'Steinzeug'")(0)("Key"))
+                ' the newer material lists hold none of the older list's codes but "Z"
+                Dim newer = strs.DWA149_FillGrid("S_PipeMaterial").Select().Select(Function(r) r("Key").ToString()).ToArray()
+                Dim newerCombo = CType(strs.DWA149_FillCombo("S_PipeMaterial").DataSource, DataTable).Select().Select(Function(r) r("ID").ToString()).ToArray()
+                MainForm().DWA_NEU = "0"
+                Dim older = strs.DWA149_FillGrid("S_PipeMaterial").Select().Select(Function(r) r("Key").ToString()).ToArray()
+                Assert.Equal({"Z"}, newer.Intersect(older).ToArray())
+                Assert.Equal({"Z"}, newerCombo.Intersect(older).ToArray())
+                MainForm().DWA_NEU = "1"
                 Dim types As DataTable = strs.ISYBAU_XMLFillGrid("S_SectionType")
                 Assert.Equal("GM", types.Select("Value = 'Mischwassersystem (im offenen Profil)'")(0)("Key"))
                 Assert.Equal(types.Rows.Count, types.Select().Select(Function(r) r("Key")).Distinct().Count())
