@@ -14,7 +14,14 @@ for p in $(dotnet sln Enterprise.sln list | tr '\\' '/' | grep '^tests/'); do
   bin="$(dirname "$p")/bin/Debug/net48"
   cp -u "$runner"/xunit.console.exe "$runner"/xunit.console.exe.config "$runner"/xunit.runner.*.dll "$bin/"
   [ -e "$bin/xunit.abstractions.dll" ] || cp "$runner/xunit.abstractions.dll" "$bin/"
-  (cd "$bin" && timeout 1500 xvfb-run -a mono xunit.console.exe "$n.dll" -noshadow -parallel none) 2>&1 | tee -a "$out" || rc=1
+  # A runner that Mono or libgdiplus kills (a signal, or a hang ended by timeout) runs once more; a failed test does not.
+  for try in 1 2; do
+    r=0
+    (cd "$bin" && timeout -k 30 1500 xvfb-run -a mono xunit.console.exe "$n.dll" -noshadow -parallel none) 2>&1 | tee -a "$out" || r=$?
+    [ "$r" -gt 128 ] || [ "$r" -eq 124 ] || break
+    echo "$n: the test runner died (exit $r)"
+  done
+  [ "$r" -eq 0 ] || rc=1
 done
 awk -F'[:,]' '/Total: /{t+=$2; f+=$4+$6} END{print t-f " passed, " f " failed"}' "$out"
 rm -f "$out"

@@ -74,6 +74,18 @@ Public Module Harness
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, New Object() {EventArgs.Empty})
     End Sub
 
+    Private ReadOnly dialogsOpen As New Dictionary(Of Form, Date)
+
+    ''' <summary>
+    ''' True once <paramref name="dialog"/> has been open for a second: Mono's file dialog makes the
+    ''' thumbnails of the images it lists on a thread that waits for the UI thread, and hangs when it
+    ''' is closed before they are done.
+    ''' </summary>
+    Public Function Settled(ByVal dialog As Form) As Boolean
+        If Not dialogsOpen.ContainsKey(dialog) Then dialogsOpen(dialog) = Date.Now
+        Return Date.Now - dialogsOpen(dialog) >= TimeSpan.FromSeconds(1)
+    End Function
+
     ''' <summary>ButtonAddObs, then a tap on each code list row named (class, code, characterisation).</summary>
     Public Sub AddObs(ByVal f As Form1, ParamArray path() As String)
         Click(f.ButtonAddObs)

@@ -37,7 +37,7 @@ Public Class ProjectJobsTests
                                        box.DialogResult = DialogResult.OK
                                    ElseIf box.GetType().Name = "DialogForm" Then
                                        Dim b As Button = DialogButton(box)
-                                       If b IsNot Nothing Then b.PerformClick()
+                                       If b IsNot Nothing AndAlso Settled(box) Then b.PerformClick()
                                    End If
                                Next
                            End Sub

@@ -118,7 +118,7 @@ Public Class ReportJobsTests
                 ' "+ PDF": the file is chosen in Button54's open dialog
                 Answering(Sub() Click(f.Button54), Sub(dlg)
                                                       Dim fd As FieldInfo() = {GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance), GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance)}
-                                                      If CType(fd(1).GetValue(f.OpenFileDialog2), Button).FindForm() IsNot dlg Then Return
+                                                      If CType(fd(1).GetValue(f.OpenFileDialog2), Button).FindForm() IsNot dlg OrElse Not Settled(dlg) Then Return
                                                       CType(fd(0).GetValue(f.OpenFileDialog2), ComboBox).Text = extra
                                                       CType(fd(1).GetValue(f.OpenFileDialog2), Button).PerformClick()
                                                   End Sub)

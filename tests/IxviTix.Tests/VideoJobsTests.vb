@@ -66,7 +66,7 @@ Public Class VideoJobsTests
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If frm.Modal Then
+                                   If frm.Modal AndAlso Settled(frm) Then
                                        t.Stop()
                                        Dim all As New List(Of Control)
                                        Dim walk As Action(Of Control) = Nothing
