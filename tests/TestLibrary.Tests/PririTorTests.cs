@@ -19,6 +19,11 @@ namespace TestLibrary.Tests
         public PririTorTests()
         {
             Assert.True(m_Daq.Init(Port, false));
+            // The first exchange of a process compiles the receive path and may miss the 100 ms
+            // timeout on a loaded machine; its late reply would end the next wait. So one
+            // exchange is answered, and late replies have landed, before a test begins.
+            for (int i = 0; i < 20 && m_Daq.GetFirmwareVersion() != m_Box.FirmwareVersion; i++) { }
+            System.Threading.Thread.Sleep(300);
         }
 
         public void Dispose()
